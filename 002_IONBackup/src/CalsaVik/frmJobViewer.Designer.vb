@@ -1,0 +1,84 @@
+Imports ION_Backup
+Namespace Global.CalsaVik
+Partial Class frmJobViewer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tbcViewer As System.Windows.Forms.TabControl
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtFileName As System.Windows.Forms.TextBox
+    Friend WithEvents btnBrowse As System.Windows.Forms.Button
+    Friend WithEvents tabBackupSummary As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents lblOwningJobName As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents lblOutputType As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents lblOwningJob As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents lblBackupSuccessRateName As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents lblBackupParentJobName As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents lblDestination As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents tabDetails As System.Windows.Forms.TabPage
+    Friend WithEvents tvwDetails As System.Windows.Forms.TreeView
+    Friend WithEvents lblBackupMessageName As System.Windows.Forms.Label
+    Private WithEvents imlImages As System.Windows.Forms.ImageList
+    Friend WithEvents tabAwaiting As System.Windows.Forms.TabPage
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents btnLoad As System.Windows.Forms.Button
+    Friend WithEvents totViewer As System.Windows.Forms.ToolTip
+    Friend WithEvents tabRestore As System.Windows.Forms.TabPage
+    Friend WithEvents lblRestoreMessage As System.Windows.Forms.Label
+    Friend WithEvents lblRestoreFilesRestored As System.Windows.Forms.Label
+    Friend WithEvents lblRestoreEndTime As System.Windows.Forms.Label
+    Friend WithEvents lblRestoreStartTime As System.Windows.Forms.Label
+    Friend WithEvents lblRestoreJobName As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents lblRestoredTo As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents lblRestoredFrom As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbBrowse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbLoad As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSaveToTextFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+End Class
+End Namespace

@@ -1,0 +1,61 @@
+Partial Class frmWizardGUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkSettingsMessageIONMinimized As System.Windows.Forms.CheckBox
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents tsmiTrayCloseION As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiTraySettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiTrayRunBackup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tabIncomingTransfers As System.Windows.Forms.TabPage
+    Friend WithEvents lnkStationsHelp As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkIncomingTransferWelcome As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkIncomingTransferAbout As System.Windows.Forms.LinkLabel
+    Friend WithEvents spcMonitor As System.Windows.Forms.SplitContainer
+    Friend WithEvents grpMonitorAllStations As System.Windows.Forms.GroupBox
+    Friend WithEvents grpMonitorActiveConnections As System.Windows.Forms.GroupBox
+    Friend WithEvents lvwStationsAll As System.Windows.Forms.ListView
+    Friend WithEvents colStationsAllName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllExternalIP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllPort As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllLocalIP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllAlternateIP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lvwStationsActive As System.Windows.Forms.ListView
+    Friend WithEvents colMonitorActiveStationsName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsIP As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsPort As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsConnectedSince As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsDownSpeed As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsUpSpeed As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsTotalSent As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitorActiveStationsTotalReceived As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllLicenseType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllMonitored As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllReceivedEnabled As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsAllFreeSpace As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkSettingsRemoteAccessShow As System.Windows.Forms.CheckBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents nudSettingsFileCopyBuffer As System.Windows.Forms.NumericUpDown
+    Friend WithEvents optSettingStartOptionsRunAsService As System.Windows.Forms.RadioButton
+    Friend WithEvents lblSettingsStartupOptionsServiceAccont As System.Windows.Forms.Label
+    Friend WithEvents txtSettingsStartupOptionsServiceAccount As System.Windows.Forms.TextBox
+    Friend WithEvents optSettingStartOptionsManual As System.Windows.Forms.RadioButton
+    Friend WithEvents optSettingStartOptionsAfterLogin As System.Windows.Forms.RadioButton
+    Friend WithEvents lblSettingsStartupOptionsStartupType As System.Windows.Forms.Label
+    Friend WithEvents txtSettingsStartupOptionsStartupType As System.Windows.Forms.TextBox
+    Friend WithEvents lnkExecuteNowPerformanceMessage As System.Windows.Forms.LinkLabel
+    Friend WithEvents tsmiTrayRestart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsslUpdateStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lnkSettingsRemoteHelp As System.Windows.Forms.LinkLabel
+    Friend WithEvents spcWelcome As System.Windows.Forms.SplitContainer
+    Friend WithEvents upbWelcomeSettings As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeLicensing As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeSavedJobs As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeHistory As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeStations As ION_Backup.UniversePictureButton3
+    Friend WithEvents cboWelcomeChooseStation As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWelcomeChooseStation As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmWizardGUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents uscSelectBackup As ION_Backup.UniverseSimpleContainer
+    Friend WithEvents lnkSimpleWhatIsSystemState As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents lblSimpleConfirmMonitoringState As System.Windows.Forms.Label
+    Friend WithEvents lnkSimpleConfirmChangeMonitoringState As System.Windows.Forms.LinkLabel
+    Friend WithEvents tabGSGeneral As System.Windows.Forms.TabPage
+    Friend WithEvents txtRegisterCustomerID As System.Windows.Forms.TextBox
+    Friend WithEvents lnkRegistrationCustomerID As System.Windows.Forms.LinkLabel
+    Friend WithEvents tbcRegistration As System.Windows.Forms.TabControl
+    Friend WithEvents picWelcomeIONGuy As System.Windows.Forms.PictureBox
+    Friend WithEvents tabRegistrationStep1 As System.Windows.Forms.TabPage
+    Friend WithEvents tabRegistrationStep2 As System.Windows.Forms.TabPage
+    Friend WithEvents tabRegistrationStep3 As System.Windows.Forms.TabPage
+    Friend WithEvents txtRegisterStationName As System.Windows.Forms.TextBox
+    Friend WithEvents lnkRegistrationStationName As System.Windows.Forms.LinkLabel
+    Friend WithEvents lvwLicenses As System.Windows.Forms.ListView
+    Friend WithEvents colStatus As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colCB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colCS As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colReceive As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colMonitor As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colExpires As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lnkHelpRegistrationCustomerID As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkHelpRegistrationStationName As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkHelpRegistrationHelpChooseLicense As System.Windows.Forms.LinkLabel
+    Friend WithEvents upbRegistrationStep1Next As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRegistrationStep2Next As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRegistrationStep2Back As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRegistrationStep3Back As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRegistrationStep3Next As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSimpleViewRun As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSimpleViewEdit As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSimpleViewBack As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobConfirmBack As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobSave As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSimpleWhatNowCreateAnother As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSimpleWhatNowDone As ION_Backup.UniversePictureButton3
+    Friend WithEvents GroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboSettingsMinimizeButtonAction As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox17 As System.Windows.Forms.GroupBox
+    Friend WithEvents lnkExecuteNowHelp As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkMonitorClose As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnGlobalExcludeRuleEdit As System.Windows.Forms.Button
+    Friend WithEvents btnGlobalExcludeRuleAdd As System.Windows.Forms.Button
+    Friend WithEvents chkSimpleWhatMyDesktop As System.Windows.Forms.CheckBox
+    Friend WithEvents cboSimpleWhatJumpTo As System.Windows.Forms.ComboBox
+End Class

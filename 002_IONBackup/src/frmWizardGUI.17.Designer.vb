@@ -1,0 +1,53 @@
+Partial Class frmWizardGUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtVersionRestoreFileCount As System.Windows.Forms.TextBox
+    Friend WithEvents Label120 As System.Windows.Forms.Label
+    Friend WithEvents txtVersionRestoreLastRan As System.Windows.Forms.TextBox
+    Friend WithEvents txtVersionRestoreLocation As System.Windows.Forms.TextBox
+    Friend WithEvents Label121 As System.Windows.Forms.Label
+    Friend WithEvents cmsOffsite As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmiOffsiteRestoreOriginal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOffsiteRestoreAlternate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOffsiteRestorePreviousVersion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents spcStations As System.Windows.Forms.SplitContainer
+    Friend WithEvents grpStationsDataCenters As System.Windows.Forms.GroupBox
+    Friend WithEvents lvwStationsDCs As System.Windows.Forms.ListView
+    Friend WithEvents colStationsDCcompanyName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsDCport As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsDCname As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStationsDCipAddress As System.Windows.Forms.ColumnHeader
+    Friend WithEvents upbOffsiteClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowSummary As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowStop As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowStart As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowPause As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowRefresh As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRunNowClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbLicensingUpdateLicense As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbLicensingUpdateStation As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbLicensingReset As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbLicensingClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents upbSettingsSave As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSettingsClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSettingsAdvancedRestoreDefaults As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbGERRestoreDefaults As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSavedJobsDelete As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbSavedJobsClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistView As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistDelete As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistRefresh As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistGoTo As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbJobHistBrowseTo As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbStationsRefresh As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbStationsClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbStationsTestConnection As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbStationsAlternateIPAddress As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbIncomingTransferClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbIncomingTransferChange As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbIncomingTransferViewActivity As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbIncomingTransfersCurrentClose As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbMonitoringClose As ION_Backup.UniversePictureButton3
+End Class

@@ -1,0 +1,59 @@
+Partial Class frmWizardGUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents cboExtraVerification As System.Windows.Forms.ComboBox
+    Friend WithEvents lblExtraVerification As System.Windows.Forms.Label
+    Friend WithEvents txtJobDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents txtJobExample As System.Windows.Forms.TextBox
+    Friend WithEvents lblExample As System.Windows.Forms.Label
+    Friend WithEvents cboJobNamingConvention As System.Windows.Forms.ComboBox
+    Friend WithEvents chkJobNameAppendDate As System.Windows.Forms.CheckBox
+    Friend WithEvents txtWhatFileSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtWhatFileCount As System.Windows.Forms.TextBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents txtExtraCommands As System.Windows.Forms.TextBox
+    Friend WithEvents upbExtraEditCommands As ION_Backup.UniversePictureButton3
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents grpRestoreStats As System.Windows.Forms.GroupBox
+    Friend WithEvents txtRestoreBackupDestination As System.Windows.Forms.TextBox
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents txtRestoreBackupType As System.Windows.Forms.TextBox
+    Friend WithEvents Label91 As System.Windows.Forms.Label
+    Friend WithEvents cboRestoreChooseJob As System.Windows.Forms.ComboBox
+    Friend WithEvents Label92 As System.Windows.Forms.Label
+    Friend WithEvents rtbStartRestoreMessage As System.Windows.Forms.RichTextBox
+    Friend WithEvents uscRestoreChoose As ION_Backup.UniverseSimpleContainer
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents tbcRestoreWhat As System.Windows.Forms.TabControl
+    Friend WithEvents tabRestoreWhatFiles As System.Windows.Forms.TabPage
+    Friend WithEvents lnkWhatToRestoreExpandCollapse As System.Windows.Forms.LinkLabel
+    Friend WithEvents ufiRestoreFiles As ION_Backup.UniverseFileIndexViewer
+    Friend WithEvents txtRestoreWhatFileSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtRestoreWhatFileCount As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents tabRestoreWhatDatabases As System.Windows.Forms.TabPage
+    Friend WithEvents udiRestoreDBs As ION_Backup.UniverseDatabaseIndexViewer
+    Friend WithEvents uscRestoreWhat As ION_Backup.UniverseSimpleContainer
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents dgvRestoreChooseBackup As System.Windows.Forms.DataGridView
+    Friend WithEvents tabRestoreType As System.Windows.Forms.TabPage
+    Friend WithEvents uscRestoreType As ION_Backup.UniverseSimpleContainer
+    Friend WithEvents upbRestoreBackup As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbRestoreVersion As ION_Backup.UniversePictureButton3
+    Friend WithEvents uscRestoreWhere As ION_Backup.UniverseSimpleContainer
+    Friend WithEvents upbWhereBrowse As ION_Backup.UniversePictureButton3
+    Friend WithEvents tbcRestoreWhere As System.Windows.Forms.TabControl
+    Friend WithEvents tabRestoreWhereFiles As System.Windows.Forms.TabPage
+    Friend WithEvents upbRestoreWhereBrowse As ION_Backup.UniversePictureButton3
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents optRestoreNoOverwrite As System.Windows.Forms.RadioButton
+    Friend WithEvents optRestoreOnlyNewer As System.Windows.Forms.RadioButton
+    Friend WithEvents optRestoreAllFiles As System.Windows.Forms.RadioButton
+    Friend WithEvents txtRestoreAlternateLocation As System.Windows.Forms.TextBox
+
+End Class
