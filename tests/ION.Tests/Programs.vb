@@ -1,0 +1,60 @@
+Imports System.IO
+
+''' <summary>Runs the built programs the way their users do: from an install folder, under Mono.</summary>
+Friend Module Programs
+
+    Friend ReadOnly BinFolder As String = Path.GetDirectoryName(GetType(Programs).Assembly.Location)
+
+    ''' <summary>A new install folder holding the given program and the libraries beside it.</summary>
+    Friend Function MakeInstallFolder(ByVal strProgram As String) As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "ion-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        For Each strFile As String In Directory.GetFiles(BinFolder, "*.dll")
+            File.Copy(strFile, Path.Combine(strFolder, Path.GetFileName(strFile)))
+        Next
+        File.Copy(Path.Combine(BinFolder, strProgram), Path.Combine(strFolder, strProgram))
+        Return strFolder
+    End Function
+
+    Friend Function StartProgram(ByVal strFolder As String, ByVal strProgram As String, Optional ByVal strArguments As String = "") As Process
+        Dim objInfo As New ProcessStartInfo("mono", strProgram & " " & strArguments)
+        objInfo.WorkingDirectory = strFolder
+        objInfo.UseShellExecute = False
+        objInfo.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return Process.Start(objInfo)
+    End Function
+
+    ''' <summary>Waits for a top window with this exact title and presses Enter in it; False when none comes.</summary>
+    Friend Function AnswerWindow(ByVal strTitle As String, ByVal intSeconds As Integer) As Boolean
+        Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)
+        Do While Date.Now < dteEnd
+            Dim strWindow As String = RunTool("xdotool", "search --name ""^" & strTitle & "$""").Trim()
+            If strWindow <> "" Then
+                RunTool("xdotool", "key --window " & strWindow.Split(ControlChars.Lf)(0) & " Return")
+                Return True
+            End If
+            Threading.Thread.Sleep(300)
+        Loop
+        Return False
+    End Function
+
+    ''' <summary>Compiles a small C# program with Mono's mcs.</summary>
+    Friend Sub CompileProgram(ByVal strSource As String, ByVal strExe As String)
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".cs")
+        File.WriteAllText(strFile, strSource)
+        RunTool("mcs", "-out:""" & strExe & """ """ & strFile & """")
+        If Not File.Exists(strExe) Then Throw New InvalidOperationException("mcs could not build " & strExe)
+    End Sub
+
+    Friend Function RunTool(ByVal strTool As String, ByVal strArguments As String) As String
+        Dim objInfo As New ProcessStartInfo(strTool, strArguments)
+        objInfo.UseShellExecute = False
+        objInfo.RedirectStandardOutput = True
+        Using objProcess As Process = Process.Start(objInfo)
+            Dim strOut As String = objProcess.StandardOutput.ReadToEnd()
+            objProcess.WaitForExit()
+            Return strOut
+        End Using
+    End Function
+
+End Module
