@@ -24,6 +24,13 @@ Friend Module Programs
         Return Process.Start(objInfo)
     End Function
 
+    ''' <summary>Waits for the program to end; one that does not is killed, so no test leaves it behind.</summary>
+    Friend Function EndsWithin(ByVal objProcess As Process, ByVal intSeconds As Integer) As Boolean
+        If objProcess.WaitForExit(intSeconds * 1000) Then Return True
+        objProcess.Kill()
+        Return False
+    End Function
+
     ''' <summary>Waits for a top window with this exact title and presses Enter in it; False when none comes.</summary>
     Friend Function AnswerWindow(ByVal strTitle As String, ByVal intSeconds As Integer) As Boolean
         Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)

@@ -31,7 +31,7 @@ Public Class UpdaterTests
         Dim lngUpdater As Long = New FileInfo(Path.Combine(strInstall, "ION_Updater.exe")).Length
 
         Using objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe")
-            Assert.True(objUpdater.WaitForExit(60000), "the updater did not end")
+            Assert.True(EndsWithin(objUpdater, 60), "the updater did not end")
         End Using
 
         Assert.Equal("engine 2", File.ReadAllText(Path.Combine(strInstall, "ION_Engine.exe")))
@@ -56,7 +56,7 @@ Public Class UpdaterTests
 
         Using objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe")
             Dim blnAsked As Boolean = AnswerWindow("Updater", 30)
-            Assert.True(objUpdater.WaitForExit(30000), "the updater did not end")
+            Assert.True(EndsWithin(objUpdater, 30), "the updater did not end")
             Assert.True(blnAsked, "no 'There is no update available!' box")
         End Using
 
