@@ -243,13 +243,6 @@ Partial Public Class ION_Engine
             End If
         End Try
     End Sub
-    Friend Shared Function GetFileCopyBufferFromRegistry() As Integer
-        Dim objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\TalroTix\ION", False)
-        If objKey Is Nothing Then objKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\TalroTix\ION")
-        Dim intReturn As Integer = CType(objKey.GetValue("FileCopyBuffer", 1024000), Integer)
-        objKey.Close()
-        Return intReturn
-    End Function
     Friend Shared Function EstimateProcessTimeRemaining(ByVal lngSecondsElapsed As Long, ByVal lngProcessedBytes As Long, ByVal lngTotalBytesToProcess As Long) As Long
         Dim lngEstimate As Long = 0
         Try

@@ -371,34 +371,6 @@ Partial Public Class ION_Engine
 
     End Function
 
-    ''' <summary>
-    ''' Only evaluation licences can expire here. Every other licence type returns False whatever
-    ''' its ExpirationDate.
-    ''' </summary>
-    Friend Shared Function IsLicenseExpired(ByVal objGS As GlobalSettings) As Boolean
-
-        If objGS.LicenseType = GlobalSettings.LicenseTypes.Evaluation Then
-            'evaluation license only expires if the current date is beyond the expiration date
-            If DateDiff(DateInterval.Day, Date.Now, objGS.ExpirationDate) < 0 Then
-                Return True
-            End If
-        End If
-
-        'if we got here, the license is not expired
-        Return False
-
-    End Function
-
-    Friend Shared Function IsLicenseInactive(ByVal objGS As GlobalSettings) As Boolean
-
-        If objGS.LicenseState = GlobalSettings.LicenseStates.Unlicensed Then
-            Return True
-        Else
-            Return False
-        End If
-
-    End Function
-
     Private Function IsScheduledJobAbleToRunToday(ByVal objJob As Job) As Boolean
         ' Monthly jobs pass on every day of the week. This check only filters weekly day
         ' selections.
