@@ -127,7 +127,7 @@ Public Class frmUpdater
                         m_objEventLog.WriteEntry("Attempting to stop ION engine...", EventLogEntryType.Information)
                         Dim lstIONServer() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName("ION_Engine")
                         If lstIONServer.Length > 0 Then
-                            If Not (lstIONServer(0).WaitForExit(15000)) Then
+                            If Not WaitForProcessToExit(lstIONServer(0), 15000) Then
                                 MessageBox.Show("Updater could not continue because ION engine is still running.", "Updater", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 End
                             End If
@@ -142,7 +142,7 @@ Public Class frmUpdater
                 Try
                     Dim objProcess As Process = GetProcessById(CInt(strPID), My.Computer.Name)
                     If Not objProcess Is Nothing Then
-                        If Not (objProcess.WaitForExit(15000)) Then
+                        If Not WaitForProcessToExit(objProcess, 15000) Then
                             MessageBox.Show("Updater could not continue because ION client is still running", "Updater", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End
                         End If

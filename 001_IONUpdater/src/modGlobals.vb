@@ -35,4 +35,21 @@ Module modGlobals
 
     End Function
 
+    ''' <summary>
+    ''' Waits up to the given time for a process to end. It polls HasExited, because under Mono
+    ''' WaitForExit returns False at once for a process that this program did not start.
+    ''' </summary>
+    Friend Function WaitForProcessToExit(ByVal objProcess As System.Diagnostics.Process, ByVal intMilliseconds As Integer) As Boolean
+
+        Dim dteEnd As Date = Date.Now.AddMilliseconds(intMilliseconds)
+
+        Do Until objProcess.HasExited
+            If Date.Now > dteEnd Then Return False
+            System.Threading.Thread.Sleep(250)
+        Loop
+
+        Return True
+
+    End Function
+
 End Module

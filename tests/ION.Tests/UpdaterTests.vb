@@ -30,8 +30,11 @@ Public Class UpdaterTests
         Directory.Delete(strNew, True)
         Dim lngUpdater As Long = New FileInfo(Path.Combine(strInstall, "ION_Updater.exe")).Length
 
-        Using objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe")
+        ' The engine starts the updater with its own PID and then stops; the updater waits for it.
+        Using objEngine As Process = Process.Start("sleep", "2"),
+              objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe", objEngine.Id.ToString)
             Assert.True(EndsWithin(objUpdater, 60), "the updater did not end")
+            Assert.True(objEngine.HasExited, "the updater went on before the engine ended")
         End Using
 
         Assert.Equal("engine 2", File.ReadAllText(Path.Combine(strInstall, "ION_Engine.exe")))
