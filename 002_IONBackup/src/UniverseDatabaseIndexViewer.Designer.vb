@@ -17,7 +17,7 @@ Partial Public Class UniverseDatabaseIndexViewer
         '
         'imlDirectory
         '
-        Me.imlDirectory.ImageStream = CType(resources.GetObject("imlDirectory.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlDirectory.Images.AddStrip(CType(resources.GetObject("imlDirectory.ImageStrip"), System.Drawing.Image))
         Me.imlDirectory.TransparentColor = System.Drawing.Color.Transparent
         Me.imlDirectory.Images.SetKeyName(0, "INFO.ICO")
         Me.imlDirectory.Images.SetKeyName(1, "Database Server")

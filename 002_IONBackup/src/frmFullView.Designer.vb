@@ -1172,7 +1172,7 @@ Partial Class frmFullView
         '
         'imlState
         '
-        Me.imlState.ImageStream = CType(resources.GetObject("imlState.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlState.Images.AddStrip(CType(resources.GetObject("imlState.ImageStrip"), System.Drawing.Image))
         Me.imlState.TransparentColor = System.Drawing.Color.Transparent
         Me.imlState.Images.SetKeyName(0, "Unchecked")
         Me.imlState.Images.SetKeyName(1, "Checked")

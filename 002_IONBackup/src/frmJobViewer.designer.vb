@@ -739,7 +739,7 @@ Partial Class frmJobViewer
         '
         'imlImages
         '
-        Me.imlImages.ImageStream = CType(resources.GetObject("imlImages.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlImages.Images.AddStrip(CType(resources.GetObject("imlImages.ImageStrip"), System.Drawing.Image))
         Me.imlImages.TransparentColor = System.Drawing.Color.Transparent
         Me.imlImages.Images.SetKeyName(0, "blank")
         Me.imlImages.Images.SetKeyName(1, "FileGroupError")

@@ -44,7 +44,7 @@ Partial Class frmTestExcludeRule
         '
         'imlYo
         '
-        Me.imlYo.ImageStream = CType(resources.GetObject("imlYo.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlYo.Images.AddStrip(CType(resources.GetObject("imlYo.ImageStrip"), System.Drawing.Image))
         Me.imlYo.TransparentColor = System.Drawing.Color.Transparent
         Me.imlYo.Images.SetKeyName(0, "folder")
         Me.imlYo.Images.SetKeyName(1, "file")

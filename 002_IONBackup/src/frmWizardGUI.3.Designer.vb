@@ -281,7 +281,7 @@ Partial Class frmWizardGUI
         '
         'imlWizard
         '
-        Me.imlWizard.ImageStream = CType(resources.GetObject("imlWizard.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlWizard.Images.AddStrip(CType(resources.GetObject("imlWizard.ImageStrip"), System.Drawing.Image))
         Me.imlWizard.TransparentColor = System.Drawing.Color.Transparent
         Me.imlWizard.Images.SetKeyName(0, "")
         Me.imlWizard.Images.SetKeyName(1, "")
