@@ -1251,20 +1251,6 @@ Partial Class MessageTranslator
 
 #End Region 'EngineStopRequest
 
-#Region "ErrorMessage"
-
-    ''' <summary>
-    ''' Carries only the error text.
-    ''' </summary>
-    Friend Structure ErrorMessage
-        ''' <summary>
-        ''' The field shares the structure's name, so qualify it as ErrorMessage.ErrorMessage.
-        ''' </summary>
-        Friend ErrorMessage As String
-    End Structure
-
-#End Region 'end of ErrorMessage
-
 #Region "EventLogTransfer"
 
     ''' <summary>
@@ -1404,21 +1390,6 @@ Partial Class MessageTranslator
     End Structure
 
 #End Region 'end of Listen and Test
-
-#Region "Message"
-
-    ''' <summary>
-    ''' A free-text message tied to an FID.
-    ''' </summary>
-    Friend Structure Message
-        ''' <summary>
-        ''' FID plus free text. The text is passed on as it stands.
-        ''' </summary>
-        Friend FunID As String
-        Friend Message As String
-    End Structure
-
-#End Region 'end of Message
 
 #Region "NodeAndValue"
 

@@ -9,18 +9,6 @@ Partial Friend Class MessageTranslator
 
 
     'receive transfer initiated (space last item)
-    Structure rcTransferInitiatedNotification
-        Dim intFileCount As Integer
-        Dim lngTotalBytes As Long
-        Dim strJobName As String
-        Dim strStationName As String
-        Dim strIPAddress As String
-        Dim dteStartTime As DateTime
-        Dim intSendingStationID As Integer
-        Dim intReceiveID As Integer
-        Dim strLocation As String
-        Dim ds As DataSet
-    End Structure
     Friend Shared Function GetReceiveTransferInitiatedNotification(ByVal strMsg As String) As rcTransferInitiatedNotification
         Dim ReturnValue As rcTransferInitiatedNotification
         Dim xnl As XmlNode
@@ -95,12 +83,6 @@ Partial Friend Class MessageTranslator
 
         Return ReturnValue
     End Function
-    Structure rcTransferStoppedNotification
-        Dim intReceiveID As Integer
-        Dim intFilesReceived As Integer
-        Dim dteEndTime As DateTime
-        Dim ds As DataSet
-    End Structure
 
     Friend Shared Function GetReceiveTransferStoppedNotification(ByVal strMsg As String) As rcTransferStoppedNotification
         Dim ReturnValue As rcTransferStoppedNotification
@@ -150,15 +132,6 @@ Partial Friend Class MessageTranslator
         ReturnValue = CreateXML(EventTypes.rcReceivedFileChunk, ndd)
         Return ReturnValue
     End Function
-    Structure rcTransferChunkReceivedNotification
-        Dim intReceiveID As Integer
-        Dim strFilePath As String      'the file that got chunked
-        Dim intCurrentChunk As Integer ' the chunk just chunked
-        Dim intTotalChunks As Integer ' total chunks for the file
-        Dim lngSizeOfChunk As Long ' the amount of bytes  sent in the last chunk
-        Dim lngEstimatedSecondsRemaining As Long ' est time remaining for all the files
-        Dim lngTransferRate As Long
-    End Structure 'rcTransferChunkReceivedNotification
     Friend Shared Function GetReceiveTransferChunkNotification(ByVal strMsg As String) As rcTransferChunkReceivedNotification
         Dim ReturnValue As rcTransferChunkReceivedNotification
         Dim xnl As XmlNode
@@ -193,17 +166,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'receive Transfer File stats
-    Structure rcTransferFileReceivedNotification
-        Dim intReceiveID As Integer
-        Dim strFileName As String
-        Dim intTotalFilesProcessed As Integer
-        Dim intTotalFilesSkipped As Integer
-        Dim intTotalErrors As Integer
-        Dim intFilesLeftToProcess As Integer
-        Dim lngBytesProcessed As Long
-        Dim lngTotalBytesToProcess As Long
-        Dim intPercentCompleted As Integer
-    End Structure
     Friend Shared Function GetReceiveTransferFileNotification(ByVal strMsg As String) As rcTransferFileReceivedNotification
         Dim ReturnValue As rcTransferFileReceivedNotification
         Dim xnl As XmlNode
@@ -232,9 +194,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'Suggestion notification
-    Structure SuggestionNotification
-        Dim strSuggestion As String
-    End Structure
 
     Friend Shared Function GetSuggestionNotification(ByVal strMsg As String) As SuggestionNotification
         Dim ReturnValue As SuggestionNotification
@@ -256,9 +215,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'Transmission confirmation 
-    Structure TransmissionConfirmation
-        Dim TransmissionID As Integer
-    End Structure
     Friend Shared Function GetTransmissionConfirmation(ByVal strMsg As String) As TransmissionConfirmation
         Dim ReturnValue As TransmissionConfirmation
         Dim xnl As XmlNode
@@ -333,9 +289,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'server authentic request 
-    Structure ServerAuthenticateRequest
-        Dim UniqueID As String
-    End Structure
     Friend Shared Function GetServerAuthenticationRequest(ByVal strMsg As String) As ServerAuthenticateRequest
         Dim ReturnValue As ServerAuthenticateRequest
         Dim xnl As XmlNode
@@ -371,23 +324,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'server authentic reply 
-    Structure ServerAuthenticateReply
-        Dim blnSuccess As Boolean
-        Dim blnRegistered As Boolean
-        Dim blnAllowBackup As Boolean
-        Dim blnAllowSend As Boolean
-        Dim blnAllowRecieve As Boolean
-        Dim blnMonitored As Boolean
-        Dim blnAllowExchange As Boolean
-        Dim blnAllowSQLServer As Boolean
-        Dim intLicenseID As Integer
-        Dim intLicenseType As Integer
-        Dim strLicenseVersion As String
-        Dim blnExpires As Boolean
-        Dim dteExpirationDate As DateTime
-        Dim strMessage As String
-        Dim strUniqueID As String
-    End Structure
     Friend Shared Function GetServerAuthenticationReply(ByVal strMsg As String) As ServerAuthenticateReply
         Dim ReturnValue As ServerAuthenticateReply
         Dim xnl As XmlNode
@@ -424,11 +360,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'update download progress
-    Structure UpdateDownloadProgress
-        Dim strVersion As String
-        Dim lngSize As Integer
-        Dim intPercentComplete As Integer
-    End Structure
 
     Friend Shared Function GetUpdateDownloadProgress(ByVal strMsg As String) As UpdateDownloadProgress
         Dim ReturnValue As UpdateDownloadProgress
@@ -459,13 +390,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version file chunk
-    Structure VersionFileChunk
-        Dim strVersion As String
-        Dim bytChunks As Byte()
-        Dim intCurrentChunk As Integer
-        Dim intTotalChunks As Integer
-        Dim lngTotalSize As Long
-    End Structure
     Friend Shared Function GetVersionFileChunk(ByVal strMsg As String) As VersionFileChunk
         Dim ReturnValue As VersionFileChunk
         Dim xnl As XmlNode
@@ -502,9 +426,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version update request 
-    Structure VersionUpdateRequest
-        Dim strLastestVersionDownloaded As String
-    End Structure
     Friend Shared Function GetVersionUpdateRequest(ByVal strMsg As String) As VersionUpdateRequest
         Dim ReturnValue As VersionUpdateRequest
         Dim xnl As XmlNode
@@ -538,11 +459,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version update request Reply
-    Structure VersionUpdateReply
-        Dim blnUpdateAvailable As Boolean
-        Dim strVersion As String
-        Dim bytUpdate As Byte()
-    End Structure
     Friend Shared Function GetVersionUpdateReply(ByVal strMsg As String) As VersionUpdateReply
         Dim ReturnValue As VersionUpdateReply
         Dim xnl As XmlNode
@@ -570,9 +486,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version available request
-    Structure VersionAvailableRequest
-        Dim strLastestVersionDownloaded As String
-    End Structure
     Friend Shared Function GetVersionAvailableRequest(ByVal strMsg As String) As VersionAvailableRequest
         Dim ReturnValue As VersionAvailableRequest
         Dim xnl As XmlNode
@@ -598,10 +511,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version available reply
-    Structure VersionAvailableReply
-        Dim blnUpdateAvailable As Boolean
-        Dim strVersion As String
-    End Structure
     Friend Shared Function GetVersionAvailableReply(ByVal strMsg As String) As VersionAvailableReply
         Dim ReturnValue As VersionAvailableReply
         Dim xnl As XmlNode
@@ -642,10 +551,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'version downloaded reply
-    Structure VersionDownloadedReply
-        Dim blnUpdateDownloaded As Boolean
-        Dim strVersion As String
-    End Structure
     Friend Shared Function GetVersionDownloadedReply(ByVal strMsg As String) As VersionDownloadedReply
         Dim ReturnValue As VersionDownloadedReply
         Dim xnl As XmlNode
@@ -683,10 +588,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'test message request
-    Structure TestMessageRequest
-        Dim intBufferSize As Integer
-        Dim intBytes As Integer
-    End Structure
     Friend Shared Function GetTestMessageRequest(ByVal strMsg As String) As TestMessageRequest
         Dim ReturnValue As TestMessageRequest
         Dim xnl As XmlNode
@@ -723,9 +624,6 @@ Partial Friend Class MessageTranslator
     End Function
 
     'test message Reply
-    Structure TestMessageReply
-        Dim strMessage As String
-    End Structure
     Friend Shared Function GetTestMessageReply(ByVal strMsg As String) As TestMessageReply
         Dim ReturnValue As TestMessageReply
         Dim xnl As XmlNode

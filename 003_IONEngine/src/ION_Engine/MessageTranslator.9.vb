@@ -41,17 +41,6 @@ Partial Friend Class MessageTranslator
         Return res
     End Function
 
-    ''' <summary>
-    ''' Result of GetTransferStoppedByErrorNotification; dteTime holds the END time.
-    ''' </summary>
-    Friend Structure TransferStoppedByErrorNotification
-        Public intJobID As Integer
-        Public intBackupRecordID As Integer
-        Public dteTime As DateTime
-        Public strError As String
-        Public blnMonitored As Boolean
-        Public strJobName As String
-    End Structure
 
 #Region "Transfer Receive Initiation Accepted"
 
@@ -101,10 +90,6 @@ Partial Friend Class MessageTranslator
 
     End Function
 
-    Friend Structure TransferReceiveInitiatedAcceptedNotification
-        Public intOperationID As Integer
-        Public dteStartTime As DateTime
-    End Structure
 
 #End Region
 
@@ -154,11 +139,6 @@ Partial Friend Class MessageTranslator
 
     End Function
 
-    Friend Structure TransferReceiveInitiatedDeniedNotification
-        Public intOperationID As Integer
-        Public dteStartTime As DateTime
-        Public strReason As String
-    End Structure
 
 #End Region
 
@@ -232,14 +212,6 @@ Partial Friend Class MessageTranslator
 
     End Function
 
-    Friend Structure TransferReceiveCompletedNotification
-        Public intOperationID As Integer
-        Public dteEndTime As DateTime
-        Public strSettingsIndexXML As String
-        Public strFileIndexXML As String
-        Public blnMonitored As Boolean
-        Public strJobName As String
-    End Structure
 
 #End Region
 
@@ -294,12 +266,6 @@ Partial Friend Class MessageTranslator
 
     End Function
 
-    Friend Structure TransferSendInitiatedNotification
-        Public intJobID As Integer
-        Public intOperationID As Integer
-        Public dteStartTime As DateTime
-        Public blnMonitored As Boolean
-    End Structure
 
 #End Region
 
@@ -371,15 +337,6 @@ Partial Friend Class MessageTranslator
         Return res
     End Function
 
-    Friend Structure TransferSendCompletedNotification
-        Public intJobID As Integer
-        Public intOperationID As Integer
-        Public dteEndTime As DateTime
-        Public strSettingsIndexXML As String
-        Public strFileIndexXML As String
-        Public blnMonitored As Boolean
-        Public strJobName As String
-    End Structure
 
 #End Region
 
@@ -437,12 +394,6 @@ Partial Friend Class MessageTranslator
 
     End Function
 
-    Friend Structure BackupInitiatedNotification
-        Public intJobID As Integer
-        Public intOperationID As Integer
-        Public dteStartTime As DateTime
-        Public strJobName As String
-    End Structure
 
 #End Region
 

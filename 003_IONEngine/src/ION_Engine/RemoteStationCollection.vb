@@ -2,6 +2,7 @@ Imports System
 Imports System.Collections.Specialized
 Imports System.Security.Cryptography
 
+Namespace ION_Engine
 
 ''' <summary>
 ''' Stations are keyed by "address|port", so one address on two ports gives two separate
@@ -76,3 +77,5 @@ Public Class RemoteStationCollection
 
 
 End Class
+
+End Namespace
