@@ -60,11 +60,11 @@ Partial Public Class ION_Engine
 
                     If intTransmissionID <> Nothing Then
 
-                        UniversePointServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
+                        TalroTixServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
                     Else
 
-                        UniversePointServer.SendMessage(strMessage)
+                        TalroTixServer.SendMessage(strMessage)
 
                     End If
 
@@ -95,7 +95,7 @@ Partial Public Class ION_Engine
 
                     Dim strMessage As String = MessageTranslator.CreateValidateFunIDRequest(objValidateFunIDRequest.strFunID)
 
-                    UniversePointServer.SendMessage(strMessage)
+                    TalroTixServer.SendMessage(strMessage)
 
                     If IONClient Is Nothing OrElse IONClient.Connected = False Then
 
@@ -110,17 +110,17 @@ Partial Public Class ION_Engine
 
                     objApplyLicenseRequest = MessageTranslator.GetApplyLicenseRequest(strXML)
 
-                    UniversePointServer.SendMessage(MessageTranslator.CreateApplyLicenseRequest(m_objGlobalSettings.StationID, objApplyLicenseRequest.intLicenseID))
+                    TalroTixServer.SendMessage(MessageTranslator.CreateApplyLicenseRequest(m_objGlobalSettings.StationID, objApplyLicenseRequest.intLicenseID))
 
                 Case EventTypes.ApplyLicenseRequest, EventTypes.IONClosedByWindowsShutDown, EventTypes.IONClosedByTaskManager, EventTypes.IONClosedByApplicationExitCall, EventTypes.IONClosedByUser, EventTypes.LicenseInfoRequest, EventTypes.RemoteStationsRequest, EventTypes.SuggestionNotification, EventTypes.StationInfoUpdateNotification, EventTypes.StationEmailNotficationUpdateNotification, EventTypes.TestEmailNotficationRequest
 
                     If intTransmissionID <> Nothing Then
 
-                        UniversePointServer.SendMessage(strXML, intTransmissionID, DateTime.Now)
+                        TalroTixServer.SendMessage(strXML, intTransmissionID, DateTime.Now)
 
                     Else
 
-                        UniversePointServer.SendMessage(strXML)
+                        TalroTixServer.SendMessage(strXML)
 
                     End If
 
@@ -201,7 +201,7 @@ Partial Public Class ION_Engine
 
                     strMessage = MessageTranslator.CreateVersionAvailableRequest(GetLatestVersionDownloaded)
 
-                    UniversePointServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
+                    TalroTixServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
                 Case EventTypes.VersionAvailableReply
 
@@ -213,7 +213,7 @@ Partial Public Class ION_Engine
 
                     strMessage = MessageTranslator.CreateVersionUpdateRequest(GetLatestVersionDownloaded)
 
-                    UniversePointServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
+                    TalroTixServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
                 Case EventTypes.VersionUpdateRequest2
 
@@ -222,7 +222,7 @@ Partial Public Class ION_Engine
 
                     strMessage = MessageTranslator.CreateVersionUpdateRequest2(GetLatestVersionDownloaded)
 
-                    UniversePointServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
+                    TalroTixServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
                 Case EventTypes.VersionUpdateReply
 
@@ -421,7 +421,7 @@ Partial Public Class ION_Engine
                         g_objLogger.Log("Error message received from server - [" & objErrMessage.ErrorMessageBody & "]", EventLogEntryType.Error)
                     Else
                         EventTransmissions.CreateEventTransmission(objRemoteStation.IPAddress, strXML, e, EventTransmissions.TransmissionStatuses.Received)
-                        UniversePointServer.SendMessage(strXML)
+                        TalroTixServer.SendMessage(strXML)
                     End If
 
                 Case EventTypes.dbNonQueryRequest
@@ -461,7 +461,7 @@ Partial Public Class ION_Engine
 
                     strMessage = MessageTranslator.CreateVersionUpdateRequest(GetLatestVersionDownloaded)
 
-                    UniversePointServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
+                    TalroTixServer.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
                 Case EventTypes.IONRestartRequest
                     HandleIONrestartRequest(strXML)

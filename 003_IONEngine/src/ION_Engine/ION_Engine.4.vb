@@ -8,14 +8,6 @@ Imports System.Threading
 Namespace ION_Engine
 Partial Public Class ION_Engine
 
-#Region "Declarations"
-
-    Private WithEvents LocalStation As LocalStation
-    Private WithEvents TalroTixServer As RemoteStation
-    Private WithEvents IONClient As RemoteStation
-
-#End Region
-
 #Region "Methods"
 
     Private Sub HandleIONrestartRequest(ByVal strXML As String)

@@ -27,8 +27,6 @@ Namespace ION_Engine
 
     Partial Public Class ION_Engine
 
-        Private WithEvents UniversePointServer As RemoteStation
-
 #Region "Subs for Handling Messages From RemoteStations"
 
         Private Function DetermineNextRunForJob(ByVal objJob As Job) As String
@@ -301,7 +299,7 @@ Namespace ION_Engine
             Dim objSettings As New GlobalSettings
             Dim strPath As String = BaseObj.GetDatabasePath()
             Dim strMessage As String = CreateStationDBReply(strPath)
-            UniversePointServer.SendMessage(strMessage)
+            TalroTixServer.SendMessage(strMessage)
         End Sub
 
         Private Sub HandlePathExistsRequest(ByVal strXML As String, ByVal objRM As RemoteStation, ByVal intTransmissionID As Integer)

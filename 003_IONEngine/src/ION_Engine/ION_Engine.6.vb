@@ -400,26 +400,6 @@ Partial Public Class ION_Engine
 
     End Sub
 
-    ''' <summary>
-    ''' Both paths are made absolute, so ".." segments are resolved before comparing. Each path gets
-    ''' a trailing separator so that "C:\Recv" does not match "C:\Recv2\x": "C:\Recv\" is not a
-    ''' prefix of "C:\Recv2\x\". The folder itself counts as inside.
-    ''' </summary>
-    Private Function IsPathInsideFolder(ByVal strPath As String, ByVal strFolder As String) As Boolean
-        Dim strFullFolder As String = Path.GetFullPath(strFolder)
-        Dim strFullPath As String = Path.GetFullPath(strPath)
-
-        If Not strFullFolder.EndsWith(Path.DirectorySeparatorChar.ToString()) Then
-            strFullFolder &= Path.DirectorySeparatorChar
-        End If
-        If Not strFullPath.EndsWith(Path.DirectorySeparatorChar.ToString()) Then
-            strFullPath &= Path.DirectorySeparatorChar
-        End If
-
-        ' The comparison ignores case, to match Windows paths.
-        Return strFullPath.StartsWith(strFullFolder, StringComparison.OrdinalIgnoreCase)
-    End Function
-
     Private Sub SaveReceiveRecordToFile(ByVal strPath As String, ByVal objRR As ReceiveRecords)
         ' Removes any earlier copy first, so the file holds only the table written now.
         If File.Exists(strPath) = True Then

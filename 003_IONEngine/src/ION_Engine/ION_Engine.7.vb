@@ -60,7 +60,7 @@ Partial Public Class ION_Engine
     End Sub
 
 
-    Private Sub SendBackupStoppedByErrorToUniversePointServer(ByVal objJob As BackupJob, _
+    Private Sub SendBackupStoppedByErrorToTalroTixServer(ByVal objJob As BackupJob, _
                                                     ByVal objBackupRecord As BackupRecords, _
                                                     ByVal ex As Exception, _
                                                     ByVal strSettingsIndexXML As String, _
@@ -93,12 +93,12 @@ Partial Public Class ION_Engine
         ' Each server notification is written to EventTransmissions as ConfirmPending before it is
         ' sent. Its ID and CreateDate go with the message so the delivery can be confirmed against
         ' that row.
-        objEvent = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        objEvent = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                                 strMessage, _
                                                 MessageTranslator.EventTypes.BackupStoppedByErrorNotification, _
                                                 EventTransmissions.TransmissionStatuses.ConfirmPending)
 
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
@@ -114,11 +114,11 @@ Partial Public Class ION_Engine
 
         'Send the message
         Dim objEvent As EventTransmissions
-        objEvent = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        objEvent = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                                 strMessage, _
                                                 MessageTranslator.EventTypes.DriveInfoUpdate, _
                                                 EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
         ' The last-sent time is saved to settings right away, so it survives a restart.
         My.Settings.LastDriveInfoUpdate = Date.Now()
         My.Settings.Save()
@@ -135,11 +135,11 @@ Partial Public Class ION_Engine
                 ByVal intFreeMB As Integer)
         Dim strMessage As String = MessageTranslator.CreateStationSettingsUpdate(blnReceiveEnabled, strReceivePath, strNamingConvention, intPurgeRule, intPurgeValue, _
                                     intAllocatedMB, intFreeMB)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                 strMessage, _
                                 MessageTranslator.EventTypes.StationSettingsUpdateNotification, _
                                 EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
     End Sub
 
     Private Sub SendEmailNotificationSettingsUpdatedToUniversePoint( _
@@ -155,43 +155,43 @@ Partial Public Class ION_Engine
                                                               dtePreferredTime, _
                                                               enmAutoNotificationType, _
                                                               intInactivityHours)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                 strMessage, _
                                 MessageTranslator.EventTypes.StationEmailNotficationUpdateNotification, _
                                 EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
     End Sub
 
     Private Sub SendTransferSendStartedEventToUniversePointServer(ByVal objJob As TransferJob, ByVal objBackupRecords As BackupRecords)
 
         Dim strMessage As String = MessageTranslator.CreateTransferSendInitiatedNotification(objJob.ID, objBackupRecords.ID, objBackupRecords.StartTime, objJob.Monitored = Job.MonitorFlags.Monitored)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                         strMessage, _
                                         MessageTranslator.EventTypes.TransferSendInitiatedNotification, _
                                         EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
     Private Sub SendTransferReceiveAcceptedToUniversePointServer(ByVal intOperationID As Integer)
 
         Dim strMessage As String = MessageTranslator.CreateTransferReceiveInitiationAcceptedNotification(intOperationID, Now())
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                         strMessage, _
                                         MessageTranslator.EventTypes.TransferReceiveInitiatedAccepted, _
                                         EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
     Private Sub SendTransferReceiveDeniedToUniversePointServer(ByVal intOperationID As Integer, ByVal strReason As String)
 
         Dim strMessage As String = MessageTranslator.CreateTransferReceiveInitiationDeniedNotification(intOperationID, Now(), strReason)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                         strMessage, _
                                         MessageTranslator.EventTypes.TransferReceiveInitiatedDenied, _
                                         EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
@@ -203,22 +203,22 @@ Partial Public Class ION_Engine
 
         Dim strMessage As String = MessageTranslator.CreateTransferSendCompletedNotification(objBackupRecords.JobID, objBackupRecords.JobName, _
                                         objBackupRecords.ID, "", "", objBackupRecords.EndTime, objJob.Monitored = Job.MonitorFlags.Monitored)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                         strMessage, _
                                         MessageTranslator.EventTypes.TransferSendCompleteNotification, _
                                         EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
-    Private Sub SendTransferReceiveCompletedToUniversePointServer(ByVal strJobName As String, ByVal intOperationID As Integer)
+    Private Sub SendTransferReceiveCompletedToTalroTixServer(ByVal strJobName As String, ByVal intOperationID As Integer)
 
         Dim strMessage As String = MessageTranslator.CreateTransferReceiveCompletedNotification(strJobName, intOperationID, "", "", Now, True)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                         strMessage, _
                                         MessageTranslator.EventTypes.TransferReceiveCompletedNotification, _
                                         EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
@@ -228,11 +228,11 @@ Partial Public Class ION_Engine
                                             objBackupRecords.ID, _
                                             objBackupRecords.StartTime, _
                                             objJob.Monitored = Job.MonitorFlags.Monitored)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.TransferStoppedByUserNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
     End Sub
 
     Private Sub SendTransferStoppedByRemoteStationToUniversePointServer(ByVal objJob As TransferJob, _
@@ -244,15 +244,15 @@ Partial Public Class ION_Engine
                                             objBackupRecords.ID, _
                                             objBackupRecords.StartTime, _
                                             objJob.Monitored = Job.MonitorFlags.Monitored)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.TransferStoppedByUserNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
     End Sub
 
 
-    Private Sub SendTransferStoppedByErrorToUniversePointServer(ByVal objJob As TransferJob, _
+    Private Sub SendTransferStoppedByErrorToTalroTixServer(ByVal objJob As TransferJob, _
                                                     ByVal objBackupRecords As BackupRecords, _
                                                     ByVal ex As Exception)
         Dim blnMonitored As Boolean = objJob.Monitored = Job.MonitorFlags.Monitored
@@ -269,11 +269,11 @@ Partial Public Class ION_Engine
                                             Now, _
                                             blnMonitored, _
                                             ex)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.TransferStoppedByErrorNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
     End Sub
 
     Private Sub SendTransferSendProcessErrorToUniversePointServer(ByVal objJob As TransferJob, _
@@ -291,36 +291,36 @@ Partial Public Class ION_Engine
                                             strError, _
                                             strFile, _
                                             strJobName)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.TransferSendProcessErrorNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
-    Private Sub SendTransferReceiveProcessErrorToUniversePointServer(ByVal intOperationID As Integer, ByVal strError As String, ByVal strFile As String)
+    Private Sub SendTransferReceiveProcessErrorToTalroTixServer(ByVal intOperationID As Integer, ByVal strError As String, ByVal strFile As String)
 
         Dim strMessage As String = MessageTranslator.CreateTransferReceiveProcessErrorNotification(intOperationID, _
                                             Now, _
                                             strError, _
                                             strFile)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.TransferReceiveProcessErrorNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
     Private Function SendErrorToUniversePointServer(ByVal ex As Exception) As Integer
 
         Dim strMessage As String = MessageTranslator.CreateErrorMessage(ex)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.ErrorMessage, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
         ' The returned event ID lets the caller match later confirmation of this error report.
         Return objEvent.ID
@@ -330,24 +330,24 @@ Partial Public Class ION_Engine
     Private Function SendIONClosedMessage(ByVal enmCloseReason As MessageTranslator.IOClosedByReasons) As Integer
 
         Dim strMessage As String = MessageTranslator.CreateIONClosedByMessage(enmCloseReason)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             enmCloseReason, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
         Return objEvent.ID
 
     End Function
 
-    Private Sub SendSpaceUpdatedToUniversePoint(ByVal intAllocatedMB As Integer, ByVal intFreeMB As Integer)
+    Private Sub SendSpaceUpdatedToTalroTix(ByVal intAllocatedMB As Integer, ByVal intFreeMB As Integer)
 
         Dim strMessage As String = MessageTranslator.CreateAllocatedSpaceUpdate(intAllocatedMB, intFreeMB)
-        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(UniversePointServer.IPAddress, _
+        Dim objEvent As EventTransmissions = EventTransmissions.CreateEventTransmission(TalroTixServer.IPAddress, _
                                             strMessage, _
                                             MessageTranslator.EventTypes.AllocatedSpaceUpdateNotification, _
                                             EventTransmissions.TransmissionStatuses.ConfirmPending)
-        UniversePointServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
+        TalroTixServer.SendMessage(strMessage, objEvent.ID, objEvent.CreateDate)
 
     End Sub
 
@@ -356,7 +356,7 @@ Partial Public Class ION_Engine
         Dim strMessage As String = MessageTranslator.CreateStationIPupdateNotification(m_objGlobalSettings.ServicePort, LocalStation.GetLocalIPAddress)
         ' No EventTransmissions row is created here. The message reuses the caller's transmission
         ' ID.
-        UniversePointServer.SendMessage(strMessage, intTransmissionID, Date.Now)
+        TalroTixServer.SendMessage(strMessage, intTransmissionID, Date.Now)
 
         My.Settings.LastIPupdateSent = Date.Now()
 
@@ -368,7 +368,7 @@ Partial Public Class ION_Engine
 
         Dim strMessage As String = MessageTranslator.CreateStationInfoUpdateNotitication(My.Application.Info.Version.ToString())
         ' This is sent without an EventTransmissions row, so it is not tracked for confirmation.
-        UniversePointServer.SendMessage(strMessage)
+        TalroTixServer.SendMessage(strMessage)
         g_objLogger.Log("IP Info update sent to server", EventLogEntryType.Information)
 
     End Sub
@@ -515,7 +515,7 @@ Partial Public Class ION_Engine
 
             ' The server is asked to connect back on the port. Only a reply within the wait counts
             ' as success.
-            If TestListenerPort(UniversePointServer, objRequest.intPort) Then
+            If TestListenerPort(TalroTixServer, objRequest.intPort) Then
 
                 Dim strSuccessMsg As String = MessageTranslator.CreateListenerTestReply(True, "")
                 Me.SendMessageToIONclient(strSuccessMsg, intTransmissionID)
