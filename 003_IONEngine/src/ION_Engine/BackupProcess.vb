@@ -2203,9 +2203,9 @@ Public Class BackupProcess
         Dim objBackupRecords As New BackupRecords
         Dim intCount As Integer = 0
         Select Case CInt(objJob.PurgeRule)
-            Case Job.PurgeRules.Never
+            Case Job.PurgeRules.None
                 intCount = 0
-            Case Job.PurgeRules.Date
+            Case Job.PurgeRules.ByDate
                 If IsNumeric(objJob.PurgeValue) Then
                     ' PurgeValue is a number of days: 30 gives a cutoff 30 days before now.
                     ' Records that SetToNotPurged selects for that cutoff and job are deleted.
@@ -2218,7 +2218,7 @@ Public Class BackupProcess
                 Else
                     Throw New Exception("Purge rule is set to Date but the value stored is not is date format [" & CStr(objJob.PurgeValue) & "]")
                 End If
-            Case Job.PurgeRules.NumberOfCopies
+            Case Job.PurgeRules.ByCount
                 'Delete old backups
                 If Directory.Exists(objJob.Destination) Then
                     Dim strDirs As String() = Directory.GetDirectories(objJob.Destination)

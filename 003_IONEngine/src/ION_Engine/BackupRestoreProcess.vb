@@ -1354,7 +1354,7 @@ Public Class BackupRestoreProcess
     ''' are shared, so one restore at a time per instance.
     ''' </summary>
     Public Sub New(ByVal rmsIONclient As RemoteStation, ByVal rmsUniversePointServer As RemoteStation, ByVal strJobName As String)
-        m_objFileMover = New FileMover2(GetFileCopyBufferFromRegistry(), False)
+        m_objFileMover = New FileMover2(ION_Engine.GetFileCopyBufferFromRegistry(), False)
         m_rmsUniversePointServer = rmsUniversePointServer
         m_rmsIONclient = rmsIONclient
         m_strJobName = strJobName

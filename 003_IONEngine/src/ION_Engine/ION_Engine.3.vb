@@ -83,7 +83,7 @@ Partial Public Class ION_Engine
                     IONClient = objRemoteStation
                     UpdateProcessWithIONclient()
 
-                    Dim strMessage As String = MessageTranslator.CreateTakeControlReply(booPermission:=True, strMessage:="")
+                    Dim strMessage As String = MessageTranslator.CreateTakeControlReply(blnSuccess:=True, strMsg:="")
 
                     IONClient.SendMessage(strMessage, intTransmissionID, DateTime.Now)
 
@@ -410,7 +410,7 @@ Partial Public Class ION_Engine
                     Dim objMyMessage As MessageTranslator.Message
                     objMyMessage = MessageTranslator.GetMessage(strXML)
 
-                    g_objLogger.Log("Message received from server - [" & objMyMessage.MessageBody & "]", EventLogEntryType.Information)
+                    g_objLogger.Log("Message received from server - [" & objMyMessage.strMessage & "]", EventLogEntryType.Information)
 
                 Case EventTypes.ErrorMessage
 
@@ -418,7 +418,7 @@ Partial Public Class ION_Engine
                         Dim objErrMessage As MessageTranslator.ErrorMessage
                         objErrMessage = MessageTranslator.GetErrorMessage(strXML)
 
-                        g_objLogger.Log("Error message received from server - [" & objErrMessage.ErrorMessageBody & "]", EventLogEntryType.Error)
+                        g_objLogger.Log("Error message received from server - [" & objErrMessage.strMessage & "]", EventLogEntryType.Error)
                     Else
                         EventTransmissions.CreateEventTransmission(objRemoteStation.IPAddress, strXML, e, EventTransmissions.TransmissionStatuses.Received)
                         TalroTixServer.SendMessage(strXML)

@@ -404,9 +404,9 @@ Partial Public Class ION_Engine
 
         Dim objRO As New ReceiveRecords
         Select Case enmPurgeRule
-            Case Job.PurgeRules.Manually
+            Case Job.PurgeRules.None
                 'Do not purge
-            Case Job.PurgeRules.Max
+            Case Job.PurgeRules.ByCount
                 If intPurgeValue >= colTransferIndexes.Count Then
                     'No need to purge
                     g_objLogger.Log("No transfers have to be purged", EventLogEntryType.Information)
@@ -415,7 +415,7 @@ Partial Public Class ION_Engine
                 For intPos As Integer = 0 To colTransferIndexes.Count - intPurgeValue - 1
                 Next
 
-            Case Job.PurgeRules.Age
+            Case Job.PurgeRules.ByDate
                 Dim intCounter As Integer = 0
                 For Each strFile As String In colTransferIndexes
                 Next

@@ -408,8 +408,8 @@ Namespace ION_Engine
                 rwStation.Item("IP Address") = objRemoteStations.Item(x).IPAddress
                 rwStation.Item("Port") = objRemoteStations.Item(x).Port.ToString
                 rwStation.Item("Connected Since") = objRemoteStations.Item(x).TimeConnected
-                rwStation.Item("Down Speed") = Format(objRemoteStations.Item(x).CurrentReceiveSpeed, "0.00") & " KB/s"
-                rwStation.Item("Up Speed") = Format(objRemoteStations.Item(x).CurrentSendSpeed, "0.00") & " KB/s"
+                rwStation.Item("Down Speed") = Strings.Format(objRemoteStations.Item(x).CurrentReceiveSpeed, "0.00") & " KB/s"
+                rwStation.Item("Up Speed") = Strings.Format(objRemoteStations.Item(x).CurrentSendSpeed, "0.00") & " KB/s"
                 rwStation.Item("Data Sent") = Formatter.GetSizeFromByteCount(objRemoteStations.Item(x).TotalBytesSent)
                 rwStation.Item("Data Received") = Formatter.GetSizeFromByteCount(objRemoteStations.Item(x).TotalBytesReceived)
                 dtbStations.Rows.Add(rwStation)

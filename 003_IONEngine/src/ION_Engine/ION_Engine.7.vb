@@ -446,7 +446,7 @@ Partial Public Class ION_Engine
         ' GetSizeOfFolder's byte count becomes whole MB, rounded to nearest on assignment to Long.
         ' Example: 1,572,864 bytes is 1.5, which becomes 2. The value is the space used in the
         ' receive folder, not the allocation.
-        Dim intAllocatedSpaceMB As Long = Me.GetSizeOfFolder(objGlobals.ReceivePath, False) / 1024 / 1024
+        Dim intAllocatedSpaceMB As Long = Me.GetSizeOfFolder(objGlobals.ReceivePath, False, 0) / 1024 / 1024
         ' Free space is the allocation minus the used space. Example: 500 allocated and 120 used
         ' gives 380. It goes negative when the folder exceeds its allocation.
         Dim intFreeMB As Integer = objGlobals.AllocatedSpace - intAllocatedSpaceMB

@@ -379,7 +379,7 @@ Partial Public Class ION_Engine
                         Exit For
                     End If
                     Select Case objJobs.ScheduleType
-                        Case Job.ScheduleTypes.IntervalBased
+                        Case Job.ScheduleTypes.Hourly
                             If objJobs.LastRan.Year = 1900 Then
                                 dteRunTime = objJobs.LastUpdated
                             Else
@@ -394,7 +394,7 @@ Partial Public Class ION_Engine
                                     Exit For
                                 End If
                             End If
-                        Case Job.ScheduleTypes.TimeBased
+                        Case Job.ScheduleTypes.Daily
                             dteRunTime = CType(dteNow.ToShortDateString & " " & objJobs.ScheduleTime.ToShortTimeString, Date)
                             If DateDiff(DateInterval.Minute, dteRunTime, DateTime.Now) = 0 And _
                                         DateDiff(DateInterval.Minute, objJobs.LastRan, DateTime.Now) <> 0 And _

@@ -354,7 +354,7 @@ Partial Public Class ION_Engine
             RequestRemoteStationUpdate()
 
             If blnWaitForReply = True Then
-                Dim message As String = WaitForReplyFromTalroTixServer(MessageTranslator.EventTypes.RemoteStationsReply)
+                Dim message As RemoteStation.MessageReply = WaitForReplyFromTalroTixServer(MessageTranslator.EventTypes.RemoteStationsReply)
 
                 If message IsNot Nothing Then 'reply came back
                     Return True

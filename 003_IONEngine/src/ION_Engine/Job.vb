@@ -840,8 +840,8 @@ Public Class Job
         Dim objBaseObj As BaseObj
 
         strSQL = "SELECT COUNT(" & Job.m_strFLD_ID & ") FROM " & Job.m_strTABLE_NAME
-        strSQL &= " WHERE " & Job.m_strFLD_TYPE & " = " & ION_Engine.Job.JobTypes.Backup
-        strSQL &= " AND " & m_strFLD_OPERATION_TYPE & " = " & ION_Engine.Job.BackupTypes.Full
+        strSQL &= " WHERE " & Job.m_strFLD_TYPE & " = " & Job.JobTypes.Backup
+        strSQL &= " AND " & m_strFLD_OPERATION_TYPE & " = " & Job.BackupTypes.Full
 
         ' Here we are checking for all Full jobs other than this one if we have just added or edited a full backup job.
         If intExcludeThisID <> 0 Then strSQL &= " AND " & Job.m_strFLD_ID & " <> " & intExcludeThisID
@@ -866,7 +866,7 @@ Public Class Job
         Dim objBaseObj As BaseObj
 
         strSQL = "SELECT COUNT(" & Job.m_strFLD_ID & ") FROM " & Job.m_strTABLE_NAME
-        strSQL &= " WHERE " & Job.m_strFLD_TYPE & " = " & ION_Engine.Job.JobTypes.Backup
+        strSQL &= " WHERE " & Job.m_strFLD_TYPE & " = " & Job.JobTypes.Backup
 
         objBaseObj = New BaseObj("", "", "", rmsIONengine)
         strResult = objBaseObj.ExecuteScalar(strSQL)

@@ -269,7 +269,7 @@ Namespace ION_Engine
 			' CStr of an enum member yields its number, so "T" holds the numeric event type. This
 			' is the only difference from CreateRegistryValueRequest; the two layouts are
 			' otherwise the same.
-			attType.Value = CStr(EventTypes.rgRegistryUpdateNotification)
+			attType.Value = CStr(EventTypes.rgRegistryUpdateRequest)
 			nodTopNode.Attributes.Append(attType)
 
 			' Setting InnerText escapes markup characters, so a key containing "<" or "&" still
@@ -365,7 +365,7 @@ Namespace ION_Engine
 
 			attType = xmlDoc.CreateAttribute("T")
 			' The numeric event type is what tells this message apart from a registry update.
-			attType.Value = CStr(EventTypes.rgRegistryValueNotification)
+			attType.Value = CStr(EventTypes.rgRegistryValueRequest)
 			nodTopNode.Attributes.Append(attType)
 
 			nodKey.InnerText = strKey

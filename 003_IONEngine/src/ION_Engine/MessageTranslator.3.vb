@@ -515,7 +515,7 @@ Partial Friend Class MessageTranslator
         Dim objAttribute As Xml.XmlAttribute = objDoc.CreateAttribute("T")
         ' VB converts an enum to String as its numeric value, so T carries the number, not the
         ' name.
-        objAttribute.Value = CType(EventTypes.xoDeleteJobOperation, String)
+        objAttribute.Value = CType(EventTypes.xoDeleteJobOperationsRequest, String)
         ' append the type attribute to the root node
         objOperations.Attributes.Append(objAttribute)
 
@@ -615,7 +615,7 @@ Partial Friend Class MessageTranslator
         Dim objAttribute As Xml.XmlAttribute = objDoc.CreateAttribute("T")
         ' This type value is all that separates a receive delete request from a job delete
         ' request.
-        objAttribute.Value = CType(EventTypes.xoDeleteReceiveOperation, String)
+        objAttribute.Value = CType(EventTypes.xoDeleteReceiveOperationsRequest, String)
         ' append the type attribute to the root node
         objOperations.Attributes.Append(objAttribute)
 

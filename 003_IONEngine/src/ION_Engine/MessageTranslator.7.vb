@@ -251,7 +251,7 @@ Partial Class MessageTranslator
       nodDrivesInfo = xdm.CreateElement("DRV")
 
       attType = xdm.CreateAttribute("T")
-      attType.Value = EventTypes.DriveUpdate
+      attType.Value = EventTypes.DriveInfoUpdate
       nodMain.Attributes.Append(attType)
 
       nodFunID.InnerText = strFunID

@@ -1,7 +1,6 @@
 Imports System.Xml
 Imports System.IO
 Imports System.Xml.Serialization
-Imports System.Text
 
 Namespace ION_Engine
 Partial Friend Class MessageTranslator

@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Text
 Imports System.Xml
 Imports System.IO
 Imports System.Threading
