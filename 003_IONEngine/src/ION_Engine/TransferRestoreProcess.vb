@@ -1,0 +1,291 @@
+Option Strict On
+
+Imports System.IO
+Imports System.Threading
+Imports Dart.PowerTCP.Zip
+
+Namespace ION_Engine
+''' <summary>
+''' Restores files from a copy held by another station: the requesting half whose providing half
+''' is RemoteRestoreProcess on that station. A Transfer restore asks for chosen files of a transfer
+''' (RemoteRestoreInitiationRequest, restore ID of its restore record); a Version restore asks for
+''' one file version (RemoteRestoreFileRequest, restore ID 0). The engine hands the incoming chunks
+''' on through AddRemoteFileChunkMessage / AddRemoteSingleFileChunkMessage; this process writes
+''' them, each chunk being a one-entry zip of the file's next bytes, numbered from 1. A Transfer
+''' restore ends when every requested file has arrived, when its restore record is closed (by the
+''' completion or error notice the engine handles), on a stop, or when the station disconnects.
+''' </summary>
+Public Class TransferRestoreProcess
+
+    Friend Enum TransferRestoreTypes
+        Transfer = 1
+        Version = 2
+    End Enum
+
+    Private m_rmsProvider As RemoteStation
+    Private m_enmRestoreType As TransferRestoreTypes = TransferRestoreTypes.Transfer
+    Private m_intRestoreID As Integer = 0
+    Private m_objRestoreRecord As RestoreRecords
+    Private m_blnStopRequested As Boolean = False
+    Private m_blnIsFinished As Boolean = False
+    Private ReadOnly m_queChunks As New Queue(Of Object)
+    ' Requested files by version ID: the path they were sent under.
+    Private ReadOnly m_htFiles As New Hashtable
+    Private m_strRestoreLocation As String = ""
+    Private m_intFilesWritten As Integer = 0
+    Private m_intFilesExpected As Integer = 0
+
+    Friend Sub New()
+    End Sub
+
+#Region "Properties"
+    Friend ReadOnly Property RestoreType() As TransferRestoreTypes
+        Get
+            Return m_enmRestoreType
+        End Get
+    End Property
+
+    Friend ReadOnly Property RestoreID() As Integer
+        Get
+            Return m_intRestoreID
+        End Get
+    End Property
+
+    Friend Property StopRequested() As Boolean
+        Get
+            Return m_blnStopRequested
+        End Get
+        Set(ByVal Value As Boolean)
+            m_blnStopRequested = Value
+        End Set
+    End Property
+
+    Friend ReadOnly Property IsFinished() As Boolean
+        Get
+            Return m_blnIsFinished
+        End Get
+    End Property
+#End Region
+
+#Region "Chunks from the engine"
+    Friend Sub AddRemoteFileChunkMessage(ByVal stcChunk As MessageTranslator.rsRemoteRestoreFileChunk)
+        SyncLock m_queChunks
+            m_queChunks.Enqueue(stcChunk)
+        End SyncLock
+    End Sub
+
+    Friend Sub AddRemoteSingleFileChunkMessage(ByVal stcChunk As MessageTranslator.rsRemoteRestoreFileChunk2)
+        SyncLock m_queChunks
+            m_queChunks.Enqueue(stcChunk)
+        End SyncLock
+    End Sub
+#End Region
+
+#Region "Start"
+    ''' <summary>
+    ''' Asks the station that received the transfer (backup record intOperationID) for the chosen
+    ''' files and restores them to their own paths, or below strRestoreLocation when it is given.
+    ''' Returns the restore ID at once; the files arrive in the background.
+    ''' </summary>
+    Friend Function StartRestoreOfTransfer(ByVal objLocalStation As LocalStation, ByVal stcRequest As MessageTranslator.rsRestoreOfTransferInitiationRequest) As Integer
+        m_enmRestoreType = TransferRestoreTypes.Transfer
+        m_strRestoreLocation = If(stcRequest.strRestoreLocation, "")
+        Dim stcFiles As MessageTranslator.RestoreFileInfo() = If(stcRequest.stcFilesToBeRestored, New MessageTranslator.RestoreFileInfo() {})
+        For Each stcFile As MessageTranslator.RestoreFileInfo In stcFiles
+            m_htFiles(stcFile.intVersionID) = stcFile.strSourcePath
+        Next
+        m_intFilesExpected = m_htFiles.Count
+
+        Dim objRecord As BackupRecords = GetTransferRecord(stcRequest.intOperationID)
+        m_objRestoreRecord = New RestoreRecords
+        With m_objRestoreRecord
+            .Add()
+            .BackupRecordID = stcRequest.intOperationID
+            .Source = stcRequest.strOperationLocation
+            .Destination = If(m_strRestoreLocation = "", "Original Location", m_strRestoreLocation)
+            .StartDate = Date.Now
+            .Status = RestoreRecords.RestoreRecordStatuses.InProgress
+            .Save()
+        End With
+        m_intRestoreID = m_objRestoreRecord.ID
+
+        Try
+            ConnectToProvider(objLocalStation, objRecord)
+            Dim objSettings As New GlobalSettings
+            m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreInitiationRequest(objSettings.UserGivenStationName, objRecord.JobName, stcRequest.intOperationID, m_intRestoreID, stcFiles))
+        Catch ex As Exception
+            CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByError, ex.Message)
+            m_blnIsFinished = True
+            Throw
+        End Try
+        StartWriting()
+        Return m_intRestoreID
+    End Function
+
+    ''' <summary>
+    ''' Asks the station that received the transfer (backup record intOperationID) for one file
+    ''' version and writes it to strRestoreLocation (the full path the station sends back).
+    ''' </summary>
+    Friend Sub StartRestoreOfVersion(ByVal objLocalStation As LocalStation, ByVal intOperationID As Integer, ByVal intVersionID As Integer, ByVal strRestoreLocation As String)
+        m_enmRestoreType = TransferRestoreTypes.Version
+        m_intRestoreID = 0
+        m_intFilesExpected = 1
+        Try
+            ConnectToProvider(objLocalStation, GetTransferRecord(intOperationID))
+            m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreFileRequest(intOperationID, intVersionID, strRestoreLocation))
+        Catch
+            m_blnIsFinished = True
+            Throw
+        End Try
+        StartWriting()
+    End Sub
+
+    Private Shared Function GetTransferRecord(ByVal intOperationID As Integer) As BackupRecords
+        Dim objRecord As New BackupRecords
+        If objRecord.SetByID(intOperationID) <> BaseObj.ReturnValue.Success Then Throw New Exception("Cannot find transfer operation [" & intOperationID.ToString & "]")
+        Return objRecord
+    End Function
+
+    ''' <summary>
+    ''' Connects to the station the transfer went to, at the address its transfer job's connect
+    ''' type names, waiting up to the communication timeout.
+    ''' </summary>
+    Private Sub ConnectToProvider(ByVal objLocalStation As LocalStation, ByVal objRecord As BackupRecords)
+        If objLocalStation Is Nothing Then Throw New Exception("Cannot restore because the engine is not listening")
+        Dim objStation As New StoredStations
+        If objStation.SetByID(objRecord.DestinationStationID) <> BaseObj.ReturnValue.Success Then Throw New Exception("Cannot find the station that holds the transfer [ID=" & objRecord.DestinationStationID & "]")
+        Dim objJob As New TransferJob(objRecord.JobID)
+        Dim strAddress As String = objStation.ExternalIP
+        If objJob.Count > 0 Then
+            If objJob.OffSiteConnectType = Job.OffSiteConnectTypes.InternalIPOnly Then strAddress = objStation.LocalIP
+            If objJob.OffSiteConnectType = Job.OffSiteConnectTypes.AlternateIP Then strAddress = objStation.AlternateIPAddress
+        End If
+        Dim objSettings As New GlobalSettings
+        m_rmsProvider = objLocalStation.CreateRemoteStation(strAddress.Trim, objStation.Port, objSettings.SendBufferSize, objSettings.ReceiveBufferSize)
+        m_rmsProvider.Connect()
+        Dim intTimeout As Integer = New EssentialSettings().CommTimeout
+        If intTimeout <= 0 Then intTimeout = 7
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        While Not m_rmsProvider.Connected AndAlso sw.Elapsed.TotalSeconds < intTimeout
+            Thread.Sleep(50)
+        End While
+        If Not m_rmsProvider.Connected Then Throw New Exception("Cannot connect to the station that holds the transfer [" & objStation.Name & "]")
+    End Sub
+#End Region
+
+#Region "Writing"
+    Private Sub StartWriting()
+        Dim t As New Thread(AddressOf WriteChunks)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+
+    Private Sub WriteChunks()
+        Dim strError As String = ""
+        Try
+            Do
+                Dim objChunk As Object = Nothing
+                SyncLock m_queChunks
+                    If m_queChunks.Count > 0 Then objChunk = m_queChunks.Dequeue()
+                End SyncLock
+                If objChunk Is Nothing Then
+                    If IsDone() Then Exit Do
+                    Thread.Sleep(50)
+                    Continue Do
+                End If
+                If TypeOf objChunk Is MessageTranslator.rsRemoteRestoreFileChunk Then
+                    Dim stc As MessageTranslator.rsRemoteRestoreFileChunk = CType(objChunk, MessageTranslator.rsRemoteRestoreFileChunk)
+                    WriteChunk(GetTargetPath(stc.intFileVersionID, stc.strName), stc.bytChunks, stc.intCurrentChunk, stc.intTotalChunks)
+                Else
+                    Dim stc As MessageTranslator.rsRemoteRestoreFileChunk2 = CType(objChunk, MessageTranslator.rsRemoteRestoreFileChunk2)
+                    WriteChunk(stc.strRestoreLocation, stc.bytChunks, stc.intCurrentChunk, stc.intTotalChunks)
+                End If
+            Loop
+        Catch ex As Exception
+            g_objLogger.Log(ex, "Error restoring from remote station")
+            strError = ex.Message
+        End Try
+
+        Try
+            If m_enmRestoreType = TransferRestoreTypes.Transfer Then
+                If strError <> "" Then
+                    CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByError, strError)
+                ElseIf m_blnStopRequested Then
+                    CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByUser, "")
+                ElseIf m_intFilesWritten >= m_intFilesExpected Then
+                    CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.Completed, "")
+                End If
+            End If
+            If m_rmsProvider IsNot Nothing AndAlso m_rmsProvider.Connected Then m_rmsProvider.Disconnect()
+        Catch ex As Exception
+            g_objLogger.Log(ex, "Error ending restore from remote station")
+        Finally
+            m_blnIsFinished = True
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Done when every file has arrived, on a stop, when the station has disconnected, or when
+    ''' the engine has closed the restore record.
+    ''' </summary>
+    Private Function IsDone() As Boolean
+        If m_blnStopRequested Then Return True
+        If m_intFilesWritten >= m_intFilesExpected Then Return True
+        If m_rmsProvider Is Nothing OrElse Not m_rmsProvider.Connected Then Return True
+        If m_objRestoreRecord IsNot Nothing Then
+            Dim objRecord As New RestoreRecords
+            If objRecord.SetByID(m_intRestoreID) = BaseObj.ReturnValue.Success AndAlso objRecord.Status <> RestoreRecords.RestoreRecordStatuses.InProgress Then Return True
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The requested file's own path, or its path below the restore location when one was
+    ''' given; a version that was not requested goes under its bare name there.
+    ''' </summary>
+    Private Function GetTargetPath(ByVal intVersionID As Integer, ByVal strName As String) As String
+        Dim strSource As String = CStr(m_htFiles(intVersionID))
+        If strSource Is Nothing Then
+            If m_strRestoreLocation = "" Then Throw New Exception("A file that was not requested arrived [" & strName & "]")
+            Return Formatter.AppendDirectorySeparatorIfNecessary(m_strRestoreLocation) & Path.GetFileName(strName)
+        End If
+        If m_strRestoreLocation = "" Then Return strSource
+        Dim strBelowRoot As String = strSource
+        If strBelowRoot.Length >= 2 AndAlso strBelowRoot.Chars(1) = ":"c Then strBelowRoot = strBelowRoot.Substring(0, 1) & strBelowRoot.Substring(2)
+        Return Formatter.AppendDirectorySeparatorIfNecessary(m_strRestoreLocation) & strBelowRoot.TrimStart("\"c, "/"c)
+    End Function
+
+    ''' <summary>
+    ''' Unzips the chunk and writes it: chunk 1 replaces the file, later chunks are appended.
+    ''' </summary>
+    Private Sub WriteChunk(ByVal strPath As String, ByVal bytZipped As Byte(), ByVal intChunk As Integer, ByVal intTotal As Integer)
+        Dim bytData As Byte()
+        Dim objArchive As New Archive
+        Using msZip As New MemoryStream(bytZipped), msOut As New MemoryStream
+            objArchive.Open(msZip)
+            objArchive.Item(0).Unzip(msOut)
+            bytData = msOut.ToArray()
+        End Using
+        Dim strFolder As String = Path.GetDirectoryName(strPath)
+        If strFolder <> "" AndAlso Not Directory.Exists(strFolder) Then Directory.CreateDirectory(strFolder)
+        Using fs As New FileStream(strPath, If(intChunk <= 1, FileMode.Create, FileMode.Append), FileAccess.Write)
+            fs.Write(bytData, 0, bytData.Length)
+        End Using
+        If intChunk >= intTotal Then m_intFilesWritten += 1
+    End Sub
+
+    Private Sub CloseRestoreRecord(ByVal enmStatus As RestoreRecords.RestoreRecordStatuses, ByVal strMessage As String)
+        If m_objRestoreRecord Is Nothing Then Return
+        Dim objRecord As New RestoreRecords
+        If objRecord.SetByID(m_intRestoreID) <> BaseObj.ReturnValue.Success Then Return
+        ' A record the engine has already closed keeps its status.
+        If objRecord.Status <> RestoreRecords.RestoreRecordStatuses.InProgress Then Return
+        objRecord.Status = enmStatus
+        objRecord.EndDate = Date.Now
+        objRecord.Message = strMessage
+        objRecord.Save()
+    End Sub
+#End Region
+
+End Class
+End Namespace
