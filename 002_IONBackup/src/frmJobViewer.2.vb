@@ -415,11 +415,13 @@ Partial Public Class frmJobViewer
 
 		If blnTransfer Then
 			' A transfer goes to a station, not a folder.
+			Dim intStationID As Integer = 0
+			Integer.TryParse(GetValueOrBlank(Function() objRecord.DestinationStationID), intStationID)
 			Dim objStation As New StoredStations(m_rmsIONengine)
-			If objStation.SetByID(objRecord.DestinationStationID) = BaseObj.ReturnValue.Success Then
+			If objStation.SetByID(intStationID) = BaseObj.ReturnValue.Success Then
 				txtBackupDestination.Text = objStation.Name
 			Else
-				txtBackupDestination.Text = "Unknown station ID=" & GetValueOrBlank(Function() objRecord.DestinationStationID)
+				txtBackupDestination.Text = "Unknown station ID=" & intStationID
 			End If
 		Else
 			txtBackupDestination.Text = GetValueOrBlank(Function() objRecord.Destination)
