@@ -205,7 +205,7 @@ Public Class TransferProcess
 
     ''' <summary>
     ''' The files to send. For a backup job, the backed-up files of the owning job's latest
-    ''' successful run, named by their path there, with its operation folder as parent path and
+    ''' successful run, named by their path there (without the .zip of a zipped backup), with its operation folder as parent path and
     ''' its index row IDs as versions. For files, the job's own files gathered through its
     ''' exclude rules, numbered from 1.
     ''' </summary>
@@ -226,7 +226,10 @@ Public Class TransferProcess
                 If objIndex.Status <> BackupFilesIndex.FileIndexStatuses.BackedUp Then Continue For
                 Dim stcItem As New TransferItem
                 stcItem.strPath = Formatter.AppendDirectorySeparatorIfNecessary(objIndex.BackupPath) & objIndex.DestinationPath.TrimStart("\"c, "/"c)
+                ' The receiving station names a zipped file after the path sent plus ".zip", so
+                ' the name goes without it.
                 stcItem.strName = stcItem.strPath
+                If blnZipped AndAlso stcItem.strName.ToLower.EndsWith(".zip") Then stcItem.strName = stcItem.strName.Substring(0, stcItem.strName.Length - 4)
                 stcItem.intVersionID = objIndex.ID
                 lstItems.Add(stcItem)
                 lngTotalBytes += GetFileSize(stcItem.strPath)
