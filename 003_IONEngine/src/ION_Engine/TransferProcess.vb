@@ -205,9 +205,9 @@ Public Class TransferProcess
 
     ''' <summary>
     ''' The files to send. For a backup job, the backed-up files of the owning job's latest
-    ''' successful run, named by their path there (without the .zip of a zipped backup), with its operation folder as parent path and
-    ''' its index row IDs as versions. For files, the job's own files gathered through its
-    ''' exclude rules, numbered from 1.
+    ''' successful run, named by their path there (without the .zip of a zipped backup), with
+    ''' its operation folder as parent path and its index row IDs as versions. For files, the
+    ''' job's own files gathered through its exclude rules, numbered from 1.
     ''' </summary>
     Private Function GetItemsToTransfer(ByRef strParentBackupPath As String, ByRef blnZipped As Boolean, ByRef lngTotalBytes As Long) As List(Of TransferItem)
         Dim lstItems As New List(Of TransferItem)
