@@ -280,15 +280,9 @@ Partial Public Class frmJobViewer
 			m_objTransferFileRecords.SetByBackupRecordID(objBackupRecord.ID)
 		Else
 			' An index the engine left out (it deletes empty ones) stays Nothing.
-			If File.Exists(strFolder & m_strFILE_INDEX_FILE) Then
-				m_objFileIndex = New BackupFilesIndex(strFolder & m_strFILE_INDEX_FILE, False)
-			End If
-			If File.Exists(strFolder & m_strDATABASE_INDEX_FILE) Then
-				m_objDatabaseIndex = New BackupDatabasesIndex(strFolder & m_strDATABASE_INDEX_FILE, False)
-			End If
-			If File.Exists(strFolder & m_strEXCHANGE_INDEX_FILE) Then
-				m_objExchangeIndex = New BackupExchangeIndex(strFolder & m_strEXCHANGE_INDEX_FILE, False)
-			End If
+			m_objFileIndex = OpenIndex(strFolder & m_strFILE_INDEX_FILE, Function(strPath As String) New BackupFilesIndex(strPath, False))
+			m_objDatabaseIndex = OpenIndex(strFolder & m_strDATABASE_INDEX_FILE, Function(strPath As String) New BackupDatabasesIndex(strPath, False))
+			m_objExchangeIndex = OpenIndex(strFolder & m_strEXCHANGE_INDEX_FILE, Function(strPath As String) New BackupExchangeIndex(strPath, False))
 		End If
 
 		If strFolder <> "" AndAlso txtFileName.Text <> strFolder Then txtFileName.Text = strFolder
@@ -304,9 +298,7 @@ Partial Public Class frmJobViewer
 		ClearLoadedRecords()
 		m_objReceiveRecord = objReceiveRecord
 
-		If File.Exists(strFolder & m_strRECEIVE_FILE_INDEX_FILE) Then
-			m_objReceiveFileIndex = New ReceiveFileRecordIndex(strFolder & m_strRECEIVE_FILE_INDEX_FILE, False)
-		End If
+		m_objReceiveFileIndex = OpenIndex(strFolder & m_strRECEIVE_FILE_INDEX_FILE, Function(strPath As String) New ReceiveFileRecordIndex(strPath, False))
 
 		If strFolder <> "" AndAlso txtFileName.Text <> strFolder Then txtFileName.Text = strFolder
 
@@ -315,6 +307,21 @@ Partial Public Class frmJobViewer
 		tsbSaveToTextFile.Enabled = False
 
 	End Sub
+
+	''' <summary>
+	''' Reads one index file, or returns Nothing when there is none. While a run is in progress
+	''' an index may still be empty, which the index classes refuse to read; the run is then
+	''' shown without it.
+	''' </summary>
+	Private Function OpenIndex(Of T As Class)(ByVal strPath As String, ByVal fnOpen As Func(Of String, T)) As T
+		If Not File.Exists(strPath) Then Return Nothing
+		Try
+			Return fnOpen(strPath)
+		Catch ex As Exception
+			g_objLogger.Log(ex, "Index not loaded - " & strPath)
+			Return Nothing
+		End Try
+	End Function
 
 	Private Sub ClearLoadedRecords()
 		m_objBackupRecord = Nothing
