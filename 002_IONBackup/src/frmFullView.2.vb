@@ -206,7 +206,7 @@ Partial Public Class frmFullView
                             Me.lblSchedule.Text = "Monthly on day " & .ScheduleInterval & " at " & .ScheduleTime.ToShortTimeString
                         End If
 
-                    Case Job.ScheduleTypes.SubToParentJob
+                    Case Job.ScheduleTypes.AutoOwner
                         ' Needs ParentJob set for jobs that run after their owning backup.
                         Me.lblSchedule.Text = "After its owning backup runs - [" & .ParentJob.Name & "]"
 
@@ -311,7 +311,7 @@ Partial Public Class frmFullView
             Select Case .OutputFileType
                 ' Only the plain-files type clears compression and encryption; other output types
                 ' besides Zip leave those labels unchanged.
-                Case MessageTranslator.OutputFileTypes.NormalFiles
+                Case MessageTranslator.OutputFileTypes.SameAsOriginal
                     Me.lblOutputType.Text = "Same as Original"
                     Me.lblCompression.Text = "None"
                     Me.lblEncryption.Text = "None"
@@ -341,15 +341,15 @@ Partial Public Class frmFullView
 
             ' Purge rule
             Select Case .PurgeRule
-                Case Job.PurgeRules.Count
+                Case Job.PurgeRules.ByCount
                     ' A count of 1 gets its own wording instead of "the last 1 backups".
                     If .PurgeValue = 1 Then
                         Me.lblPurgeRule.Text = "Keep only the most recent backup"
                     Else
                         Me.lblPurgeRule.Text = "Keep the last " & .PurgeValue & " backups"
                     End If
-                Case Job.PurgeRules.Days : Me.lblPurgeRule.Text = "Keep backups for " & .PurgeValue & " days"
-                Case Job.PurgeRules.Manual : Me.lblPurgeRule.Text = "Manually remove"
+                Case Job.PurgeRules.ByDate : Me.lblPurgeRule.Text = "Keep backups for " & .PurgeValue & " days"
+                Case Job.PurgeRules.None : Me.lblPurgeRule.Text = "Manually remove"
             End Select
         End With
 

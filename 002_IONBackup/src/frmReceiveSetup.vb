@@ -345,7 +345,7 @@ Public Class frmReceiveSetup
 
             'Get current receive path
             If Directory.Exists(Me.txtSettingsPath.Text) Then
-                Dim lngCurrentReceivePathSpaceUsed As Long = m_objWizardForm.GetSizeOfFolder(Me.txtSettingsPath.Text, False, Nothing)
+                Dim lngCurrentReceivePathSpaceUsed As Long = UniverseDatabaseIndexViewer.GetSizeOfFolder(Me.txtSettingsPath.Text, False, Nothing)
 
                 'Calculate new allocated reminaing
                 Dim lngNewAllocatedSpace As Long = CType(Me.nudSettingsAllocatedSpace.Value, Long) * 1024 * 1024 - lngCurrentReceivePathSpaceUsed
@@ -571,7 +571,7 @@ Public Class frmReceiveSetup
         If Directory.Exists(Me.txtSettingsPath.Text) Then
 
             'Get current receive path
-            Dim lngCurrentReceivePathSpaceUsed As Long = m_objWizardForm.GetSizeOfFolder(Me.txtSettingsPath.Text, False, Nothing)
+            Dim lngCurrentReceivePathSpaceUsed As Long = UniverseDatabaseIndexViewer.GetSizeOfFolder(Me.txtSettingsPath.Text, False, Nothing)
 
             'Calculate new allocated reminaing
             Dim lngNewAllocatedSpace As Long = objGS.AllocatedSpace * 1024L * 1024L - lngCurrentReceivePathSpaceUsed
@@ -714,7 +714,7 @@ Public Class frmReceiveSetup
         'We have turned off receives so need to update the settings on the server.
 
         'Set up for space used
-        Dim lngCurrentReceivePathSpaceUsed As Long = m_objWizardForm.GetSizeOfFolder(objGS.ReceivePath, False, Nothing)
+        Dim lngCurrentReceivePathSpaceUsed As Long = UniverseDatabaseIndexViewer.GetSizeOfFolder(objGS.ReceivePath, False, Nothing)
 
         'Calculate new allocated reminaing
         Dim lngNewAllocatedSpace As Long = objGS.AllocatedSpace * 1024 * 1024L - lngCurrentReceivePathSpaceUsed
@@ -723,7 +723,7 @@ Public Class frmReceiveSetup
         If lngNewAllocatedSpace <> 0 Then lngNewAllocatedSpace = lngNewAllocatedSpace \ 1024 \ 1024
 
         'Update main server with new path with receive state as active
-        m_objWizardForm.SendSettingsUpdatedToTalroTix(objGS.ReceiveState = GlobalSettings.ReceiveStates.Active, _
+        m_objWizardForm.SendSettingsUpdatedToUniversePoint(objGS.ReceiveState = GlobalSettings.ReceiveStates.Active, _
                                                             objGS.ReceivePath, _
                                                             "", 0, 0, _
                                                             objGS.AllocatedSpace, _

@@ -149,7 +149,7 @@ Public Class frmSelectJob
                 If jobTemp.Scheduled Then
                     Select Case jobTemp.ScheduleType
 
-                        Case Job.ScheduleTypes.EveryXHours
+                        Case Job.ScheduleTypes.Hourly
                             strSchedule = "Every " & jobTemp.ScheduleInterval.ToString & " hours"
                         Case Job.ScheduleTypes.Daily
                             strSchedule = "Daily at " & jobTemp.ScheduleTime.ToShortTimeString
@@ -164,7 +164,7 @@ Public Class frmSelectJob
                                 strSchedule = "Monthly on day " & jobTemp.ScheduleInterval & " at " & jobTemp.ScheduleTime.ToShortTimeString
                             End If
 
-                        Case Job.ScheduleTypes.AfterJob
+                        Case Job.ScheduleTypes.AutoOwner
                             strSchedule = "After its owning job runs - [" & jobTemp.ParentJob.Name & "]"
                         Case Else
 

@@ -23,13 +23,13 @@ Public Class frmTestExcludeRule
             ' There is no Case Else here, so an unknown rule leaves the rule text blank. It throws
             ' only in the loops, which do not run for an empty folder.
             Select Case enmRule
-                Case JobExcludeRules.JobFilterRules.ContainsString
+                Case JobExcludeRules.JobFilterRules.Contains
                     txtRule.Text = "File path contains """ & strValue & """"
-                Case JobExcludeRules.JobFilterRules.NotContainsString
+                Case JobExcludeRules.JobFilterRules.DoesntContain
                     txtRule.Text = "File path doesn't contain """ & strValue & """"
                 Case JobExcludeRules.JobFilterRules.EndsWith
                     txtRule.Text = "File path ends with """ & strValue & """"
-                Case JobExcludeRules.JobFilterRules.EqualsString
+                Case JobExcludeRules.JobFilterRules.Equals
                     txtRule.Text = "File path is """ & strValue & """"
                 Case JobExcludeRules.JobFilterRules.StartsWith
                     txtRule.Text = "File path starts with """ & strValue & """"
@@ -62,7 +62,7 @@ Public Class frmTestExcludeRule
                     ' Matching uses only the item's name, not its full path. An empty value
                     ' matches every name for Contains, StartsWith and EndsWith, so all items land
                     ' in the excluded list.
-                    Case JobExcludeRules.JobFilterRules.ContainsString
+                    Case JobExcludeRules.JobFilterRules.Contains
                         If diCurrentFolder.Name.ToLower.Contains(strValue) Then
                             ' The "folder" and "file" keys must match the image key names set on
                             ' imlYo.
@@ -70,7 +70,7 @@ Public Class frmTestExcludeRule
                         Else
                             lvwIncludedFiles.Items.Add(diCurrentFolder.Name, "folder")
                         End If
-                    Case JobExcludeRules.JobFilterRules.NotContainsString
+                    Case JobExcludeRules.JobFilterRules.DoesntContain
                         ' This rule is the inverse: an item is excluded when the value is absent
                         ' from its name.
                         If diCurrentFolder.Name.ToLower.Contains(strValue) = False Then
@@ -90,7 +90,7 @@ Public Class frmTestExcludeRule
                         Else
                             lvwIncludedFiles.Items.Add(diCurrentFolder.Name, "folder")
                         End If
-                    Case JobExcludeRules.JobFilterRules.EqualsString
+                    Case JobExcludeRules.JobFilterRules.Equals
                         If diCurrentFolder.Name.ToLower.Equals(strValue) Then
                             lvwExcludedFiles.Items.Add(diCurrentFolder.Name, "folder")
                         Else
@@ -106,13 +106,13 @@ Public Class frmTestExcludeRule
             For Each fiCurrentFile As System.IO.FileInfo In diStartFolder.GetFiles
                 Application.DoEvents()
                 Select Case enmRule
-                    Case JobExcludeRules.JobFilterRules.ContainsString
+                    Case JobExcludeRules.JobFilterRules.Contains
                         If fiCurrentFile.Name.ToLower.Contains(strValue) Then
                             lvwExcludedFiles.Items.Add(fiCurrentFile.Name, "file")
                         Else
                             lvwIncludedFiles.Items.Add(fiCurrentFile.Name, "file")
                         End If
-                    Case JobExcludeRules.JobFilterRules.NotContainsString
+                    Case JobExcludeRules.JobFilterRules.DoesntContain
                         If fiCurrentFile.Name.ToLower.Contains(strValue) = False Then
                             lvwExcludedFiles.Items.Add(fiCurrentFile.Name, "file")
                         Else
@@ -130,7 +130,7 @@ Public Class frmTestExcludeRule
                         Else
                             lvwIncludedFiles.Items.Add(fiCurrentFile.Name, "file")
                         End If
-                    Case JobExcludeRules.JobFilterRules.EqualsString
+                    Case JobExcludeRules.JobFilterRules.Equals
                         If fiCurrentFile.Name.ToLower.Equals(strValue) Then
                             lvwExcludedFiles.Items.Add(fiCurrentFile.Name, "file")
                         Else

@@ -143,7 +143,7 @@ Partial Public Class frmWizardGUI
         Try
             ' Checked before the dialog opens, so the user does not type a suggestion that cannot
             ' be sent.
-            If Not SelreLin.Connected Then
+            If Not IONengine.Connected Then
                 MessageBox.Show("Cannot send suggestion to Harbor Software because ION Engine is not running!", "No Connecto", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
@@ -151,7 +151,7 @@ Partial Public Class frmWizardGUI
             frmSugg = New frmSuggestion
             If frmSugg.ShowDialog(Me) = DialogResult.OK Then
                 notification = MessageTranslator.CreateSuggestionNotification(frmSugg.txtSuggestion.Text)
-                SelreLin.SendMessage(notification)
+                IONengine.SendMessage(notification)
             End If
         Catch ex As Exception
             g_objLogger.Log(ex, "")

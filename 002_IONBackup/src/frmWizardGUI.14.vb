@@ -92,7 +92,7 @@ Partial Public Class frmWizardGUI
                 Return
             End If
 
-            If SelreLin.Connected = False Then
+            If IONengine.Connected = False Then
                 MessageBox.Show("The communication with the ION engine has been broken.  Please restart ION.", "Argh", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
@@ -117,7 +117,7 @@ Partial Public Class frmWizardGUI
                     ' This is a resume
                     ' Create the message and send it to the IONEngine
                     ' ------------------------------
-                    SelreLin.SendMessage(CreateJobResumeRequest(cboRunNowJobName.Text))
+                    IONengine.SendMessage(CreateJobResumeRequest(cboRunNowJobName.Text))
                 Else
                     ' Prepare Text
                     ' -------------
@@ -180,7 +180,7 @@ Partial Public Class frmWizardGUI
                     lngElapsed = DateDiff(DateInterval.Second, CDate(dr.Item("Start Time")), DateTime.Now)
                     txtIncomingTransferTimeElapsed.Text = Formatter.GetDateTimePrettyString(lngElapsed)
                     txtIncomingTransferState.Text = dr.Item("State").ToString
-                    txtIncomingTransferTransferRate.Text = Formatter.GetTransferRateFromBytesPerSecond(CLng(dr.Item("Transfer Rate")))
+                    txtIncomingTransferTransferRate.Text = Formatter.GetSizeFromByteCount(CLng(dr.Item("Transfer Rate"))) & "/s"
 
                     ' Set progress amounts on the progress bars
                     ' -------------------------------------------
@@ -312,7 +312,7 @@ Partial Public Class frmWizardGUI
 
             ' Create the message and send it to the IONEngine
             ' ------------------------------
-            SelreLin.SendMessage(CreateJobPauseRequest(cboRunNowJobName.Text))
+            IONengine.SendMessage(CreateJobPauseRequest(cboRunNowJobName.Text))
 
         Catch ex As Exception
             g_objLogger.Log(ex, "")
@@ -339,7 +339,7 @@ Partial Public Class frmWizardGUI
                 ' In restore mode the combo's Tag holds the restore ID. A Tag that is not numeric
                 ' makes CInt throw, and the Catch below reports it.
                 strStopRestoreMessage = CreateRestoreStopRequest(CInt(cboRunNowJobName.Tag))
-                SelreLin.SendMessage(strStopRestoreMessage)
+                IONengine.SendMessage(strStopRestoreMessage)
             Else
                 ' Create the message and send it to the IONEngine
                 ' ------------------------------
@@ -353,7 +353,7 @@ Partial Public Class frmWizardGUI
                 ' and Stop is still disabled.
                 If strTextForRunNowStop <> "" Then
                     strStopJobMessage = CreateJobStopRequest(strTextForRunNowStop)
-                    SelreLin.SendMessage(strStopJobMessage)
+                    IONengine.SendMessage(strStopJobMessage)
                 End If
             End If
 
@@ -397,7 +397,7 @@ Partial Public Class frmWizardGUI
         objPleaseWaitForm = New frmProgress("Retrieve licensing info from Contoso Central...", 15)
         Try
             strMessage = CreateLicenseInfoRequest(strFunID)
-            SelreLin.SendMessage(strMessage)
+            IONengine.SendMessage(strMessage)
 
             objPleaseWaitForm.Show(Me)
             ' Lets the wait form paint before the blocking wait for the reply.
@@ -491,7 +491,7 @@ Partial Public Class frmWizardGUI
             ' second one created for the apply step.
             Try
                 strMessage = CreateLicenseInfoRequest(m_objGlobalSettings.FunID)
-                SelreLin.SendMessage(strMessage)
+                IONengine.SendMessage(strMessage)
 
                 objPleaseWaitForm.Show(Me)
                 ' Waits 1000 ms while processing events, so the wait form is visible before the

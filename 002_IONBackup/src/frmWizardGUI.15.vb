@@ -60,7 +60,7 @@ Partial Public Class frmWizardGUI
                 ' saved settings.
                 strRequest = MessageTranslator.CreateTestEmailNotificationRequest(structAddresses, cboEmailNotificationSubject.Text)
 
-                SelreLin.SendMessage(strRequest)
+                IONengine.SendMessage(strRequest)
 
                 MessageBox.Show("Email test notification request sent to server.  Please check your email to verify.", "Email", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -197,7 +197,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub RequestRemoteStationUpdateToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiRequestRemoteStationUpdate.Click
         Try
-            If SelreLin.Connected Then
+            If IONengine.Connected Then
 
                 RequestRemoteStationUpdate()
                 DoEventsAndChill(10)
@@ -219,9 +219,9 @@ Partial Public Class frmWizardGUI
     ''' </summary>
     Private Sub RequestRemoteStationUpdate()
 
-        If SelreLin.Connected Then
+        If IONengine.Connected Then
             Dim strRequest = MessageTranslator.CreateRemoteStationRequest(m_objGlobalSettings.FunID)
-            SelreLin.SendMessage(strRequest)
+            IONengine.SendMessage(strRequest)
         End If
 
     End Sub
@@ -232,7 +232,7 @@ Partial Public Class frmWizardGUI
     ''' sent.
     ''' </summary>
     Friend Function RequestRemoteStationUpdate(ByVal blnWaitForReply As Boolean) As Boolean
-        If SelreLin.Connected Then
+        If IONengine.Connected Then
             RequestRemoteStationUpdate()
             If blnWaitForReply Then
                 If WaitForReplyFromIONengine(MessageTranslator.EventTypes.RemoteStationsReply) IsNot Nothing Then
@@ -321,7 +321,7 @@ Partial Public Class frmWizardGUI
             ' can update m_dtConnectedStations. Otherwise the list is redrawn from the table
             ' already held.
             If blnFullRefresh Then
-                SelreLin.SendMessage(MessageTranslator.CreateConnectedStationsRequest)
+                IONengine.SendMessage(MessageTranslator.CreateConnectedStationsRequest)
                 DoEventsAndChill(500)
             End If
 

@@ -507,11 +507,11 @@ Partial Public Class frmWizardGUI
             strTempMessage = MessageTranslator.CreateEventLogTransfer
 
             'send the message to the server
-            SelreLin.SendMessage(strTempMessage)
+            IONengine.SendMessage(strTempMessage)
 
             ' Connected is read after queuing the message, so the text shown reflects whether it
             ' could go out right away.
-            If SelreLin.Connected Then
+            If IONengine.Connected Then
                 MessageBox.Show("Error logs successfully sent to TalroTix.  Thank you.", "Send Error Logs", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show("Error logs are queued to be sent but it appears that ION is not currently connected to the TalroTix Server.  Please ensure that you are connected to the internet and try again.  If you receive this message more than once please restart ION and try again.", "Send Error Logs", MessageBoxButtons.OK, MessageBoxIcon.Information)

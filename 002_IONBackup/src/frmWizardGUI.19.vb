@@ -67,9 +67,9 @@ Partial Public Class frmWizardGUI
             If objRemoteStation.Connected Then
                 ' Only the engine's own IP and port change the status bar; events for other
                 ' stations are just logged.
-                If objRemoteStation.IPAddress = SelreLin.IPAddress And objRemoteStation.Port = SelreLin.Port Then tsslServerConnectionStatus.Text = "Connected to ION Engine"
+                If objRemoteStation.IPAddress = IONengine.IPAddress And objRemoteStation.Port = IONengine.Port Then tsslServerConnectionStatus.Text = "Connected to ION Engine"
             Else
-                If objRemoteStation.IPAddress = SelreLin.IPAddress And objRemoteStation.Port = SelreLin.Port Then tsslServerConnectionStatus.Text = "Disconnected from ION Engine"
+                If objRemoteStation.IPAddress = IONengine.IPAddress And objRemoteStation.Port = IONengine.Port Then tsslServerConnectionStatus.Text = "Disconnected from ION Engine"
                 ' The settings name a station other than this machine, so this window was
                 ' controlling a remote engine whose connection dropped.
                 If objRemoteStation.StationID <> m_objGlobalSettingsThisMachine.StationID And m_objGlobalSettings.StationID <> m_objGlobalSettingsThisMachine.StationID Then
@@ -199,7 +199,7 @@ Partial Public Class frmWizardGUI
 
             If blnServicePortUpdated Then SendIPUpdateToMainServer()
             If blnReceiveSettingsUpdated Then
-                Dim lngSpaceCurrentlyUsed As Long = GetSizeOfFolder(m_objGlobalSettings.ReceivePath, False, 0)
+                Dim lngSpaceCurrentlyUsed As Long = UniverseDatabaseIndexViewer.GetSizeOfFolder(m_objGlobalSettings.ReceivePath, False, 0)
                 ' AllocatedSpace is in megabytes; the 1024L makes the second multiplication Long.
                 ' Example: 500 MB allocated is 524,288,000 bytes, and with 104,857,600 used the
                 ' difference is 419,430,400.
@@ -246,8 +246,8 @@ Partial Public Class frmWizardGUI
         Dim strMsg As String = MessageTranslator.CreateStationEmailNotificationUpdate(enmEmailJobNotificationType, stcEmailInfo, strSubject, dtePreferredTime, enmAutoNotificationType, intInactivityNotificationHours)
         ' The event record is created with status ConfirmPending before sending, and the message
         ' carries its ID and creation date.
-        Dim objRSU As EventTransmissions = EventTransmissions.CreateEventTransmission(SelreLin.IPAddress, strMsg, MessageTranslator.EventTypes.StationEmailNotficationUpdateNotification, EventTransmissions.TransmissionStatuses.ConfirmPending)
-        SelreLin.SendMessage(strMsg, objRSU.ID, objRSU.CreateDate)
+        Dim objRSU As EventTransmissions = EventTransmissions.CreateEventTransmission(IONengine.IPAddress, strMsg, MessageTranslator.EventTypes.StationEmailNotficationUpdateNotification, EventTransmissions.TransmissionStatuses.ConfirmPending)
+        IONengine.SendMessage(strMsg, objRSU.ID, objRSU.CreateDate)
     End Sub
 
 #Region "Outlook events"
@@ -499,7 +499,7 @@ Partial Public Class frmWizardGUI
             ' Locally, an interactive pick retrieves asynchronously and uses the member form,
             ' which the Outlook event handlers close. While loading a job, retrieval is
             ' synchronous, so the list is filled before this method returns.
-            If SelreLin.StationID = m_objGlobalSettingsThisMachine.StationID Then
+            If IONengine.StationID = m_objGlobalSettingsThisMachine.StationID Then
                 If Not m_blnLoadingJob Then
                     m_objMessagerForm = New frmProgress("Retrieving Outlook files...", intTimeout)
                     m_objMessagerForm.Show(Me)
@@ -557,7 +557,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub TellEngineToDownloadNewVersion()
         Dim strScheduleVersion As String = MessageTranslator.CreateVersionUpdateRequest("")
-        SelreLin.SendMessage(strScheduleVersion)
+        IONengine.SendMessage(strScheduleVersion)
     End Sub
 
 End Class

@@ -735,7 +735,8 @@ Partial Public Class frmWizardGUI
 
     Private Sub AdjustLicenseState()
 
-        If m_objGlobalSettings.LicenseType = GlobalSettings.LicenseTypes.Error Then
+        ' LicenseTypes has no member for 0 (no type stored), so it is compared as a number.
+        If m_objGlobalSettings.LicenseType = CType(0, GlobalSettings.LicenseTypes) Then
             txtLicenseState.Text = "Licensed Type Error"
         ElseIf m_objGlobalSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredServer Or _
         m_objGlobalSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation Then

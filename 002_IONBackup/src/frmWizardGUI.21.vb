@@ -469,7 +469,7 @@ Partial Public Class frmWizardGUI
                 optSimplePowerLogoff.Checked = True
             Case Job.PowerOptions.Shutdown
                 optSimplePowerShutdown.Checked = True
-            Case Job.PowerOptions.Sleep
+            Case Job.PowerOptions.Suspend
                 optSimplePowerSleep.Checked = True
             Case Else
                 ' Any power option not listed, including none, selects "do nothing".
@@ -637,11 +637,11 @@ Partial Public Class frmWizardGUI
 
                 ' Connect types not listed leave the combo text unchanged.
                 Select Case .OffSiteConnectType
-                    Case Job.OffSiteConnectTypes.Alternate
+                    Case Job.OffSiteConnectTypes.AlternateIP
                         cboOffsiteConnectType.Text = m_strOFFSITE_CONNECT_TYPE_ALTERNATE_IP
-                    Case Job.OffSiteConnectTypes.ExternalOnly
+                    Case Job.OffSiteConnectTypes.ExternalIPOnly
                         cboOffsiteConnectType.Text = m_strOFFSITE_CONNECT_TYPE_EXTERNAL_ONLY
-                    Case Job.OffSiteConnectTypes.InternalOnly
+                    Case Job.OffSiteConnectTypes.InternalIPOnly
                         cboOffsiteConnectType.Text = m_strOFFSITE_CONNECT_TYPE_INTERNAL_ONLY
                 End Select
 

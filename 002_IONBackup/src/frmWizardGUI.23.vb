@@ -208,7 +208,7 @@ Partial Public Class frmWizardGUI
                 End With
             Case MessageTranslator.EventTypes.ErrorMessage
                 With MessageTranslator.GetErrorMessage(strXML)
-                    Call g_objLogger.Log("Error message received from server - [" & .strError & "]", EventLogEntryType.Error)
+                    Call g_objLogger.Log("Error message received from server - [" & .strMessage & "]", EventLogEntryType.Error)
                 End With
 
             Case MessageTranslator.EventTypes.IONRestartRequest
@@ -289,7 +289,7 @@ Partial Public Class frmWizardGUI
 
         strMessageXML = MessageTranslator.CreateDriveInfoUpdate(m_objGlobalSettings.FunID, aryLogicalDrives)
 
-        Call SelreLin.SendMessage(strMessageXML)
+        Call IONengine.SendMessage(strMessageXML)
 
         My.Settings.LastDriveInfoUpdate() = Date.Now()
         My.Settings.Save()
@@ -303,7 +303,7 @@ Partial Public Class frmWizardGUI
     Private Sub SendErrorToTalroTixServer(ByVal ex As Exception)
         Dim strMsgXML As String = MessageTranslator.CreateErrorMessage(ex)
 
-        SelreLin.SendMessage(strMsgXML)
+        IONengine.SendMessage(strMsgXML)
 
         Call DoEventsAndChill(10)
     End Sub

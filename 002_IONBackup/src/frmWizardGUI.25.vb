@@ -79,7 +79,7 @@ Partial Public Class frmWizardGUI
                 Me.txtIncomingTransferAllocatedSpace.Tag = (CLng(objSettings.AllocatedSpace) * 1024) * 1024  'to byte
                 'set the used space
                 If Directory.Exists(objSettings.ReceivePath) = True Then
-                    Me.txtIncomingTransferUsedAllocatedSpace.Tag = Me.GetSizeOfFolder(objSettings.ReceivePath, False, 0)
+                    Me.txtIncomingTransferUsedAllocatedSpace.Tag = UniverseDatabaseIndexViewer.GetSizeOfFolder(objSettings.ReceivePath, False, 0)
 
                     'and disk space
                     Dim diskFreeSpace As New IO.DriveInfo(Path.GetPathRoot(objSettings.ReceivePath))
