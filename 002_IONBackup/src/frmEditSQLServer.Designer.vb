@@ -237,7 +237,7 @@ Partial Class frmEditSQLServer
         Me.lnkSQLConnect.Size = New System.Drawing.Size(130, 14)
         Me.lnkSQLConnect.TabIndex = 8
         Me.lnkSQLConnect.TabStop = True
-        Me.lnkSQLConnect.Text = "Connect and list databases"
+        Me.lnkSQLConnect.Text = "List databases"
         '
         'lvwSQLDatabases
         '
