@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 Imports System.Threading
-Imports ION_Backup.Formatter
+Imports ION_Engine.Formatter
 
 Public Class UniverseDatabaseIndexViewer
 

@@ -145,23 +145,23 @@ Partial Public Class frmJobViewer
     ''' state before a job has been loaded.
     ''' </summary>
     Private m_objProgressForm As frmProgress
-    Private m_objBackupRecord As ION_Backup.BackupRecords
-    Private m_objFileIndex As ION_Backup.BackupFilesIndex
-    Private m_objDatabaseIndex As ION_Backup.BackupDatabasesIndex
-    Private m_objExchangeIndex As ION_Backup.BackupExchangeIndex
-    Private m_objTransferFileRecords As ION_Backup.TransferFileRecordVersions
-    Private m_objTransferDatabaseRecords As ION_Backup.TransferDatabaseRecordVersions
-    Private m_objReceiveRecord As ION_Backup.ReceiveRecords
-    Private m_objReceiveFileIndex As ION_Backup.ReceiveFileRecordIndex
+    Private m_objBackupRecord As BackupRecords
+    Private m_objFileIndex As BackupFilesIndex
+    Private m_objDatabaseIndex As BackupDatabasesIndex
+    Private m_objExchangeIndex As BackupExchangeIndex
+    Private m_objTransferFileRecords As TransferFileRecordVersions
+    Private m_objTransferDatabaseRecords As TransferDatabaseRecordVersions
+    Private m_objReceiveRecord As ReceiveRecords
+    Private m_objReceiveFileIndex As ReceiveFileRecordIndex
 
     ''' <summary>
     ''' These events use explicitly named delegate types, so each handler must match that delegate's
     ''' signature exactly rather than the usual sender/EventArgs pattern.
     ''' </summary>
-    Public Event TextFileCreationStart As TextFileCreationStartEventHandler
-    Public Event TextFileCreationProgress As TextFileCreationProgressEventHandler
-    Public Event TextFileWritingToFile As TextFileWritingToFileEventHandler
-    Public Event TextFileCreationComplete As TextFileCreationCompleteEventHandler
+    Private Event TextFileCreationStart As TextFileCreationStartEventHandler
+    Private Event TextFileCreationProgress As TextFileCreationProgressEventHandler
+    Private Event TextFileWritingToFile As TextFileWritingToFileEventHandler
+    Private Event TextFileCreationComplete As TextFileCreationCompleteEventHandler
 
     ''' <summary>
     ''' Both the restore record and the remote station stay Nothing until assigned. Members called

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports MessageTranslator
+Imports ION_Engine.MessageTranslator
 
 Public Class frmSelectLicense
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports ION_Backup.MessageTranslator
+Imports ION_Engine.MessageTranslator
 
 Partial Public Class frmWizardGUI
         Inherits System.Windows.Forms.Form

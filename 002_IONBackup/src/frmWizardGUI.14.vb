@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Imports System.IO
-Imports ION_Backup.MessageTranslator
+Imports ION_Engine.MessageTranslator
 Imports ION_Backup_Functions
 Imports System
 Imports System.Data.SqlClient

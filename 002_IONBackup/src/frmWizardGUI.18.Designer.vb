@@ -12,7 +12,7 @@ Partial Class frmWizardGUI
     Friend WithEvents txtScheduleNextRun As System.Windows.Forms.TextBox
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents tabJobOutput As System.Windows.Forms.TabPage
-    Friend WithEvents uscOutput As UniversePictureButtons.UniverseSimpleContainer
+    Friend WithEvents uscOutput As ION_Backup.UniverseSimpleContainer
     Friend WithEvents chkOutputShowPassword As System.Windows.Forms.CheckBox
     Friend WithEvents txtOutputPassword As System.Windows.Forms.TextBox
     Friend WithEvents lblOutputPassword As System.Windows.Forms.Label
@@ -24,11 +24,11 @@ Partial Class frmWizardGUI
     Friend WithEvents Label31 As System.Windows.Forms.Label
     Friend WithEvents tabWhatSQLServer As System.Windows.Forms.TabPage
     Friend WithEvents tabWhatExchange As System.Windows.Forms.TabPage
-    Friend WithEvents upbWelcomeRestore As UniversePictureButtons.UniversePictureButton3
-    Friend WithEvents upbWelcomeSetupToReceive As UniversePictureButtons.UniversePictureButton3
-    Friend WithEvents upbWelcomeSetupEditSavedJob As UniversePictureButtons.UniversePictureButton3
-    Friend WithEvents upbWelcomeRunJob As UniversePictureButtons.UniversePictureButton3
-    Friend WithEvents upbWelcomeCreateBackup As UniversePictureButtons.UniversePictureButton3
+    Friend WithEvents upbWelcomeRestore As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeSetupToReceive As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeSetupEditSavedJob As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeRunJob As ION_Backup.UniversePictureButton3
+    Friend WithEvents upbWelcomeCreateBackup As ION_Backup.UniversePictureButton3
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents chkSQLServer As System.Windows.Forms.CheckBox
@@ -52,7 +52,7 @@ Partial Class frmWizardGUI
     Friend WithEvents Label38 As System.Windows.Forms.Label
     Friend WithEvents chkExchange As System.Windows.Forms.CheckBox
     Friend WithEvents tabJobSettings As System.Windows.Forms.TabPage
-    Friend WithEvents uscExtraSettings As UniversePictureButtons.UniverseSimpleContainer
+    Friend WithEvents uscExtraSettings As ION_Backup.UniverseSimpleContainer
     Friend WithEvents Label81 As System.Windows.Forms.Label
     Friend WithEvents cboExtraProcessorPriority As System.Windows.Forms.ComboBox
 End Class

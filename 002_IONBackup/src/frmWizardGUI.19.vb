@@ -19,7 +19,6 @@ Partial Public Class frmWizardGUI
 #End Region    'Controls
 
 #Region "Properties"
-    Private Property m_colJobProcessingStats As JobProcessingStatsCollection
 #End Region    'Properties
 
 #Region "Event Handlers"
@@ -177,7 +176,7 @@ Partial Public Class frmWizardGUI
             ' throws.
             tspbReceiveProgress.Maximum = 0
             tspbReceiveProgress.Value = 0
-            DecipherMessage(Encoder.GetString(bytMessage), intTranmissionID, objRemoteStation, dteDateInitiated)
+            DecipherMessage(SelreLin.Encoder.GetString(bytMessage), intTranmissionID, objRemoteStation, dteDateInitiated)
         Catch ex As Exception
             g_objLogger.Log(ex, Logger.EventCategory.Communication)
         End Try

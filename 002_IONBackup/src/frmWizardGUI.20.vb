@@ -817,7 +817,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub HandleTransferFileChunkMessage(ByVal strXML As String, ByVal intStationID As Integer)
 
-        Dim objFCM As FileChunkMessage
+        Dim objFCM As ION_Engine.ION_Engine.FileChunkMessage
         Dim stcTF As MessageTranslator.TransferFileChunk = _
             MessageTranslator.GetTransferFileChunk(strXML)
         objFCM.stcTF = stcTF

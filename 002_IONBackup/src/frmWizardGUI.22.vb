@@ -496,7 +496,7 @@ Partial Public Class frmWizardGUI
 
     Friend Shared Sub PopulateTextBoxWithMegaBytes(ByVal txt As TextBox, _
                                                    ByVal lngBytes As Long)
-        txt.Text = Formatter.GetSizeFromByteCount(lngBytes)
+        txt.Text = ION_Engine.Formatter.GetSizeFromByteCount(lngBytes)
         Application.DoEvents()
     End Sub
 

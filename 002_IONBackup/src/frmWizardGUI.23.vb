@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports ION_Backup.ProcessManagement
 Imports ION_Backup.Shared
-Imports ION_Backup.EventTransmissions
+Imports ION_Engine.EventTransmissions
 Imports System.Net
 Imports System.Xml.XPath
 

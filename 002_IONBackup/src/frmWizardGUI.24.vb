@@ -10,7 +10,7 @@ Imports Dart.PowerTCP
 Imports System.ServiceProcess
 
 Imports ION_Backup.IONCommon
-Imports ION_Backup.BaseObj
+Imports ION_Engine.BaseObj
 
 Partial Public Class frmWizardGUI
     Inherits System.Windows.Forms.Form

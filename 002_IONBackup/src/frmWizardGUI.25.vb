@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 Imports DotNetLibrary
 Imports Microsoft.Win32
 Imports System.ComponentModel
-Imports ION_Backup.GlobalSettings
+Imports ION_Engine.GlobalSettings
 
 Partial Public Class frmWizardGUI
     Inherits System.Windows.Forms.Form

@@ -453,7 +453,7 @@ Partial Public Class frmWizardGUI
     ''' This field and m_objRestoreFileForm have the same type but are separate fields. One may hold
     ''' a live form while the other is Nothing or already disposed.
     ''' </summary>
-    Private m_frmRestoreSingleFileForm As RESTORE.frmRestoreProgress
+    Private m_frmRestoreSingleFileForm As frmRestoreProgress
 
     ''' <summary>
     ''' A form shown with Show is disposed when the user closes it, while one shown with ShowDialog
@@ -514,7 +514,7 @@ Partial Public Class frmWizardGUI
 
 
     Private m_objMessagerForm As frmProgress
-    Private m_objRestoreFileForm As RESTORE.frmRestoreProgress
+    Private m_objRestoreFileForm As frmRestoreProgress
 
     'This variable holds a value that represents whether or not the application needs to shut down for an upgrade
 

@@ -17,7 +17,7 @@ Partial Public Class ION_Engine
     Friend enmStatus As ReceiveRecords.ReceiveRecordStatuses
     Friend strMessage As String
   End Structure
-  Private Structure FileChunkMessage
+  Friend Structure FileChunkMessage
     Friend blnFailedFile As Boolean
     Friend stcTF As MessageTranslator.TransferFileChunk
     Friend stcFF As MessageTranslator.TransferFileFailed
