@@ -406,8 +406,10 @@ Partial Public Class frmJobViewer
 		txtBackupEndTime.Text = GetValueOrBlank(Function() objRecord.EndTime)
 		txtBackupTimeTaken.Text = GetValueOrBlank(Function() Formatter.GetProcessingTimePrettyString(CLng((objRecord.EndTime - objRecord.StartTime).TotalMilliseconds)))
 
+		' The designer hides the parent job and message captions: they show only when there is
+		' one.
 		txtBackupParentJob.Text = GetValueOrBlank(Function() objRecord.ParentJobName)
-		If txtBackupParentJob.Text = "" Then txtBackupParentJob.Text = "None"
+		ShowSummaryRow(lblBackupParentJobName, txtBackupParentJob)
 
 		txtBackupTotalFiles.Text = GetValueOrBlank(Function() objRecord.TotalFiles)
 		txtBackupFilesProcessed.Text = GetValueOrBlank(Function() objRecord.FilesProcessed)
@@ -435,7 +437,14 @@ Partial Public Class frmJobViewer
 		End If
 
 		txtBackupMessage.Text = GetValueOrBlank(Function() objRecord.Message)
+		ShowSummaryRow(lblBackupMessageName, txtBackupMessage)
 
+	End Sub
+
+	Private Sub ShowSummaryRow(ByVal lblCaption As Label, ByVal txtValue As TextBox)
+		Dim blnShow As Boolean = (txtValue.Text <> "")
+		lblCaption.Visible = blnShow
+		txtValue.Visible = blnShow
 	End Sub
 
 	Private Sub FillReceiveSummary(ByVal objRecord As ReceiveRecords)
@@ -466,7 +475,8 @@ Partial Public Class frmJobViewer
 		txtBackupStartTime.Text = GetValueOrBlank(Function() objRecord.StartDate)
 		txtBackupEndTime.Text = GetValueOrBlank(Function() objRecord.EndDate)
 		txtBackupTimeTaken.Text = GetValueOrBlank(Function() Formatter.GetProcessingTimePrettyString(CLng((objRecord.EndDate - objRecord.StartDate).TotalMilliseconds)))
-		txtBackupParentJob.Text = "None"
+		txtBackupParentJob.Text = ""
+		ShowSummaryRow(lblBackupParentJobName, txtBackupParentJob)
 
 		txtBackupTotalFiles.Text = GetValueOrBlank(Function() objRecord.TotalFiles)
 		txtBackupFilesProcessed.Text = GetValueOrBlank(Function() objRecord.FilesProcessed)
@@ -481,6 +491,7 @@ Partial Public Class frmJobViewer
 
 		txtBackupDestination.Text = GetValueOrBlank(Function() objRecord.Location)
 		txtBackupMessage.Text = GetValueOrBlank(Function() objRecord.Message)
+		ShowSummaryRow(lblBackupMessageName, txtBackupMessage)
 
 	End Sub
 
