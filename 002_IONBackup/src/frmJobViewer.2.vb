@@ -220,6 +220,7 @@ Partial Public Class frmJobViewer
 			End If
 
 			If dlgSave.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+				' The report is opened in Notepad afterwards, which exists only on Windows.
 				SaveToTextFile(dlgSave.FileName, Environment.OSVersion.Platform <> PlatformID.Unix)
 			End If
 
