@@ -73,12 +73,13 @@ Partial Public Class frmJobViewer
 		m_strOTHER_ERROR = "Other Errors"
 
 		' Messages of a skipped file, matched against the Message of an index row to pick its
-		' group.
+		' group. Not found, not updated and excluded are the texts the engine's JobProcess
+		' writes.
 		m_strSOURCE_FILE_ACCESS_NOT_PERMITTED = "Access to the source file is not permitted"
 		m_strSOURCE_FILE_ALREADY_PROCESSED = "Source file was already processed"
 		m_strSOURCE_FILE_NOT_FOUND = "Source file could not be found"
-		m_strSOURCE_FILE_NOT_UPDATED = "Source file has not been updated"
-		m_strSOURCE_FILE_EXCLUDED = "Source file was excluded"
+		m_strSOURCE_FILE_NOT_UPDATED = "Source file has not changed since it was last backed up"
+		m_strSOURCE_FILE_EXCLUDED = "Excluded by rule"
 
 		' Nothing is loaded yet: only the awaiting page shows, and there is nothing to save.
 		ShowTabs(tabAwaiting)
