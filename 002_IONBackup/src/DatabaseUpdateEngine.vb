@@ -88,7 +88,8 @@ Public Class DatabaseUpdateEngine
     Private Shared Function AddMissingSchemaObjects(ByVal strUpdateName As String) As Boolean
         If Not File.Exists(BaseObj.GetDatabasePath()) Then Return False
 
-        Dim strSchemaPath As String = BaseObj.GetCurrentDirectory() & m_strSCHEMA_FILE_NAME
+        ' The schema file is shipped beside the engine, where BaseObj reads it to make a new database.
+        Dim strSchemaPath As String = Path.Combine(Path.GetDirectoryName(GetType(BaseObj).Assembly.Location), m_strSCHEMA_FILE_NAME)
         If Not File.Exists(strSchemaPath) Then
             g_objLogger.Log("Database mini-update " & strUpdateName & " skipped: schema file not found [" & strSchemaPath & "]", EventLogEntryType.Warning)
             Return False
