@@ -60,7 +60,7 @@ Partial Public Class frmWizardGUI
                 End If
                 .NamingConvention = m_strCONVENTION_JOBNAME
                 If chkJobNameAppendDate.Checked = True Then
-                    .NamingConvention = (m_strCONVENTION_JOBNAME & cboJobNamingConvention.Text)
+                    .NamingConvention = (m_strCONVENTION_JOBNAME & " " & cboJobNamingConvention.Text)
                 End If
             ElseIf enmJobType = Job.JobTypes.Transfer Then
                 .Type = Job.JobTypes.Transfer
