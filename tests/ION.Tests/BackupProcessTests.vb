@@ -1,0 +1,155 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports ION_Engine
+Imports Xunit
+
+''' <summary>
+''' The engine's backup job: a BackupProcess run through its own start method, on a made folder and
+''' the station database of the engine's working folder.
+''' </summary>
+Public Class BackupProcessTests
+
+    <Fact>
+    Public Sub ABackupZipsTheJobsFilesAndWritesItsRecordAndFileIndex()
+        Dim strRoot As String = MakeFolder()
+        Dim strSource As String = Path.Combine(strRoot, "data")
+        Directory.CreateDirectory(Path.Combine(strSource, "sub"))
+        File.WriteAllText(Path.Combine(strSource, "a.txt"), "first file")
+        File.WriteAllText(Path.Combine(strSource, "sub", "b.txt"), "second file")
+        File.WriteAllText(Path.Combine(strSource, "scratch.tmp"), "left out by the job's rule")
+        Dim objJob As BackupJob = MakeJob(strSource, Path.Combine(strRoot, "backups"), ".tmp")
+
+        Dim strOperation As String = RunBackup(objJob, GlobalSettings.LicenseStates.Licensed)
+
+        Dim objRecord As New BackupRecords
+        objRecord.SetFromFile(Path.Combine(strOperation, "BackupRecord.xml"))
+        Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
+        Assert.Equal(2, objRecord.FilesProcessed)
+
+        Dim objIndex As New BackupFilesIndex(Path.Combine(strOperation, "FileIndex.xml"), False)
+        Dim htRows As New Hashtable
+        For i As Integer = 0 To objIndex.Count - 1
+            objIndex.CurrentRowPosition = i
+            htRows(Path.GetFileName(objIndex.SourcePath)) = New Object() {objIndex.Status, objIndex.DestinationPath}
+        Next
+        Assert.Equal(3, htRows.Count)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose, CType(htRows("scratch.tmp"), Object())(0))
+        For Each strName As String In New String() {"a.txt", "b.txt"}
+            Dim objRow As Object() = CType(htRows(strName), Object())
+            Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, objRow(0))
+            ' Each file's archive sits at the index's destination path inside the operation folder.
+            Using objZip As ZipArchive = ZipFile.OpenRead(Path.Combine(strOperation, CStr(objRow(1)).TrimStart("\"c, "/"c)))
+                Using objReader As New StreamReader(objZip.Entries(0).Open())
+                    Assert.Equal(If(strName = "a.txt", "first file", "second file"), objReader.ReadToEnd())
+                End Using
+            End Using
+        Next
+        Assert.Empty(Directory.GetFiles(strOperation, "scratch.tmp*", SearchOption.AllDirectories))
+    End Sub
+
+    <Fact>
+    Public Sub AStationWithoutALicenceStopsTheBackupByErrorAndCopiesNothing()
+        Dim strRoot As String = MakeFolder()
+        Dim strSource As String = Path.Combine(strRoot, "data")
+        Directory.CreateDirectory(strSource)
+        File.WriteAllText(Path.Combine(strSource, "a.txt"), "first file")
+        Dim objJob As BackupJob = MakeJob(strSource, Path.Combine(strRoot, "backups"), "")
+
+        Dim strOperation As String = RunBackup(objJob, GlobalSettings.LicenseStates.Unlicensed)
+
+        ' The refused run keeps its record in the station database; no operation folder is made.
+        Dim objRecord As New BackupRecords
+        Assert.Equal(BaseObj.ReturnValue.Success, objRecord.SetToMostRecentRun(objJob.ID))
+        Assert.Equal(BackupRecords.JobRunStatuses.StoppedByError, objRecord.Status)
+        Assert.Contains("license", objRecord.Message)
+        Assert.False(Directory.Exists(strOperation))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the job as the engine does, with the station's licence in the given state (as the
+    ''' central server's reply records it), and returns its operation folder.
+    ''' </summary>
+    Private Shared Function RunBackup(ByVal objJob As BackupJob, ByVal enmLicence As GlobalSettings.LicenseStates) As String
+        Dim objSettings As New GlobalSettings
+        Dim enmWas As GlobalSettings.LicenseStates = objSettings.LicenseState
+        Dim enmTypeWas As GlobalSettings.LicenseTypes = objSettings.LicenseType
+        objSettings.LicenseState = enmLicence
+        objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
+        objSettings.Save()
+        Try
+            Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
+            objProcess.StartJobAsync()
+            Dim dteEnd As Date = Date.Now.AddSeconds(60)
+            Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
+                Threading.Thread.Sleep(100)
+            Loop
+            Assert.True(objProcess.IsFinished, "the backup did not end")
+        Finally
+            objSettings = New GlobalSettings
+            objSettings.LicenseState = enmWas
+            objSettings.LicenseType = enmTypeWas
+            objSettings.Save()
+        End Try
+        Return Path.Combine(objJob.Destination, objJob.Name)
+    End Function
+
+    ''' <summary>
+    ''' A full backup job that zips one folder with its subfolders into an operation folder named
+    ''' after the job, leaving out names that end as given.
+    ''' </summary>
+    Private Shared Function MakeJob(ByVal strSource As String, ByVal strDestination As String, ByVal strExcludeEnding As String) As BackupJob
+        Dim strName As String = "Backup " & Guid.NewGuid().ToString("N")
+        Dim objJob As New BackupJob
+        objJob.Add()
+        With objJob
+            .Name = strName
+            .Description = ""
+            .Type = Job.JobTypes.Backup
+            .Status = Job.JobStatuses.Active
+            .BackupType = Job.BackupTypes.Full
+            .Destination = strDestination
+            .NamingConvention = "[Job Name]"
+            .OutputFileType = MessageTranslator.OutputFileTypes.Zip
+            .ProcessType = Job.ProcessTypes.Overwrite
+            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
+            .Encryption = Dart.PowerTCP.Zip.Encryption.None
+            .Password = ""
+            .VerificationMode = Job.VerificationModes.Off
+            .PurgeRule = Job.PurgeRules.None
+            .PurgeValue = 0
+            .PowerOption = Job.PowerOptions.None
+            .ProcessPriority = Threading.ThreadPriority.Normal
+            .Monitored = Job.MonitorFlags.NotMonitored
+            .SkipIONFiles = True
+            .Scheduled = False
+            .RunNow = False
+            .LastRan = Date.Now
+        End With
+        objJob.Save()
+
+        Dim objFiles As New JobFiles
+        objFiles.Add()
+        objFiles.JobID = objJob.ID
+        objFiles.Path = strSource
+        objFiles.IncludeSubFolders = True
+        objFiles.Status = JobFiles.JobFileStatus.Included
+        objFiles.Save()
+
+        If strExcludeEnding <> "" Then
+            Dim objRules As New JobExcludeRules
+            objRules.Add()
+            objRules.JobID = objJob.ID
+            objRules.Rule = JobExcludeRules.JobFilterRules.EndsWith
+            objRules.Value = strExcludeEnding
+            objRules.Save()
+        End If
+        Return objJob
+    End Function
+
+    Private Shared Function MakeFolder() As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "ion-backup-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        Return strFolder
+    End Function
+
+End Class
