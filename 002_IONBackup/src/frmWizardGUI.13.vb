@@ -29,8 +29,8 @@ Partial Public Class frmWizardGUI
                     ' first.
                     If blnFileExists Then System.IO.File.Delete(strCurrentDir & "Dart.PowerTCP.Zip.dll")
                     System.IO.File.Move(strCurrentDir & "Dart.PowerTCP.Zip.dl_", strCurrentDir & "Dart.PowerTCP.Zip.dll")
-                    modGlobals.g_objLogger.Log("Dart Zip DLL updated to 2.0.1.0", ION_Logic.PublicEnums.Logger.EventCategory.GeneralDebugInfo, _
-                                                                         ION_Logic.PublicEnums.Logger.EventID.GeneralInfo, System.Diagnostics.EventLogEntryType.Information)
+                    modGlobals.g_objLogger.Log("Dart Zip DLL updated to 2.0.1.0", Logger.EventCategory.GeneralDebugInfo, _
+                                                                         Logger.EventID.GeneralInfo, System.Diagnostics.EventLogEntryType.Information)
                 End If
             Catch ex As Exception
                 ' A failed swap is logged and shown, but startup goes on with whatever DLL is
