@@ -85,6 +85,36 @@ Public Class Outlook
         Return lstPaths
     End Function
 
+    ''' <summary>
+    ''' Raised by BeginGetOutlookFilePaths, on its worker thread, with the stores it found.
+    ''' </summary>
+    Public Event OutlookStorePathsRetrieved(ByVal arlStores As ArrayList)
+
+    ''' <summary>
+    ''' Raised by BeginGetOutlookFilePaths, on its worker thread, when the search failed.
+    ''' </summary>
+    Public Event OutlookStorePathsRetrieveError(ByVal strError As String)
+
+    ''' <summary>
+    ''' GetOutlookFilePaths on a worker thread: returns at once and hands the list on through
+    ''' OutlookStorePathsRetrieved (or the error through OutlookStorePathsRetrieveError).
+    ''' </summary>
+    Public Sub BeginGetOutlookFilePaths(ByVal blnOnlyPSTs As Boolean)
+        Dim thdSearch As New Threading.Thread(
+            Sub()
+                Dim arlStores As ArrayList
+                Try
+                    arlStores = GetOutlookFilePaths(blnOnlyPSTs)
+                Catch ex As Exception
+                    RaiseEvent OutlookStorePathsRetrieveError(ex.Message)
+                    Return
+                End Try
+                RaiseEvent OutlookStorePathsRetrieved(arlStores)
+            End Sub)
+        thdSearch.IsBackground = True
+        thdSearch.Start()
+    End Sub
+
     Private Shared Function SafeGetFiles(ByVal strFolder As String, ByVal strPattern As String, ByVal enmOption As SearchOption) As String()
         Try
             Return Directory.GetFiles(strFolder, strPattern, enmOption)
