@@ -22,6 +22,10 @@ Public Class TransferRestoreProcess
         Version = 2
     End Enum
 
+    Private m_rmsTalroTix As RemoteStation
+    Private m_intJobID As Integer = 0
+    Private m_strJobName As String = ""
+    Private m_objLocalStation As LocalStation
     Private m_rmsProvider As RemoteStation
     Private m_enmRestoreType As TransferRestoreTypes = TransferRestoreTypes.Transfer
     Private m_intRestoreID As Integer = 0
@@ -35,7 +39,14 @@ Public Class TransferRestoreProcess
     Private m_intFilesWritten As Integer = 0
     Private m_intFilesExpected As Integer = 0
 
-    Friend Sub New()
+    ''' <summary>
+    ''' The connection to the other station is made through objLocalStation, the engine's own. The
+    ''' central server is told when a restore of a transfer starts and ends; the client hears of
+    ''' its end from the engine, which handles the station's completion and error notices.
+    ''' </summary>
+    Friend Sub New(ByVal rmsIONclient As RemoteStation, ByVal rmsTalroTix As RemoteStation, ByVal objLocalStation As LocalStation)
+        m_rmsTalroTix = rmsTalroTix
+        m_objLocalStation = objLocalStation
     End Sub
 
 #Region "Properties"
@@ -67,6 +78,16 @@ Public Class TransferRestoreProcess
     End Property
 #End Region
 
+#Region "Stop"
+    ''' <summary>
+    ''' Stop asked for by the user: no more chunks are written and the restore record is closed as
+    ''' stopped by the user.
+    ''' </summary>
+    Friend Sub StopJob()
+        m_blnStopRequested = True
+    End Sub
+#End Region
+
 #Region "Chunks from the engine"
     Friend Sub AddRemoteFileChunkMessage(ByVal stcChunk As MessageTranslator.rsRemoteRestoreFileChunk)
         SyncLock m_queChunks
@@ -85,9 +106,9 @@ Public Class TransferRestoreProcess
     ''' <summary>
     ''' Asks the station that received the transfer (backup record intOperationID) for the chosen
     ''' files and restores them to their own paths, or below strRestoreLocation when it is given.
-    ''' Returns the restore ID at once; the files arrive in the background.
+    ''' Returns once the request is sent; the files arrive in the background.
     ''' </summary>
-    Friend Function StartRestoreOfTransfer(ByVal objLocalStation As LocalStation, ByVal stcRequest As MessageTranslator.rsRestoreOfTransferInitiationRequest) As Integer
+    Friend Sub StartRestoreOfTransfer(ByVal stcRequest As MessageTranslator.rsRestoreOfTransferInitiationRequest)
         m_enmRestoreType = TransferRestoreTypes.Transfer
         m_strRestoreLocation = If(stcRequest.strRestoreLocation, "")
         Dim stcFiles As MessageTranslator.RestoreFileInfo() = If(stcRequest.stcFilesToBeRestored, New MessageTranslator.RestoreFileInfo() {})
@@ -108,30 +129,32 @@ Public Class TransferRestoreProcess
             .Save()
         End With
         m_intRestoreID = m_objRestoreRecord.ID
+        m_intJobID = objRecord.JobID
+        m_strJobName = objRecord.JobName
 
         Try
-            ConnectToProvider(objLocalStation, objRecord)
+            ConnectToProvider(objRecord)
             Dim objSettings As New GlobalSettings
             m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreInitiationRequest(objSettings.UserGivenStationName, objRecord.JobName, stcRequest.intOperationID, m_intRestoreID, stcFiles))
+            NotifyServer(MessageTranslator.CreateTransferRestoreInitiatedNotification(m_intJobID, m_intRestoreID, Date.Now, m_strJobName, m_intFilesExpected, objRecord.TotalBytes), MessageTranslator.EventTypes.TransferRestoreInitiated)
         Catch ex As Exception
             CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByError, ex.Message)
             m_blnIsFinished = True
             Throw
         End Try
         StartWriting()
-        Return m_intRestoreID
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Asks the station that received the transfer (backup record intOperationID) for one file
     ''' version and writes it to strRestoreLocation (the full path the station sends back).
     ''' </summary>
-    Friend Sub StartRestoreOfVersion(ByVal objLocalStation As LocalStation, ByVal intOperationID As Integer, ByVal intVersionID As Integer, ByVal strRestoreLocation As String)
+    Friend Sub StartRestoreOfVersion(ByVal intOperationID As Integer, ByVal intVersionID As Integer, ByVal strRestoreLocation As String)
         m_enmRestoreType = TransferRestoreTypes.Version
         m_intRestoreID = 0
         m_intFilesExpected = 1
         Try
-            ConnectToProvider(objLocalStation, GetTransferRecord(intOperationID))
+            ConnectToProvider(GetTransferRecord(intOperationID))
             m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreFileRequest(intOperationID, intVersionID, strRestoreLocation))
         Catch
             m_blnIsFinished = True
@@ -150,8 +173,8 @@ Public Class TransferRestoreProcess
     ''' Connects to the station the transfer went to, at the address its transfer job's connect
     ''' type names, waiting up to the communication timeout.
     ''' </summary>
-    Private Sub ConnectToProvider(ByVal objLocalStation As LocalStation, ByVal objRecord As BackupRecords)
-        If objLocalStation Is Nothing Then Throw New Exception("Cannot restore because the engine is not listening")
+    Private Sub ConnectToProvider(ByVal objRecord As BackupRecords)
+        If m_objLocalStation Is Nothing Then Throw New Exception("Cannot restore because the engine is not listening")
         Dim objStation As New StoredStations
         If objStation.SetByID(objRecord.DestinationStationID) <> BaseObj.ReturnValue.Success Then Throw New Exception("Cannot find the station that holds the transfer [ID=" & objRecord.DestinationStationID & "]")
         Dim objJob As New TransferJob(objRecord.JobID)
@@ -161,7 +184,7 @@ Public Class TransferRestoreProcess
             If objJob.OffSiteConnectType = Job.OffSiteConnectTypes.AlternateIP Then strAddress = objStation.AlternateIPAddress
         End If
         Dim objSettings As New GlobalSettings
-        m_rmsProvider = objLocalStation.CreateRemoteStation(strAddress.Trim, objStation.Port, objSettings.SendBufferSize, objSettings.ReceiveBufferSize)
+        m_rmsProvider = m_objLocalStation.CreateRemoteStation(strAddress.Trim, objStation.Port, objSettings.SendBufferSize, objSettings.ReceiveBufferSize)
         m_rmsProvider.Connect()
         Dim intTimeout As Integer = New EssentialSettings().CommTimeout
         If intTimeout <= 0 Then intTimeout = 7
@@ -210,10 +233,13 @@ Public Class TransferRestoreProcess
             If m_enmRestoreType = TransferRestoreTypes.Transfer Then
                 If strError <> "" Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByError, strError)
+                    NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByErrorNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now, strError), MessageTranslator.EventTypes.TransferRestoreStoppedByError)
                 ElseIf m_blnStopRequested Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByUser, "")
+                    NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByUserNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreStoppedByUser)
                 ElseIf m_intFilesWritten >= m_intFilesExpected Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.Completed, "")
+                    NotifyServer(MessageTranslator.CreateTransferRestoreCompletedNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreCompleted)
                 End If
             End If
             If m_rmsProvider IsNot Nothing AndAlso m_rmsProvider.Connected Then m_rmsProvider.Disconnect()
@@ -272,6 +298,20 @@ Public Class TransferRestoreProcess
             fs.Write(bytData, 0, bytData.Length)
         End Using
         If intChunk >= intTotal Then m_intFilesWritten += 1
+    End Sub
+
+    ''' <summary>
+    ''' Queues a notice for the central server as a transmission awaiting confirmation and sends
+    ''' it when connected. Failures are logged only.
+    ''' </summary>
+    Private Sub NotifyServer(ByVal strMessage As String, ByVal enmType As MessageTranslator.EventTypes)
+        Try
+            If m_rmsTalroTix Is Nothing Then Return
+            Dim objEventXmit As EventTransmissions = EventTransmissions.CreateEventTransmission(m_rmsTalroTix.IPAddress, strMessage, enmType, EventTransmissions.TransmissionStatuses.ConfirmPending)
+            If m_rmsTalroTix.Connected Then m_rmsTalroTix.SendMessage(strMessage, objEventXmit.ID, objEventXmit.CreateDate)
+        Catch ex As Exception
+            g_objLogger.Log(ex, "Error sending restore notice to main server")
+        End Try
     End Sub
 
     Private Sub CloseRestoreRecord(ByVal enmStatus As RestoreRecords.RestoreRecordStatuses, ByVal strMessage As String)
