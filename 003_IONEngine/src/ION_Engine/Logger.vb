@@ -85,6 +85,12 @@ Public Class Logger
     ''' <summary>
     ''' The log file: the name of the running program with .log, in the working folder.
     ''' </summary>
+    Friend ReadOnly Property LogFilePath() As String
+        Get
+            Return GetLogPath()
+        End Get
+    End Property
+
     Private Function GetLogPath() As String
         If m_strLogPath Is Nothing Then
             Dim strName As String = "ION"
