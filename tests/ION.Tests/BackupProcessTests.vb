@@ -1,17 +1,25 @@
 Imports System.IO
 Imports System.IO.Compression
 Imports ION_Engine
+Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
-''' The engine's backup job: a BackupProcess run through its own start method, on a made folder and
-''' the station database of the engine's working folder.
+''' The engine's backup job: a BackupProcess run through its own start method, on a made folder. Each
+''' test has its own working folder, and so its own station database.
 ''' </summary>
 Public Class BackupProcessTests
+    Implements IDisposable
+
+    Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_objWorkingFolder.Dispose()
+    End Sub
 
     <Fact>
     Public Sub ABackupZipsTheJobsFilesAndWritesItsRecordAndFileIndex()
-        Dim strRoot As String = MakeFolder()
+        Dim strRoot As String = m_objWorkingFolder.Folder
         Dim strSource As String = Path.Combine(strRoot, "data")
         Directory.CreateDirectory(Path.Combine(strSource, "sub"))
         File.WriteAllText(Path.Combine(strSource, "a.txt"), "first file")
@@ -49,7 +57,7 @@ Public Class BackupProcessTests
 
     <Fact>
     Public Sub AStationWithoutALicenceStopsTheBackupByErrorAndCopiesNothing()
-        Dim strRoot As String = MakeFolder()
+        Dim strRoot As String = m_objWorkingFolder.Folder
         Dim strSource As String = Path.Combine(strRoot, "data")
         Directory.CreateDirectory(strSource)
         File.WriteAllText(Path.Combine(strSource, "a.txt"), "first file")
@@ -71,25 +79,17 @@ Public Class BackupProcessTests
     ''' </summary>
     Private Shared Function RunBackup(ByVal objJob As BackupJob, ByVal enmLicence As GlobalSettings.LicenseStates) As String
         Dim objSettings As New GlobalSettings
-        Dim enmWas As GlobalSettings.LicenseStates = objSettings.LicenseState
-        Dim enmTypeWas As GlobalSettings.LicenseTypes = objSettings.LicenseType
         objSettings.LicenseState = enmLicence
         objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
         objSettings.Save()
-        Try
-            Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
-            objProcess.StartJobAsync()
-            Dim dteEnd As Date = Date.Now.AddSeconds(60)
-            Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
-                Threading.Thread.Sleep(100)
-            Loop
-            Assert.True(objProcess.IsFinished, "the backup did not end")
-        Finally
-            objSettings = New GlobalSettings
-            objSettings.LicenseState = enmWas
-            objSettings.LicenseType = enmTypeWas
-            objSettings.Save()
-        End Try
+
+        Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
+        objProcess.StartJobAsync()
+        Dim dteEnd As Date = Date.Now.AddSeconds(60)
+        Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(objProcess.IsFinished, "the backup did not end")
         Return Path.Combine(objJob.Destination, objJob.Name)
     End Function
 
@@ -98,7 +98,7 @@ Public Class BackupProcessTests
     ''' after the job, leaving out names that end as given.
     ''' </summary>
     Private Shared Function MakeJob(ByVal strSource As String, ByVal strDestination As String, ByVal strExcludeEnding As String) As BackupJob
-        Dim strName As String = "Backup " & Guid.NewGuid().ToString("N")
+        Dim strName As String = "Nightly"
         Dim objJob As New BackupJob
         objJob.Add()
         With objJob
@@ -146,10 +146,44 @@ Public Class BackupProcessTests
         Return objJob
     End Function
 
-    Private Shared Function MakeFolder() As String
-        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "ion-backup-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strFolder)
-        Return strFolder
-    End Function
+End Class
+
+''' <summary>
+''' A new temp folder as the engine's working folder (its WorkingPath setting) while a test runs,
+''' so the test gets a station database of its own; the setting is put back and the folder deleted
+''' after.
+''' </summary>
+Friend NotInheritable Class EngineWorkingFolder
+    Implements IDisposable
+
+    Private Const m_strWORKING_PATH_KEY As String = "SOFTWARE\EXAMPLE VENDOR\ION"
+    Private Const m_strWORKING_PATH_VALUE As String = "WorkingPath"
+
+    Private ReadOnly m_objPreviousWorkingPath As Object
+
+    Friend ReadOnly Property Folder As String
+
+    Friend Sub New()
+        Folder = Path.Combine(Path.GetTempPath(), "ion-engine-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strWORKING_PATH_KEY)
+            m_objPreviousWorkingPath = objKey.GetValue(m_strWORKING_PATH_VALUE)
+            objKey.SetValue(m_strWORKING_PATH_VALUE, Folder)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strWORKING_PATH_KEY)
+            If m_objPreviousWorkingPath Is Nothing Then
+                objKey.DeleteValue(m_strWORKING_PATH_VALUE, False)
+            Else
+                objKey.SetValue(m_strWORKING_PATH_VALUE, m_objPreviousWorkingPath)
+            End If
+        End Using
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
 
 End Class

@@ -9,10 +9,17 @@ Imports Xunit
 ''' over a real connection, which here is a listening station played by the test.
 ''' </summary>
 Public Class TransferProcessTests
+    Implements IDisposable
+
+    Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_objWorkingFolder.Dispose()
+    End Sub
 
     <Fact>
     Public Sub ATransferSendsEachFileInChunksAndEndsWithTheCompletion()
-        Dim strSource As String = Path.Combine(Path.GetTempPath(), "ion-transfer-" & Guid.NewGuid().ToString("N"))
+        Dim strSource As String = Path.Combine(m_objWorkingFolder.Folder, "data")
         Directory.CreateDirectory(strSource)
         Dim bytBig(2500000) As Byte
         Call New Random(3).NextBytes(bytBig)
@@ -29,7 +36,6 @@ Public Class TransferProcessTests
         Dim objSender As New LocalStation(IPAddress.Loopback, 0, 3, 65536, 65536, Nothing)
 
         Dim objSettings As New GlobalSettings
-        Dim blnCouldSend As Boolean = objSettings.CanSend
         objSettings.CanSend = True
         objSettings.Save()
         Try
@@ -85,9 +91,6 @@ Public Class TransferProcessTests
             Assert.Equal(2, objRecord.FilesProcessed)
         Finally
             objReceiver.StopListening()
-            objSettings = New GlobalSettings
-            objSettings.CanSend = blnCouldSend
-            objSettings.Save()
         End Try
     End Sub
 
@@ -95,14 +98,14 @@ Public Class TransferProcessTests
     Private Shared Function MakeTransferJob(ByVal strSource As String, ByVal intPort As Integer) As Job
         Dim objStation As New StoredStations
         objStation.Add()
-        objStation.ID = New Random().Next(100000, Integer.MaxValue)
+        objStation.ID = 2
         objStation.Name = "Receiving station"
         objStation.ExternalIP = "127.0.0.1"
         objStation.Port = intPort
         objStation.Status = StoredStations.RemoteStationStatuses.Online
         objStation.Save()
 
-        Dim strName As String = "Transfer " & Guid.NewGuid().ToString("N")
+        Dim strName As String = "Offsite"
         Dim objJob As New Job
         objJob.Add()
         With objJob
