@@ -526,20 +526,30 @@ Public Class JobProcess
 
     ''' <summary>
     ''' A path that is taken gets " (2)", " (3)" … before its extension until it is free:
-    ''' C:\b\a.txt gives C:\b\a (2).txt when a.txt exists.
+    ''' C:\b\a.txt gives C:\b\a (2).txt when a.txt exists. A folder path keeps its whole name and
+    ''' its closing separator: C:\t\Daily\ gives C:\t\Daily (2)\.
     ''' </summary>
     Friend Shared Function AdjustNameToBeUniqueIfPathAlreadyExists(ByVal strPath As String) As String
         If Not File.Exists(strPath) AndAlso Not Directory.Exists(strPath) Then Return strPath
+        Dim strEnd As String = ""
+        If strPath.EndsWith("\") OrElse strPath.EndsWith("/") Then
+            strEnd = strPath.Substring(strPath.Length - 1)
+            strPath = strPath.Substring(0, strPath.Length - 1)
+        End If
         Dim strFolder As String = Path.GetDirectoryName(strPath)
-        Dim strName As String = Path.GetFileNameWithoutExtension(strPath)
-        Dim strExtension As String = Path.GetExtension(strPath)
+        Dim strName As String = Path.GetFileName(strPath)
+        Dim strExtension As String = ""
+        If Not Directory.Exists(strPath) Then
+            strName = Path.GetFileNameWithoutExtension(strPath)
+            strExtension = Path.GetExtension(strPath)
+        End If
         Dim intNumber As Integer = 2
         Dim strCandidate As String
         Do
             strCandidate = Path.Combine(strFolder, strName & " (" & intNumber.ToString & ")" & strExtension)
             intNumber += 1
         Loop While File.Exists(strCandidate) OrElse Directory.Exists(strCandidate)
-        Return strCandidate
+        Return strCandidate & strEnd
     End Function
 
     ''' <summary>
