@@ -39,6 +39,8 @@ Public Class EngineDataTests
             Else
                 objKey.SetValue(m_strWORKING_PATH_VALUE, m_objPreviousWorkingPath)
             End If
+            ' Mono writes its registry to disk a few seconds later; the programs other tests start read it.
+            objKey.Flush()
         End Using
         Try
             Directory.Delete(m_strFolder, True)
@@ -88,6 +90,41 @@ Public Class EngineDataTests
         Assert.Equal(1, objReadRules.Count)
         Assert.Equal(".tmp", objReadRules.Value)
         Assert.Equal(JobExcludeRules.JobFilterRules.EndsWith, objReadRules.Rule)
+    End Sub
+
+    <Fact>
+    Public Sub AChangeSetThatCameAsAnUpdateRequestIsWrittenRowByRowAndAnswersTheNewAutoNumber()
+        Dim objStored As New JobExcludeRules
+        For Each strValue As String In New String() {"old", "gone"}
+            objStored.Add()
+            objStored.JobID = 5
+            objStored.Rule = JobExcludeRules.JobFilterRules.Contains
+            objStored.Value = strValue
+        Next
+        objStored.Save()
+
+        ' A client's changes: one rule changed, one deleted, one added; sent as a dbUpdateRequest.
+        Dim objClient As New JobExcludeRules(5, Nothing)
+        objClient.CurrentRowPosition = 0
+        objClient.Value = "changed"
+        objClient.DataTable.Rows(1).Delete()
+        objClient.Add()
+        objClient.JobID = 5
+        objClient.Rule = JobExcludeRules.JobFilterRules.StartsWith
+        objClient.Value = "added"
+        Dim dstChanges As New DataSet("TalroTix")
+        dstChanges.Tables.Add(objClient.DataTable.GetChanges())
+        Dim strRequest As String = MessageTranslator.CreateUpdateRequest(dstChanges)
+
+        ' The engine's side (ION_Engine.HandleUpdateRequest).
+        Dim intLastAutoNumber As Integer = New BaseObj("", "", "", Nothing).Update(MessageTranslator.GetUpdateRequest(strRequest))
+
+        Dim objRead As New JobExcludeRules(5, Nothing)
+        Assert.Equal(2, objRead.Count)
+        Assert.Equal("changed", objRead.Value)
+        objRead.CurrentRowPosition = 1
+        Assert.Equal("added", objRead.Value)
+        Assert.Equal(objRead.ID, intLastAutoNumber)
     End Sub
 
     <Fact>

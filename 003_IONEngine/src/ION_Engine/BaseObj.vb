@@ -1,5 +1,4 @@
 Imports System.Data
-Imports System.Data.Common
 Imports System.Threading
 Imports Microsoft.Win32
 Imports Mono.Data.Sqlite
@@ -26,11 +25,12 @@ Namespace ION_Engine
         Private Const m_intDEFAULT_REPLY_TIMEOUT As Integer = 7
 
         ''' <summary>
-        ''' Success is 0 and Failed is 1; callers only compare with the names.
+        ''' The numbers of the XML sibling Index.ReturnValue: a function that ends without a Return reads
+        ''' as Failed.
         ''' </summary>
         Public Enum ReturnValue
-            Success = 0
-            Failed = 1
+            Success = 1
+            Failed = 0
         End Enum
 
         Private m_strTableName As String
