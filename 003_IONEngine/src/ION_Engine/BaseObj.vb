@@ -686,7 +686,8 @@ Namespace ION_Engine
 
             Dim dteStart As Date = Date.Now
             Do Until m_colMessageReplies.Contains(enmReplyType, intTransmissionID)
-                Application.DoEvents()
+                ' On a thread with a message loop (the client's window) the reply is handed over through it.
+                If Application.MessageLoop Then Application.DoEvents()
                 Thread.Sleep(10)
                 If Date.Now.Subtract(dteStart).TotalSeconds > m_intReplyTimeout Then Return Nothing
             Loop
