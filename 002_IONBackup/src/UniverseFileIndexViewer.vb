@@ -8,7 +8,6 @@ Option Explicit On
 ''' </summary>
 Public Class UniverseFileIndexViewer
 
-    Friend Event CheckBoxStateChanged(ByRef nod As TreeNode, ByVal enmCheckState As CheckBoxStates)
     ''' <summary>
     ''' Raised after every rebuild of the checked collection, with the total original size of the
     ''' checked files and their count.
@@ -34,10 +33,8 @@ Public Class UniverseFileIndexViewer
         Friend enmCheckState As CheckBoxStates
         Friend blnIsFile As Boolean
         Friend strPath As String
-        Friend strSourcePath As String
         Friend intFileID As Integer
         Friend lngSize As Long
-        Friend dteLastModified As Date
     End Structure
 
     Public Property CheckedNodes() As Collection
@@ -46,15 +43,6 @@ Public Class UniverseFileIndexViewer
         End Get
         Private Set(ByVal value As Collection)
             m_colCheckedNodes = value
-        End Set
-    End Property
-
-    Public Property SizeOfSelectedItems() As Long
-        Get
-            Return m_lngSizeOfSelectedNodes
-        End Get
-        Private Set(ByVal value As Long)
-            m_lngSizeOfSelectedNodes = value
         End Set
     End Property
 
@@ -99,7 +87,7 @@ Public Class UniverseFileIndexViewer
                 blnRestorable = objFileIndex.Status = BackupFilesIndex.FileIndexStatuses.BackedUp OrElse _
                     (objFileIndex.Status = BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose AndAlso File.Exists(strBackupPath))
 
-                AddFile(objFileIndex.SourcePath, strBackupPath, objFileIndex.ID, objFileIndex.SourceSize, objFileIndex.LastModifedDate, blnRestorable)
+                AddFile(objFileIndex.SourcePath, strBackupPath, objFileIndex.ID, objFileIndex.SourceSize, blnRestorable)
             Next
 
             UpdateFolderStates(Nodes)
@@ -125,7 +113,7 @@ Public Class UniverseFileIndexViewer
 
             For x As Integer = 0 To objFiles.Count - 1
                 objFiles.CurrentRowPosition = x
-                AddFile(objFiles.SourcePath, objFiles.SourcePath, objFiles.ID, objFiles.SourceFileSize, objFiles.LastModified, _
+                AddFile(objFiles.SourcePath, objFiles.SourcePath, objFiles.ID, objFiles.SourceFileSize, _
                         objFiles.Status = TransferFileRecordVersions.FileRecordStatuses.BackedUp)
             Next
 
@@ -141,10 +129,12 @@ Public Class UniverseFileIndexViewer
     ''' Adds a file under the folders of its original path, made as needed: "C:\Data\a.txt" goes
     ''' under "C:\" and "Data", "/home/a.txt" under "/" and "home". A repeated path is added once.
     ''' </summary>
-    Private Sub AddFile(ByVal strSourcePath As String, ByVal strPath As String, ByVal intFileID As Integer, ByVal lngSize As Long, ByVal dteLastModified As Date, ByVal blnRestorable As Boolean)
+    Private Sub AddFile(ByVal strSourcePath As String, ByVal strPath As String, ByVal intFileID As Integer, ByVal lngSize As Long, ByVal blnRestorable As Boolean)
         Dim colParent As TreeNodeCollection = Nodes
         Dim strKey As String
         Dim aryParts() As String = strSourcePath.Split(New Char() {"\"c, "/"c}, StringSplitOptions.RemoveEmptyEntries)
+        ' Folder keys use the separator the path starts with.
+        Dim strSeparator As String = If(strSourcePath.StartsWith("/"), "/", "\")
         Dim objNI As NodeInfo
         Dim nodFile As TreeNode
 
@@ -169,11 +159,11 @@ Public Class UniverseFileIndexViewer
         End If
 
         For intPart As Integer = 0 To aryParts.Length - 2
-            strKey = strKey & aryParts(intPart) & "\"
+            strKey = strKey & aryParts(intPart) & strSeparator
             colParent = GetFolderNode(colParent, strKey, aryParts(intPart)).Nodes
         Next
 
-        If colParent.ContainsKey(strSourcePath) Then
+        If FindChild(colParent, strSourcePath) IsNot Nothing Then
             Exit Sub
         End If
 
@@ -184,10 +174,8 @@ Public Class UniverseFileIndexViewer
         End If
         objNI.blnIsFile = True
         objNI.strPath = strPath
-        objNI.strSourcePath = strSourcePath
         objNI.intFileID = intFileID
         objNI.lngSize = lngSize
-        objNI.dteLastModified = dteLastModified
 
         nodFile = New TreeNode(aryParts(aryParts.Length - 1))
         nodFile.Name = strSourcePath
@@ -205,13 +193,13 @@ Public Class UniverseFileIndexViewer
         Dim objNI As NodeInfo
         Dim nodFolder As TreeNode
 
-        If colParent.ContainsKey(strKey) Then
-            Return colParent(strKey)
+        nodFolder = FindChild(colParent, strKey)
+        If nodFolder IsNot Nothing Then
+            Return nodFolder
         End If
 
         objNI.enmCheckState = CheckBoxStates.Unchecked
         objNI.strPath = strKey
-        objNI.strSourcePath = strKey
         nodFolder = New TreeNode(strText)
         nodFolder.Name = strKey
         nodFolder.ImageKey = "Folder"
@@ -243,6 +231,17 @@ Public Class UniverseFileIndexViewer
             If nodChild.ForeColor <> Color.Red Then Return False
         Next
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Names are compared with their case, as TreeNodeCollection's own key lookup would join
+    ''' "a.txt" and "A.txt", which are two files on Linux.
+    ''' </summary>
+    Private Shared Function FindChild(ByVal colNodes As TreeNodeCollection, ByVal strName As String) As TreeNode
+        For Each nod As TreeNode In colNodes
+            If String.Equals(nod.Name, strName, StringComparison.Ordinal) Then Return nod
+        Next
+        Return Nothing
     End Function
 
     Private Shared Function CreateFileImage() As Bitmap
@@ -372,7 +371,7 @@ Public Class UniverseFileIndexViewer
     ''' <summary>
     ''' Any state other than Checked, Indeterminate or Unchecked throws.
     ''' </summary>
-    Friend Sub SetCheckState(ByRef nodTreeView As TreeNode, ByVal enmCheckState As CheckBoxStates)
+    Private Sub SetCheckState(ByRef nodTreeView As TreeNode, ByVal enmCheckState As CheckBoxStates)
         Dim objNI As New NodeInfo
 
         If nodTreeView.Tag Is Nothing = False Then
@@ -390,10 +389,6 @@ Public Class UniverseFileIndexViewer
             Case Else
                 Throw New Exception("Can't determine check box state")
         End Select
-
-        ' The event is raised before the new state is saved to Tag, so a handler that reads the
-        ' node's Tag still sees the previous state.
-        RaiseEvent CheckBoxStateChanged(nodTreeView, enmCheckState)
 
         nodTreeView.Tag = objNI
     End Sub
@@ -420,7 +415,7 @@ Public Class UniverseFileIndexViewer
     Private Sub RebuildCheckedNodeCollection()
         Dim colCheckedNodes As New Collection
 
-        SizeOfSelectedItems = 0
+        m_lngSizeOfSelectedNodes = 0
         AddCheckedFiles(colCheckedNodes, Nodes)
         CheckedNodes = colCheckedNodes
 
@@ -437,9 +432,10 @@ Public Class UniverseFileIndexViewer
         For Each nod As TreeNode In colNodes
             objNI = DirectCast(nod.Tag, NodeInfo)
             If objNI.blnIsFile = True Then
-                If objNI.enmCheckState = CheckBoxStates.Checked AndAlso colCheckedNodes.Contains(nod.Name) = False Then
-                    SizeOfSelectedItems += objNI.lngSize
-                    colCheckedNodes.Add(nod, nod.Name)
+                ' No key: Collection keys ignore case, and each file is in the tree once.
+                If objNI.enmCheckState = CheckBoxStates.Checked Then
+                    m_lngSizeOfSelectedNodes += objNI.lngSize
+                    colCheckedNodes.Add(nod)
                 End If
             ElseIf objNI.enmCheckState <> CheckBoxStates.Unchecked Then
                 AddCheckedFiles(colCheckedNodes, nod.Nodes)

@@ -52,6 +52,8 @@ Public Class UniverseOffsiteFileViewer
         Dim colParent As TreeNodeCollection = Nodes
         Dim strKey As String
         Dim aryParts() As String = strSourcePath.Split(New Char() {"\"c, "/"c}, StringSplitOptions.RemoveEmptyEntries)
+        ' Folder keys use the separator the path starts with.
+        Dim strSeparator As String = If(strSourcePath.StartsWith("/"), "/", "\")
         Dim objNI As NodeInfo
         Dim nodFile As TreeNode
 
@@ -76,11 +78,11 @@ Public Class UniverseOffsiteFileViewer
         End If
 
         For intPart As Integer = 0 To aryParts.Length - 2
-            strKey = strKey & aryParts(intPart) & "\"
+            strKey = strKey & aryParts(intPart) & strSeparator
             colParent = GetFolderNode(colParent, strKey, aryParts(intPart)).Nodes
         Next
 
-        If colParent.ContainsKey(strSourcePath) Then
+        If FindChild(colParent, strSourcePath) IsNot Nothing Then
             Exit Sub
         End If
 
@@ -95,10 +97,22 @@ Public Class UniverseOffsiteFileViewer
     End Sub
 
     Private Shared Function GetFolderNode(ByVal colParent As TreeNodeCollection, ByVal strKey As String, ByVal strText As String) As TreeNode
-        If colParent.ContainsKey(strKey) Then
-            Return colParent(strKey)
+        Dim nodFolder As TreeNode = FindChild(colParent, strKey)
+        If nodFolder IsNot Nothing Then
+            Return nodFolder
         End If
         Return colParent.Add(strKey, strText, "Folder", "Folder")
+    End Function
+
+    ''' <summary>
+    ''' Names are compared with their case, as TreeNodeCollection's own key lookup would join
+    ''' "a.txt" and "A.txt", which are two files on Linux.
+    ''' </summary>
+    Private Shared Function FindChild(ByVal colNodes As TreeNodeCollection, ByVal strName As String) As TreeNode
+        For Each nod As TreeNode In colNodes
+            If String.Equals(nod.Name, strName, StringComparison.Ordinal) Then Return nod
+        Next
+        Return Nothing
     End Function
 
     Private Shared Function CreateFileImage() As Bitmap

@@ -677,7 +677,7 @@ Public Class UniverseTreeView
     ''' Placeholder children have empty text and are skipped, so they never get a state image or a
     ''' NodeInfo tag. Any state other than Checked, Indeterminate or Unchecked throws.
     ''' </summary>
-    Friend Sub SetCheckState(ByRef nodTreeView As TreeNode, ByVal enmCheckState As CheckBoxStates)
+    Private Sub SetCheckState(ByRef nodTreeView As TreeNode, ByVal enmCheckState As CheckBoxStates)
         If nodTreeView.Text = "" And nodTreeView.Tag Is Nothing Then
             Exit Sub
         End If
