@@ -444,7 +444,8 @@ Public Class RemoteStation
     ''' <returns>True if the client is connected and bound, otherwise false</returns>
     ''' <remarks></remarks>
     Private Function IsReadyToSend() As Boolean
-        If Not Connected OrElse Not Client.IsBound Then
+        ' Mono reports a socket that a listener accepted as not bound; its local end point shows it is.
+        If Not Connected OrElse Client.LocalEndPoint Is Nothing Then
             Return False
         End If
         Return True
