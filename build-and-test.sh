@@ -4,5 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build ION.slnx -nologo -v q -clp:ErrorsOnly
 runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# The tests write registry values (working folders, settings): they get a registry of their own.
+export MONO_REGISTRY_PATH="$(mktemp -d)"
 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
   mono "$runner" bin/ION.Tests.dll -noshadow -parallel none -xml bin/test-results.xml "$@"
