@@ -132,10 +132,10 @@ Public Class CentralServerStation
         If Not Version.TryParse(strStationVersion, objStationVersion) Then objStationVersion = New Version(0, 0)
 
         Dim objBest As Version = Nothing
-        For Each strFile As String In Directory.GetFiles(m_strUpdatesFolder, "[[]*].zip")
+        For Each strFile As String In Directory.GetFiles(m_strUpdatesFolder, "*.zip")
             Dim strName As String = Path.GetFileNameWithoutExtension(strFile)
             Dim objVersion As Version = Nothing
-            If Version.TryParse(strName.Trim("["c, "]"c), objVersion) AndAlso objVersion > objStationVersion Then
+            If strName.StartsWith("[") AndAlso strName.EndsWith("]") AndAlso Version.TryParse(strName.Substring(1, strName.Length - 2), objVersion) AndAlso objVersion > objStationVersion Then
                 If objBest Is Nothing OrElse objVersion > objBest Then objBest = objVersion
             End If
         Next
