@@ -195,7 +195,7 @@ Public Class UniverseTreeView
     End Sub
 
     ''' <summary>
-    ''' The roots of the file system: "C:\", "D:\" … on Windows, "/" on Linux, where the other
+    ''' The roots of the file system: "C:\", "D:\" ... on Windows, "/" on Linux, where the other
     ''' mount points are folders below it. A remote station is asked for its drives.
     ''' </summary>
     Private Function GetDrives() As ArrayList
@@ -799,7 +799,7 @@ Public Class UniverseTreeView
     Private Sub CountSizes(ByVal lstPaths As List(Of String), ByVal intGeneration As Integer)
         Dim lngTotalSize As Long = 0
         Dim intTotalFiles As Integer = 0
-        Dim aryMeasured() As Long
+        Dim aryMeasured() As Long = Nothing
 
         Try
             For Each strPath As String In lstPaths
