@@ -203,8 +203,17 @@ Public Class UniverseTreeView
 
         If IsRemote = True Then
             Dim strReply As String = SendRequestAndWaitForReply(MessageTranslator.CreateGetDrivesRequest(), MessageTranslator.EventTypes.xoDrivesReply)
-            For Each stcDrive As MessageTranslator.DriveInfo In MessageTranslator.GetGetDrivesReply(strReply)
-                arlDrives.Add(stcDrive.strPath)
+            Dim aryDrives() As MessageTranslator.DriveInfo = MessageTranslator.GetGetDrivesReply(strReply)
+            For Each stcDrive As MessageTranslator.DriveInfo In aryDrives
+                ' A Linux station lists every mount point; those below another drive ("/proc"
+                ' below "/") are folders of it.
+                Dim blnNested As Boolean = False
+                For Each stcOther As MessageTranslator.DriveInfo In aryDrives
+                    If IsPathUnder(stcDrive.strPath, stcOther.strPath) Then blnNested = True
+                Next
+                If blnNested = False AndAlso arlDrives.Contains(stcDrive.strPath) = False Then
+                    arlDrives.Add(stcDrive.strPath)
+                End If
             Next
         Else
             For Each objDrive As System.IO.DriveInfo In System.IO.DriveInfo.GetDrives()
