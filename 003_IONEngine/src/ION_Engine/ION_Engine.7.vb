@@ -587,7 +587,7 @@ Partial Public Class ION_Engine
 
                 ' Action is taken only when the dropped connection is the local client's own
                 ' address and port.
-                If (objRemoteStation.IPAddress = Me.IONClient.IPAddress) And (objRemoteStation.Port = Me.IONClient.Port) Then
+                If Me.IONClient IsNot Nothing AndAlso ((objRemoteStation.IPAddress = Me.IONClient.IPAddress) And (objRemoteStation.Port = Me.IONClient.Port)) Then
 
                     'Check if the client was taking remote controll when it disconnected
                     If m_blnRemotelyControlled Then
