@@ -358,17 +358,33 @@ Partial Public Class ION_Engine
     End Sub
 
     ''' <summary>
-    ''' A version of a file that this station backed up is restored here; the restore runs on its
-    ''' own thread and reports to the client through the restore's events.
+    ''' One version of a file: a version sent with a transfer is fetched from the station that holds
+    ''' it; any other is restored here, on its own thread, reporting to the client through the
+    ''' restore's events. A request that cannot start is answered as the holding station would.
     ''' </summary>
     Private Sub HandleRestoreOfSingleFileRequest(ByVal strXML As String, ByVal objRM As RemoteStation, ByVal intTransmissionID As Integer)
         Dim stcRequest As MessageTranslator.rsRestoreOfSingleFileRequest = MessageTranslator.GetInitiateRestoreOfSingleFileRequest(strXML)
-        Dim objRestore As New BackupRestoreProcess(IONClient, TalroTixServer, "Restore")
-        AddBackupRestoreProcess(objRestore)
+        Try
+            Dim objVersion As New TransferFileRecordVersions
+            Dim objRecord As New BackupRecords
+            If objVersion.SetByID(stcRequest.intVersionID) = BaseObj.ReturnValue.Success AndAlso _
+               objRecord.SetByID(objVersion.BackupID) = BaseObj.ReturnValue.Success AndAlso _
+               objRecord.JobType = Job.JobTypes.Transfer Then
+                Dim objTransferRestore As New TransferRestoreProcess(IONClient, TalroTixServer, LocalStation)
+                ProcessManager.RestoreTransferProcesses.Add(objTransferRestore)
+                objTransferRestore.StartRestoreOfVersion(objRecord.ID, stcRequest.intVersionID, stcRequest.strRestoreLocation)
+            Else
+                Dim objRestore As New BackupRestoreProcess(IONClient, TalroTixServer, "Restore")
+                AddBackupRestoreProcess(objRestore)
 
-        Dim thdRestore As New Thread(Sub() objRestore.RestoreFile(stcRequest.intVersionID, stcRequest.strRestoreLocation))
-        thdRestore.IsBackground = True
-        thdRestore.Start()
+                Dim thdRestore As New Thread(Sub() objRestore.RestoreFile(stcRequest.intVersionID, stcRequest.strRestoreLocation))
+                thdRestore.IsBackground = True
+                thdRestore.Start()
+            End If
+        Catch ex As Exception
+            g_objLogger.Log(ex, "Restore of single file request")
+            objRM.SendMessage(MessageTranslator.CreateRemoteSingleFileRestoreReply(False, stcRequest.intVersionID, ex.Message), intTransmissionID, DateTime.Now)
+        End Try
     End Sub
 
     Private Sub HandleRestoreOfTransferInitiationRequest(ByVal strXML As String, ByVal objRM As RemoteStation, ByVal intTransmissionID As Integer)
