@@ -77,7 +77,7 @@ Public Class BackupProcessTests
     ''' Runs the job as the engine does, with the station's licence in the given state (as the
     ''' central server's reply records it), and returns its operation folder.
     ''' </summary>
-    Private Shared Function RunBackup(ByVal objJob As BackupJob, ByVal enmLicence As GlobalSettings.LicenseStates) As String
+    Friend Shared Function RunBackup(ByVal objJob As BackupJob, ByVal enmLicence As GlobalSettings.LicenseStates) As String
         Dim objSettings As New GlobalSettings
         objSettings.LicenseState = enmLicence
         objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
@@ -97,7 +97,7 @@ Public Class BackupProcessTests
     ''' A full backup job that zips one folder with its subfolders into an operation folder named
     ''' after the job, leaving out names that end as given.
     ''' </summary>
-    Private Shared Function MakeJob(ByVal strSource As String, ByVal strDestination As String, ByVal strExcludeEnding As String) As BackupJob
+    Friend Shared Function MakeJob(ByVal strSource As String, ByVal strDestination As String, ByVal strExcludeEnding As String) As BackupJob
         Dim strName As String = "Nightly"
         Dim objJob As New BackupJob
         objJob.Add()

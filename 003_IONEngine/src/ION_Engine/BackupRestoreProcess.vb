@@ -444,6 +444,15 @@ Public Class BackupRestoreProcess
             ' get backup record
             Dim objBackup As New BackupRecords
             objBackup.SetByID(objVersion.BackupID)
+            ' The version's copy is found through the file index of the backup that holds it, in its
+            ' operation folder, or in the parent backup's for a file an incremental run kept.
+            Dim strOperationFolder As String = Formatter.AppendDirectorySeparatorIfNecessary(objBackup.Destination)
+            If File.Exists(strOperationFolder & "FileIndex.xml") Then
+                Dim objFileIndex As New BackupFilesIndex(strOperationFolder & "FileIndex.xml", False)
+                If objFileIndex.SetBySourcePath(objVersion.SourcePath) = Index.ReturnValue.Success Then
+                    strBackupLocation = If(objFileIndex.BackupPath <> "", objFileIndex.BackupPath, strOperationFolder) & objFileIndex.DestinationPath
+                End If
+            End If
             RaiseEvent SingleFileRestoreStarted(intVersionID, strBackupLocation, strRestoreLocation)
             BackupRecordID = objBackup.ID
             m_intJobID = objBackup.JobID
