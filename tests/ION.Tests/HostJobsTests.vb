@@ -50,7 +50,7 @@ Public Class HostJobsTests
     <Fact>
     Public Sub AStationNotLicensedForSqlServerBacksUpNoDatabaseAndCountsAnError()
         Dim objJob As BackupJob = MakeJob()
-        AddSqlServer(objJob, "Sales")
+        AddSqlServer(objJob, "Sales", "Stock")
 
         Dim strOperation As String = RunBackup(objJob, False, False)
 
@@ -59,6 +59,13 @@ Public Class HostJobsTests
         Assert.Equal(0, objRecord.SQLProcessed)
         Assert.Equal(1, objRecord.Errors)
         Assert.False(Directory.Exists(Path.Combine(strOperation, "SQL Server")))
+        ' The databases stay listed as pending, each with its own size (3 MB in the stand-in's setting).
+        Dim objIndex As New BackupDatabasesIndex(Path.Combine(strOperation, "DatabaseIndex.xml"), False)
+        For i As Integer = 0 To 1
+            objIndex.CurrentRowPosition = i
+            Assert.Equal(BackupFilesIndex.FileIndexStatuses.Pending, objIndex.Status)
+            Assert.Equal(3 * 1024 * 1024L, objIndex.DatabaseSize)
+        Next
     End Sub
 
     <Fact>

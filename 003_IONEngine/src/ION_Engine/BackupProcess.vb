@@ -1195,7 +1195,7 @@ Public Class BackupProcess
                 With m_objDatabaseIndex
                     .CreateNewRow()
                     .Database = objDatabases.Name
-                    .DatabaseSize = lngTotalSize
+                    .DatabaseSize = lngSize
                     .DestinationPath = ""
                     .DestinationSize = 0
                     .LastModifedDate = Now()

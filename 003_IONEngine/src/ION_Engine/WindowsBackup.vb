@@ -187,7 +187,7 @@ Public Class WindowsBackup
         'Goal is to find out if a file exists on the %path% environment variable
         'Get the %path% environment variable
         '-----------------------------------
-        Dim strPaths As String() = Split(System.Environment.GetEnvironmentVariable("PATH"), ";")
+        Dim strPaths As String() = Split(System.Environment.GetEnvironmentVariable("PATH"), Path.PathSeparator)
         Dim strPath As String
         For Each strPath In strPaths
             ' An empty entry, such as one left by a trailing ";", stays empty, so the check falls
