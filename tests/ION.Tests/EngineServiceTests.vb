@@ -107,6 +107,25 @@ Public Class EngineServiceTests
         Assert.False(objSettings.CanReceive)
     End Sub
 
+    ''' <summary>
+    ''' The client asks for the update in chunks; the engine relays the request and puts the chunks
+    ''' together in its Updates folder.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUpdateDownloadedInChunksArrivesWhole()
+        Dim bytUpdate(200000) As Byte
+        Call New Random(5).NextBytes(bytUpdate)
+        Directory.CreateDirectory(Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates"))
+        File.WriteAllBytes(Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates", "[9.9.9.9].zip"), bytUpdate)
+        StartEngineAndConnectClient()
+
+        m_rmsEngine.SendMessage(MessageTranslator.CreateVersionUpdateRequest2(""), 0, Date.Now)
+
+        Dim strDownloaded As String = Path.Combine(m_objWorkingFolder.Folder, "Updates", "[9.9.9.9].zip")
+        Assert.True(WaitUntil(Function() File.Exists(strDownloaded)), "the update did not arrive")
+        Assert.Equal(bytUpdate, File.ReadAllBytes(strDownloaded))
+    End Sub
+
     Private Sub StartEngineAndConnectClient()
         m_objServer.Start()
         m_objEngine.StartEngine()
