@@ -623,13 +623,10 @@ Partial Public Class ION_Engine
     End Function
 
     ''' <summary>
-    ''' Sends the engine's log file (the program's name with .log, in the working folder, as the
-    ''' Logger writes it) to the central server, on the client's or the server's request.
+    ''' Sends the engine's log file to the central server, on the client's or the server's request.
     ''' </summary>
     Private Sub SendErrorLogsToUniversePoint()
-        Dim strName As String = "ION"
-        If Reflection.Assembly.GetEntryAssembly IsNot Nothing Then strName = Path.GetFileNameWithoutExtension(Reflection.Assembly.GetEntryAssembly.Location)
-        Dim strLogPath As String = BaseObj.GetCurrentDirectory() & strName & ".log"
+        Dim strLogPath As String = g_objLogger.LogFilePath
 
         If Not File.Exists(strLogPath) Then
             g_objLogger.Log("There is no log file to send to the main server [" & strLogPath & "]", EventLogEntryType.Warning)
