@@ -34,7 +34,7 @@ Partial Public Class frmWizardGUI
 
     End Sub
 
-    Private Sub btnRestoreWhatBrowseFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnRestoreWhatBrowseFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbJobHistBrowseTo.Click
 
         Try
 
@@ -87,7 +87,10 @@ Partial Public Class frmWizardGUI
             Loop While blnLookAgain
 
             If blnISSQLJob Then
-
+                Dim objRecord As New BackupRecords(m_rmsIONengine)
+                objRecord.SetFromFile(strJobRecord)
+                Dim objViewer As New frmJobViewer(m_rmsIONengine)
+                objViewer.ShowDialog(Me, objRecord)
             End If
 
         Catch exc As Exception

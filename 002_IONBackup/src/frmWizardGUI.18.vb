@@ -216,13 +216,13 @@ Partial Public Class frmWizardGUI
         Try
             Dim objMess As MessageTranslator.rsRestoreFileCopyProgressNotification
             objMess = MessageTranslator.GetRestoreFileCopyProgressNotification(strXML)
-            ' While the restore-file form is visible, progress goes only to its bar, and the main
-            ' form's time remaining and transfer rate are not updated.
-            If Not m_objRestoreFileForm Is Nothing AndAlso m_objRestoreFileForm.Visible Then
+            ' While the single-file restore form is visible, progress goes only to its bar, and the
+            ' main form's time remaining and transfer rate are not updated.
+            If Not m_frmRestoreSingleFileForm Is Nothing AndAlso m_frmRestoreSingleFileForm.Visible Then
                 ' Maximum is set to 100 before Value so that a percentage from 0 to 100 is in
                 ' range.
-                m_objRestoreFileForm.pbrRestore.Maximum = 100
-                m_objRestoreFileForm.pbrRestore.Value = objMess.intProgress
+                m_frmRestoreSingleFileForm.pbrRestore.Maximum = 100
+                m_frmRestoreSingleFileForm.pbrRestore.Value = objMess.intProgress
             Else
                 SetProgressBarValue(pbrRunNowFile, objMess.intProgress)
                 txtRunNowEstimatedTimeRemaining.Text = ConvertSecondsToTime(objMess.lngEstimatedSecondsRemaining, TimeEstimateModes.General)

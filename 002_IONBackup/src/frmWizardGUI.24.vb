@@ -38,7 +38,7 @@ Partial Public Class frmWizardGUI
             ' Each selected row adds one quoted "station : operation" line, which only the
             ' single-row message shows.
             For intCount = 0 To dgvJobHistory.SelectedRows.Count - 1
-                strStationsInvolved += ControlChars.Quote & dgvJobHistory.SelectedRows.Item(intCount).Cells("Remote Station Name").Value.ToString & " : " & dgvJobHistory.SelectedRows.Item(intCount).Cells("Operation ID").Value.ToString & ControlChars.Quote & ControlChars.CrLf
+                strStationsInvolved += ControlChars.Quote & dgvJobHistory.SelectedRows.Item(intCount).Cells("Remote Station Name").Value.ToString & " : " & dgvJobHistory.SelectedRows.Item(intCount).Cells("Backup Record ID").Value.ToString & ControlChars.Quote & ControlChars.CrLf
 
             Next
 

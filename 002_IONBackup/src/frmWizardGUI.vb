@@ -450,8 +450,7 @@ Partial Public Class frmWizardGUI
 
 
     ''' <summary>
-    ''' This field and m_objRestoreFileForm have the same type but are separate fields. One may hold
-    ''' a live form while the other is Nothing or already disposed.
+    ''' The single-file restore's progress window; a new one is made for every restore.
     ''' </summary>
     Private m_frmRestoreSingleFileForm As frmRestoreProgress
 
@@ -514,7 +513,6 @@ Partial Public Class frmWizardGUI
 
 
     Private m_objMessagerForm As frmProgress
-    Private m_objRestoreFileForm As frmRestoreProgress
 
     'This variable holds a value that represents whether or not the application needs to shut down for an upgrade
 
