@@ -846,7 +846,7 @@ Public Class BackupRestoreProcess
     Private Function GetRestorePath(ByVal strSource As String, ByVal strRestoreLocation As String) As String
         Dim strReturnLoc As String = ""
         strReturnLoc = Path.GetDirectoryName(strSource)
-        strReturnLoc = strReturnLoc.Replace(Path.GetPathRoot(strSource), "")
+        strReturnLoc = strReturnLoc.Substring(Path.GetPathRoot(strSource).Length)
         strReturnLoc = Formatter.AppendDirectorySeparatorIfNecessary(strReturnLoc)
         strReturnLoc = strRestoreLocation & strReturnLoc & Path.GetFileName(strSource)
         Return strReturnLoc

@@ -174,6 +174,7 @@ Partial Public Class ION_Engine
                             Throw New Exception("Cannot complete transfer because it does not exist.  Station ID=" & _
                                                             objTransferComplete.intStationID & " - Op ID=" & objTransferComplete.intBackupRecordID)
                         End If
+                    End If
                         If m_colReceiveRecords.Contains(objTransferReceiveRecord.RemoteStationID, objTransferReceiveRecord.BackupRecordID) Then
                             objTransferReceiveRecord.BytesProcessed = m_colReceiveRecords.Item(objTransferReceiveRecord.RemoteStationID, objTransferReceiveRecord.BackupRecordID).BytesProcessed
                             objTransferReceiveRecord.CompressedBytes = m_colReceiveRecords.Item(objTransferReceiveRecord.RemoteStationID, objTransferReceiveRecord.BackupRecordID).CompressedBytes
@@ -218,7 +219,6 @@ Partial Public Class ION_Engine
                         intNewSpaceUsed = CType(GetSizeOfFolder(m_objGlobalSettings.ReceivePath, False, 0) / 1024 / 1024, Integer)
                         intNewSpaceUsed = m_objGlobalSettings.AllocatedSpace - intNewSpaceUsed
                         SendSpaceUpdatedToTalroTix(m_objGlobalSettings.AllocatedSpace, intNewSpaceUsed)
-                    End If
                     m_arlTransferMessageQueue.RemoveAt(0)
                 Catch Exception As Exception
                     g_objLogger.Log(Exception, "Error processing transfer complete message")

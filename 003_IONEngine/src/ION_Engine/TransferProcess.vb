@@ -134,7 +134,13 @@ Public Class TransferProcess
                 If intChunkSize <= 0 Then intChunkSize = m_intDEFAULT_CHUNK_SIZE
                 For Each stcItem As TransferItem In lstItems
                     If StopRequested Then Exit For
+                    Dim objVersion As TransferFileRecordVersions = RecordVersion(stcItem)
+                    Dim intSkipped As Integer = m_objBackupRecord.FilesSkipped
                     SendFile(stcItem, blnZipped, intChunkSize)
+                    If m_objBackupRecord.FilesSkipped > intSkipped Then
+                        objVersion.Status = TransferFileRecordVersions.FileRecordStatuses.SkippedDueToError
+                        objVersion.Save()
+                    End If
                     While PauseRequested AndAlso Not StopRequested
                         Thread.Sleep(500)
                     End While
@@ -206,8 +212,8 @@ Public Class TransferProcess
     ''' <summary>
     ''' The files to send. For a backup job, the backed-up files of the owning job's latest
     ''' successful run, named by their path there (without the .zip of a zipped backup), with
-    ''' its operation folder as parent path and its index row IDs as versions. For files, the
-    ''' job's own files gathered through its exclude rules, numbered from 1.
+    ''' its operation folder as parent path. For files, the job's own files gathered through its
+    ''' exclude rules. Each is numbered here; its version row gives the ID it is sent with.
     ''' </summary>
     Private Function GetItemsToTransfer(ByRef strParentBackupPath As String, ByRef blnZipped As Boolean, ByRef lngTotalBytes As Long) As List(Of TransferItem)
         Dim lstItems As New List(Of TransferItem)
@@ -341,6 +347,26 @@ Public Class TransferProcess
             End With
         End If
     End Sub
+
+    ''' <summary>
+    ''' Records the file as a version of this run (file_record_versions), whose ID travels with its
+    ''' chunks: the client lists a transfer's files from these rows, and asks for one back by it.
+    ''' </summary>
+    Private Function RecordVersion(ByRef stcItem As TransferItem) As TransferFileRecordVersions
+        Dim objVersion As New TransferFileRecordVersions
+        objVersion.Add()
+        objVersion.BackupID = m_objBackupRecord.ID
+        objVersion.SourcePath = stcItem.strName
+        objVersion.BackupDate = Date.Now
+        objVersion.LastModified = File.GetLastWriteTime(stcItem.strPath)
+        objVersion.SourceFileSize = GetFileSize(stcItem.strPath)
+        objVersion.DestinationFileSize = objVersion.SourceFileSize
+        objVersion.Message = ""
+        objVersion.Status = TransferFileRecordVersions.FileRecordStatuses.BackedUp
+        objVersion.Save()
+        stcItem.intVersionID = objVersion.ID
+        Return objVersion
+    End Function
 
     Private Sub SkipFile(ByVal stcItem As TransferItem, ByVal lngSize As Long, ByVal strReason As String)
         g_objLogger.Log("File skipped during transfer [" & stcItem.strPath & "] - " & strReason, EventLogEntryType.Warning)

@@ -11,7 +11,8 @@ Namespace ION_Engine
 ''' (RemoteRestoreInitiationRequest, restore ID of its restore record); a Version restore asks for
 ''' one file version (RemoteRestoreFileRequest, restore ID 0). The engine hands the incoming chunks
 ''' on through AddRemoteFileChunkMessage / AddRemoteSingleFileChunkMessage; this process writes
-''' them, each chunk being a one-entry zip of the file's next bytes, numbered from 1. A Transfer
+''' them, each chunk being a one-entry zip of the file's next bytes, numbered from 1 (a file of a
+''' zipped transfer is then unzipped). A Transfer
 ''' restore ends when every requested file has arrived, when its restore record is closed (by the
 ''' completion or error notice the engine handles), on a stop, or when the station disconnects.
 ''' </summary>
@@ -38,6 +39,8 @@ Public Class TransferRestoreProcess
     Private m_strRestoreLocation As String = ""
     Private m_intFilesWritten As Integer = 0
     Private m_intFilesExpected As Integer = 0
+    Private m_blnZipped As Boolean = False
+    Private m_strPassword As String = ""
 
     ''' <summary>
     ''' The connection to the other station is made through objLocalStation, the engine's own. The
@@ -131,6 +134,7 @@ Public Class TransferRestoreProcess
         m_intRestoreID = m_objRestoreRecord.ID
         m_intJobID = objRecord.JobID
         m_strJobName = objRecord.JobName
+        SetZipped(objRecord)
 
         Try
             ConnectToProvider(objRecord)
@@ -154,7 +158,9 @@ Public Class TransferRestoreProcess
         m_intRestoreID = 0
         m_intFilesExpected = 1
         Try
-            ConnectToProvider(GetTransferRecord(intOperationID))
+            Dim objRecord As BackupRecords = GetTransferRecord(intOperationID)
+            SetZipped(objRecord)
+            ConnectToProvider(objRecord)
             m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreFileRequest(intOperationID, intVersionID, strRestoreLocation))
         Catch
             m_blnIsFinished = True
@@ -168,6 +174,17 @@ Public Class TransferRestoreProcess
         If objRecord.SetByID(intOperationID) <> BaseObj.ReturnValue.Success Then Throw New Exception("Cannot find transfer operation [" & intOperationID.ToString & "]")
         Return objRecord
     End Function
+
+    ''' <summary>
+    ''' A transfer of a zipped backup holds each file as its zip: the restored file is unzipped,
+    ''' with the backup job's password, once its last chunk is written.
+    ''' </summary>
+    Private Sub SetZipped(ByVal objRecord As BackupRecords)
+        m_blnZipped = (objRecord.OutputType = MessageTranslator.OutputFileTypes.Zip)
+        If Not m_blnZipped Then Return
+        Dim objParent As New Job
+        If objParent.SetByID(objRecord.ParentJobID) = BaseObj.ReturnValue.Success Then m_strPassword = objParent.Password
+    End Sub
 
     ''' <summary>
     ''' Connects to the station the transfer went to, at the address its transfer job's connect
@@ -297,7 +314,24 @@ Public Class TransferRestoreProcess
         Using fs As New FileStream(strPath, If(intChunk <= 1, FileMode.Create, FileMode.Append), FileAccess.Write)
             fs.Write(bytData, 0, bytData.Length)
         End Using
-        If intChunk >= intTotal Then m_intFilesWritten += 1
+        If intChunk >= intTotal Then
+            If m_blnZipped Then UnzipInPlace(strPath)
+            m_intFilesWritten += 1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Replaces a written zip by the one file it holds.
+    ''' </summary>
+    Private Sub UnzipInPlace(ByVal strPath As String)
+        Dim objArchive As New Archive
+        objArchive.Password = m_strPassword
+        Using fsZip As New FileStream(strPath, FileMode.Open, FileAccess.Read), fsOut As New FileStream(strPath & ".unzip", FileMode.Create, FileAccess.Write)
+            objArchive.Open(fsZip)
+            objArchive.Item(0).Unzip(fsOut)
+        End Using
+        File.Delete(strPath)
+        File.Move(strPath & ".unzip", strPath)
     End Sub
 
     ''' <summary>
