@@ -802,10 +802,10 @@ Public Class BackupProcess
                                 .ProcessingTime = 0
                                 .VerificationStatus = BackupFilesIndex.FileVerificationStatuses.NotVerified
                                 .Message = ""
-                                ' Only rows the previous run backed up are compared by write time.
-                                ' Rows in any other earlier status, NotChanged included, are
-                                ' queued again as Pending.
-                                If fileIndex.Status = BackupFilesIndex.FileIndexStatuses.BackedUp Then
+                                ' Rows the previous run backed up or found unchanged (both point at
+                                ' an earlier copy) are compared by write time. Rows in any other
+                                ' earlier status are queued again as Pending.
+                                If fileIndex.Status = BackupFilesIndex.FileIndexStatuses.BackedUp OrElse fileIndex.Status = BackupFilesIndex.FileIndexStatuses.NotChanged Then
                                     'Check for changes in file
                                     If DateDiff(DateInterval.Second, fileIndex.LastModifedDate, File.GetLastWriteTime(fileIndex.SourcePath)) <> 0 Then
                                         .Status = BackupFilesIndex.FileIndexStatuses.Pending

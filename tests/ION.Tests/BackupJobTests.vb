@@ -1,0 +1,213 @@
+Imports System.IO
+Imports ION_Engine
+Imports Xunit
+
+''' <summary>
+''' The engine's file backup job as the scheduler runs it, and the rules it rests on: what an
+''' incremental run takes, the global exclude rules, the purge after a backup, a pause and a stop.
+''' Each test has its own working folder, and so its own station database.
+''' </summary>
+Public Class BackupJobTests
+    Implements IDisposable
+
+    Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
+    Private ReadOnly m_strRoot As String = m_objWorkingFolder.Folder
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_objWorkingFolder.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AnIncrementalRunTakesOnlyChangedAndNewFilesAndLeavesOutTheGlobalRulesMatches()
+        Dim strDocs As String = MakeFolder("docs", "a.txt", "b.txt", "c.log")
+        Dim strMail As String = MakeFolder("mail", "m.txt")
+        Dim objGlobalRule As New GlobalExcludeRules
+        objGlobalRule.Add()
+        objGlobalRule.Rule = GlobalExcludeRules.FilterRules.EndsWith
+        objGlobalRule.Value = ".LOG"
+        objGlobalRule.Save()
+        Dim objFull As BackupJob = MakeJob("Full", Job.BackupTypes.Full, 0, strDocs, strMail)
+        Assert.Equal(BackupRecords.JobRunStatuses.Completed, RunBackup(objFull.ID).Status)
+
+        File.WriteAllText(Path.Combine(strDocs, "b.txt"), "b changed")
+        File.SetLastWriteTime(Path.Combine(strDocs, "b.txt"), Date.Now.AddMinutes(1))
+        File.WriteAllText(Path.Combine(strMail, "n.txt"), "new")
+        Dim objIncremental As BackupJob = MakeJob("Incr", Job.BackupTypes.Incremental, objFull.ID)
+        Dim objRecord As BackupRecords = RunBackup(objIncremental.ID)
+
+        Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
+        Dim htStatus As Hashtable = ReadIndex(objRecord.Destination)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.NotChanged, htStatus("a.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("b.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("n.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.NotChanged, htStatus("m.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose, htStatus("c.log"))
+        Assert.Equal(2, objRecord.FilesProcessed)
+
+        ' The next incremental run chains on this one: nothing changed, nothing is copied.
+        Threading.Thread.Sleep(1100)
+        objRecord = RunBackup(objIncremental.ID)
+        Assert.Equal(0, objRecord.FilesProcessed)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.NotChanged, ReadIndex(objRecord.Destination)("a.txt"))
+    End Sub
+
+
+    <Fact>
+    Public Sub PurgeByCountKeepsTheNewestCopiesOfTheJob()
+        Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt"))
+        objJob.PurgeRule = Job.PurgeRules.ByCount
+        objJob.PurgeValue = 2
+        objJob.Save()
+        Dim strFirst As String = RunBackup(objJob.ID).Destination
+        Threading.Thread.Sleep(1100)
+        RunBackup(objJob.ID)
+        Threading.Thread.Sleep(1100)
+        Dim strThird As String = RunBackup(objJob.ID).Destination
+
+        Assert.False(Directory.Exists(strFirst))
+        Assert.Equal(2, Directory.GetDirectories(Path.GetDirectoryName(strThird.TrimEnd(Path.DirectorySeparatorChar))).Length)
+        Dim objRecords As New BackupRecords
+        objRecords.SetByJobID(objJob.ID)
+        objRecords.CurrentRowPosition = objRecords.Count - 1
+        Assert.Equal(strFirst, objRecords.Destination)
+        Assert.NotEqual(New Date, objRecords.PurgeDate)
+    End Sub
+
+    <Fact>
+    Public Sub PurgeByDateDeletesTheRunsStartedBeforeTheCutoff()
+        Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt"))
+        Dim objOld As BackupRecords = RunBackup(objJob.ID)
+        objOld.StartTime = Date.Now.AddDays(-10)
+        objOld.Save()
+        objJob.PurgeRule = Job.PurgeRules.ByDate
+        objJob.PurgeValue = 7
+        objJob.Save()
+        Threading.Thread.Sleep(1100)
+        Dim strNew As String = RunBackup(objJob.ID).Destination
+
+        Assert.False(Directory.Exists(objOld.Destination))
+        Assert.True(File.Exists(Path.Combine(strNew, "BackupRecord.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub APausedRunCopiesNothingAndAStopEndsItAsStoppedByUser()
+        Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt", "b.txt"))
+        Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
+        objProcess.PauseRequested = True
+        License()
+        objProcess.StartJobAsync()
+        Dim dteEnd As Date = Date.Now.AddSeconds(30)
+        Do Until (objProcess.BackupRecord IsNot Nothing AndAlso objProcess.BackupRecord.TotalFiles > 0) OrElse Date.Now > dteEnd
+            Threading.Thread.Sleep(50)
+        Loop
+        Threading.Thread.Sleep(700)
+        Assert.False(objProcess.IsFinished)
+        Assert.Equal(0, objProcess.BackupRecord.FilesProcessed)
+
+        objProcess.StopJob()
+        Dim objRecord As BackupRecords = RunBackupWait(objJob.ID, objProcess)
+
+        Assert.Equal(BackupRecords.JobRunStatuses.StoppedByUser, objRecord.Status)
+        Assert.Equal(0, objRecord.FilesProcessed)
+    End Sub
+
+    Private Function MakeFolder(ByVal strName As String, ByVal ParamArray strFiles As String()) As String
+        Dim strFolder As String = Path.Combine(m_strRoot, strName)
+        Directory.CreateDirectory(strFolder)
+        For Each strFile As String In strFiles
+            File.WriteAllText(Path.Combine(strFolder, strFile), strFile & " in " & strName)
+            File.SetLastWriteTime(Path.Combine(strFolder, strFile), Date.Now.AddHours(-1))
+        Next
+        Return strFolder
+    End Function
+
+    ''' <summary>
+    ''' The file index of an operation folder as file name → status.
+    ''' </summary>
+    Private Shared Function ReadIndex(ByVal strOperation As String) As Hashtable
+        Dim objIndex As New BackupFilesIndex(Path.Combine(strOperation, "FileIndex.xml"), False)
+        Dim htStatus As New Hashtable
+        For i As Integer = 0 To objIndex.Count - 1
+            objIndex.CurrentRowPosition = i
+            htStatus(Path.GetFileName(objIndex.SourcePath)) = objIndex.Status
+        Next
+        Return htStatus
+    End Function
+
+    ''' <summary>
+    ''' Runs the job as the engine's KickOffJob does, on a licensed station, and returns its record.
+    ''' </summary>
+    Private Shared Function RunBackup(ByVal intJobID As Integer, Optional ByVal objProcess As BackupProcess = Nothing) As BackupRecords
+        License()
+        If objProcess Is Nothing Then objProcess = New BackupProcess(Nothing, Nothing, intJobID)
+        objProcess.StartJobAsync()
+        Return RunBackupWait(intJobID, objProcess)
+    End Function
+
+    Private Shared Function RunBackupWait(ByVal intJobID As Integer, ByVal objProcess As BackupProcess) As BackupRecords
+        Dim dteEnd As Date = Date.Now.AddSeconds(60)
+        Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
+            Threading.Thread.Sleep(50)
+        Loop
+        Assert.True(objProcess.IsFinished, "the backup did not end")
+        Dim objRecord As New BackupRecords
+        objRecord.SetToMostRecentRun(intJobID)
+        Return objRecord
+    End Function
+
+    ''' <summary>
+    ''' The licence columns as the central server's reply leaves them on a registered station.
+    ''' </summary>
+    Private Shared Sub License()
+        Dim objSettings As New GlobalSettings
+        objSettings.LicenseState = GlobalSettings.LicenseStates.Licensed
+        objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
+        objSettings.Save()
+    End Sub
+
+    ''' <summary>
+    ''' A zip backup job of the given folders (a child job of intParentID takes its parent's) into
+    ''' backups\, each run in its own folder named after the job and the time.
+    ''' </summary>
+    Private Function MakeJob(ByVal strName As String, ByVal enmType As Job.BackupTypes, ByVal intParentID As Integer, ByVal ParamArray strFolders As String()) As BackupJob
+        Dim objJob As New BackupJob
+        objJob.Add()
+        With objJob
+            .Name = strName
+            .Description = ""
+            .Type = Job.JobTypes.Backup
+            .Status = Job.JobStatuses.Active
+            .BackupType = enmType
+            .ParentJobID = intParentID
+            .Destination = Path.Combine(m_strRoot, "backups")
+            .NamingConvention = "[Job Name] HH.mm.ss"
+            .OutputFileType = MessageTranslator.OutputFileTypes.Zip
+            .ProcessType = Job.ProcessTypes.Update
+            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
+            .Encryption = Dart.PowerTCP.Zip.Encryption.None
+            .Password = ""
+            .VerificationMode = Job.VerificationModes.Off
+            .PurgeRule = Job.PurgeRules.None
+            .PurgeValue = 0
+            .PowerOption = Job.PowerOptions.None
+            .ProcessPriority = Threading.ThreadPriority.Normal
+            .Monitored = Job.MonitorFlags.NotMonitored
+            .SkipIONFiles = True
+            .Scheduled = False
+            .RunNow = False
+            .LastRan = #1/1/1900#
+        End With
+        objJob.Save()
+        For Each strFolder As String In strFolders
+            Dim objFiles As New JobFiles
+            objFiles.Add()
+            objFiles.JobID = objJob.ID
+            objFiles.Path = strFolder
+            objFiles.IncludeSubFolders = True
+            objFiles.Status = JobFiles.JobFileStatus.Included
+            objFiles.Save()
+        Next
+        Return New BackupJob(objJob.ID)
+    End Function
+
+End Class
