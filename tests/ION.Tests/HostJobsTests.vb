@@ -24,7 +24,8 @@ Public Class HostJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If File.Exists(m_strSqlSetting) Then
-            File.WriteAllLines(m_strSqlSetting, File.ReadAllLines(m_strSqlSetting).Where(Function(s) Not s.StartsWith(m_strSqlServer)).ToArray())
+            Dim strLines As String() = File.ReadAllLines(m_strSqlSetting).Where(Function(s) Not s.StartsWith(m_strSqlServer)).ToArray()
+            If strLines.Length = 0 Then File.Delete(m_strSqlSetting) Else File.WriteAllLines(m_strSqlSetting, strLines)
         End If
         m_objWorkingFolder.Dispose()
     End Sub
