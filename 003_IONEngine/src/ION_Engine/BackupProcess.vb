@@ -1719,7 +1719,18 @@ Public Class BackupProcess
                     End If
 
                     Dim strmSource As New System.IO.FileStream(objFileIndex.SourcePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                    Dim strmDestination As New System.IO.FileStream(strDestinationPath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                    Dim strmDestination As Stream = New System.IO.FileStream(strDestinationPath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                    ' A zipped copy is compared through its one entry, unzipped with the job's password.
+                    If Me.Job.OutputFileType = MessageTranslator.OutputFileTypes.Zip Then
+                        Dim objArchive As New Archive
+                        objArchive.Password = Me.Job.Password
+                        objArchive.Open(strmDestination)
+                        Dim strmUnzipped As New FileStream(Path.GetTempFileName, FileMode.Open, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
+                        objArchive(0).Unzip(strmUnzipped)
+                        strmUnzipped.Position = 0
+                        strmDestination.Close()
+                        strmDestination = strmUnzipped
+                    End If
 
                     ' Lengths are compared first so the byte loop can rely on both streams ending
                     ' together.
