@@ -162,7 +162,7 @@ Partial Public Class frmWizardGUI
         End Try
     End Sub
 
-    Private Sub upbStationsClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbStationsClose.Click
+    Private Sub upbStationsClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbStationsClose.Click, lnkMonitorClose.LinkClicked
         Try
             HideTabMonitor()
         Catch ex As Exception

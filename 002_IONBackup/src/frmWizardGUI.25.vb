@@ -250,7 +250,7 @@ Partial Public Class frmWizardGUI
         End Try
     End Sub
 
-    Private Sub upbWelcomeIncomingTransfers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbWelcomeIncomingTransfers.Click
+    Private Sub upbWelcomeIncomingTransfers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbWelcomeIncomingTransfers.Click, upbWelcomeIONisReceivingFiles.Click
         Try
             Me.Cursor = Cursors.WaitCursor
             ' The button stays disabled while the tab is populated and is re-enabled in Finally
