@@ -102,17 +102,7 @@ Public Class HostJobsTests
     <Fact>
     Public Sub AnExchangeBackupRunsNtbackupOnTheStorageGroupsAndRecordsItsOutcomeInTheExchangeIndex()
         Dim objJob As BackupJob = MakeJob()
-        Dim objServer As New JobExchangeServers(Nothing)
-        objServer.Add()
-        objServer.JobID = objJob.ID
-        objServer.ServerName = "MAIL01"
-        objServer.Status = JobExchangeServers.JobDatabaseServerStatus.Active
-        objServer.Save()
-        Dim objGroups As New ExchangeStorageGroups(Nothing)
-        objGroups.Add()
-        objGroups.ExchangeServerID = objServer.ID
-        objGroups.Name = "First Storage Group"
-        objGroups.Save()
+        AddExchangeServer(objJob)
 
         Dim strOperation As String = RunBackup(objJob, False, True)
 
@@ -124,6 +114,19 @@ Public Class HostJobsTests
         Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.SkippedDueToError, objIndex.Status)
         Assert.Contains("did not successfully complete", objIndex.Message)
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, ReadRecord(strOperation).Status)
+    End Sub
+
+    <Fact>
+    Public Sub AStationNotLicensedForExchangeRecordsItsStorageGroupsAsSkippedByError()
+        Dim objJob As BackupJob = MakeJob()
+        AddExchangeServer(objJob)
+
+        Dim strOperation As String = RunBackup(objJob, True, False)
+
+        Dim objIndex As New BackupExchangeIndex(Path.Combine(strOperation, "ExchangeIndex.xml"), False)
+        Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.SkippedDueToError, objIndex.Status)
+        Assert.Equal("This station is not licensed for Exchange Server backups", objIndex.Message)
+        Assert.False(Directory.Exists(Path.Combine(strOperation, "Exchange")))
     End Sub
 
     <Fact>
@@ -249,6 +252,21 @@ Public Class HostJobsTests
         objFiles.IncludeSubFolders = True
         objFiles.Status = JobFiles.JobFileStatus.Included
         objFiles.Save()
+    End Sub
+
+    ''' <summary>The job's Exchange server MAIL01 with its storage group.</summary>
+    Private Shared Sub AddExchangeServer(ByVal objJob As BackupJob)
+        Dim objServer As New JobExchangeServers(Nothing)
+        objServer.Add()
+        objServer.JobID = objJob.ID
+        objServer.ServerName = "MAIL01"
+        objServer.Status = JobExchangeServers.JobDatabaseServerStatus.Active
+        objServer.Save()
+        Dim objGroups As New ExchangeStorageGroups(Nothing)
+        objGroups.Add()
+        objGroups.ExchangeServerID = objServer.ID
+        objGroups.Name = "First Storage Group"
+        objGroups.Save()
     End Sub
 
     ''' <summary>The job's SQL Server (Windows login) with the given databases; the stand-in's setting knows them.</summary>

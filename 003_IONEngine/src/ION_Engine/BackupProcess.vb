@@ -558,7 +558,8 @@ Public Class BackupProcess
     End Sub
 
     ''' <summary>
-    ''' Rows are marked SkippedDueToError but not saved in this handler.
+    ''' Rows are marked SkippedDueToError and the index is saved, also when the run never reached
+    ''' ntbackup (a station without the Exchange permission).
     ''' </summary>
     Private Sub BackupOperation_ExchangeBackupError(ByVal strDestination As String, ByVal lngSizeInBytes As Long, ByVal dteStartTime As DateTime, ByVal dblProcessingTime As Double, ByVal strError As String) Handles Me.ExchangeBackupError
         Try
@@ -579,6 +580,7 @@ Public Class BackupProcess
                     .Message = strError
                 End With
             Next
+            m_objExchangeIndex.Save()
 
             If DoesIONclientWantMessageForThisJob() Then
                 Dim intFilesRemaining As Integer = m_objBackupRecord.TotalFiles - (m_objBackupRecord.FilesProcessed + m_objBackupRecord.FilesSkipped + m_objBackupRecord.SQLProcessed + m_objBackupRecord.ExchangeProcessed)
