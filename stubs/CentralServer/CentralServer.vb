@@ -7,11 +7,16 @@
 '     server authentication, licence list, apply licence): it never registers or licenses anyone;
 '   - answers version checks from an updates folder of its own: the newest "[version].zip" placed
 '     there is offered, and sent whole (VersionUpdateRequest) or in chunks (VersionUpdateRequest2);
-'   - answers a listener test by trying to connect back to the station on the port it names;
+'   - answers a listener test by trying to connect back to the station on the port it names, and an
+'     IP update with its confirmation;
+'   - asks the connected stations for their database, their log or a restart that applies a
+'     downloaded update (typed on its console: db, log, update), and keeps the database and log
+'     uploads in an uploads folder of its own;
 '   - acknowledges everything else.
-' Start: mono CentralServer.exe [port] [updates folder]   (default 9091 and CentralServerUpdates
-' beside the program).
+' Start: mono CentralServer.exe [port] [updates folder] [uploads folder]   (default 9091,
+' CentralServerUpdates and CentralServerUploads beside the program).
 
+Imports System.Collections.Concurrent
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -27,10 +32,32 @@ Public Class CentralServerStation
     Private WithEvents m_locStation As LocalStation
     Private ReadOnly m_intPort As Integer
     Private ReadOnly m_strUpdatesFolder As String
+    Private ReadOnly m_strUploadsFolder As String
 
-    Public Sub New(ByVal intPort As Integer, ByVal strUpdatesFolder As String)
+    ''' <summary>
+    ''' Every message received, as it came, in order.
+    ''' </summary>
+    Public ReadOnly Received As New ConcurrentQueue(Of String)
+
+    Public Sub New(ByVal intPort As Integer, ByVal strUpdatesFolder As String, Optional ByVal strUploadsFolder As String = Nothing)
         m_intPort = intPort
         m_strUpdatesFolder = strUpdatesFolder
+        m_strUploadsFolder = If(strUploadsFolder, Path.Combine(Path.GetDirectoryName(Path.GetFullPath(strUpdatesFolder)), "CentralServerUploads"))
+    End Sub
+
+    Public ReadOnly Property UploadsFolder() As String
+        Get
+            Return m_strUploadsFolder
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Sends a message to every station connected to the server.
+    ''' </summary>
+    Public Sub SendToStations(ByVal strMessage As String)
+        For intPos As Integer = m_locStation.RemoteStations.Count - 1 To 0 Step -1
+            If m_locStation.RemoteStations.Item(intPos).Connected Then m_locStation.RemoteStations.Item(intPos).SendMessage(strMessage)
+        Next
     End Sub
 
     Public ReadOnly Property Port() As Integer
@@ -58,6 +85,7 @@ Public Class CentralServerStation
             Dim strXML As String = Encoder.GetString(bytMessage)
             Dim enmType As MessageTranslator.EventTypes = MessageTranslator.DetermineMessageType(strXML)
             Console.WriteLine(Date.Now.ToString("HH:mm:ss") & " station " & objStation.StationID & " [" & objStation.IPAddress & "]: " & enmType.ToString & " (" & CInt(enmType) & "), transmission " & intTransmissionID)
+            Received.Enqueue(strXML)
 
             If intTransmissionID <> 0 Then
                 objStation.SendMessage(MessageTranslator.CreateTransmissionConfirmation(intTransmissionID), intTransmissionID, Date.Now)
@@ -107,6 +135,15 @@ Public Class CentralServerStation
                     Dim strError As String = TryConnectBack(objStation.IPAddress, stcRequest.intPort)
                     objStation.SendMessage(MessageTranslator.CreateListenerTestReply(strError = "", strError))
 
+                Case MessageTranslator.EventTypes.StationIPupdateNotification
+                    Reply(objStation, MessageTranslator.CreateStationIPupdateConfirmation(), intTransmissionID)
+
+                Case MessageTranslator.EventTypes.StationDBReply
+                    SaveUpload(objStation, ".udb", Encoder.GetBytes(GetNode(strXML, "DB")))
+
+                Case MessageTranslator.EventTypes.EventLogTransfer
+                    SaveUpload(objStation, ".log", New Aced.Compression.AcedInflator().Decompress(Encoder.GetBytes(GetNode(strXML, "LOG")), 0, 0, 0))
+
                 Case Else
                     'acknowledged by the confirmation above
             End Select
@@ -117,6 +154,22 @@ Public Class CentralServerStation
 
     Private Sub Reply(ByVal objStation As RemoteStation, ByVal strMessage As String, ByVal intTransmissionID As Integer)
         objStation.SendMessage(strMessage, intTransmissionID, Date.Now)
+    End Sub
+
+    Private Shared Function GetNode(ByVal strXML As String, ByVal strName As String) As String
+        Dim xmlDoc As New Xml.XmlDocument
+        xmlDoc.LoadXml(strXML)
+        Return xmlDoc.DocumentElement.SelectSingleNode(strName).InnerText
+    End Function
+
+    ''' <summary>
+    ''' A database or log a station uploaded: "[station ID] [date and time].udb/.log" in the uploads folder.
+    ''' </summary>
+    Private Sub SaveUpload(ByVal objStation As RemoteStation, ByVal strExtension As String, ByVal bytFile() As Byte)
+        Directory.CreateDirectory(m_strUploadsFolder)
+        Dim strPath As String = Path.Combine(m_strUploadsFolder, objStation.StationID & " " & Date.Now.ToString("yyyyMMdd-HHmmss") & strExtension)
+        File.WriteAllBytes(strPath, bytFile)
+        Console.WriteLine("Upload saved: " & strPath)
     End Sub
 
     Private Function GetUpdatePath(ByVal strVersion As String) As String
@@ -180,10 +233,26 @@ Public Module CentralServerProgram
         If args.Length > 0 Then intPort = CInt(args(0))
         Dim strUpdates As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CentralServerUpdates")
         If args.Length > 1 Then strUpdates = args(1)
+        Dim strUploads As String = Nothing
+        If args.Length > 2 Then strUploads = args(2)
 
-        Dim objServer As New CentralServerStation(intPort, strUpdates)
+        Dim objServer As New CentralServerStation(intPort, strUpdates, strUploads)
         objServer.Start()
-        Console.WriteLine("Central server stand-in listening on 127.0.0.1:" & intPort & ", updates from " & strUpdates & " (Ctrl+C ends it)")
+        Console.WriteLine("Central server stand-in listening on 127.0.0.1:" & intPort & ", updates from " & strUpdates & " (Ctrl+C ends it; db, log or update asks the stations)")
+
+        Dim thdConsole As New Thread(Sub()
+                                         Dim strLine As String = Console.ReadLine()
+                                         Do Until strLine Is Nothing
+                                             Select Case strLine.Trim.ToLower
+                                                 Case "db" : objServer.SendToStations(MessageTranslator.CreateStationDBRequest())
+                                                 Case "log" : objServer.SendToStations(MessageTranslator.CreateEventLogTransfer())
+                                                 Case "update" : objServer.SendToStations(MessageTranslator.CreateIONRestartRequest(MessageTranslator.IONrestartOptions.Restart, False, True))
+                                             End Select
+                                             strLine = Console.ReadLine()
+                                         Loop
+                                     End Sub)
+        thdConsole.IsBackground = True
+        thdConsole.Start()
 
         Dim evtEnd As New ManualResetEvent(False)
         AddHandler Console.CancelKeyPress, Sub(sender, e)

@@ -255,6 +255,11 @@ Partial Public Class ION_Engine
             LocalStation.StationID = stcReply.intStationID
             g_objLogger.Log("Station registered with the main server. Station ID = " & stcReply.intStationID.ToString, EventLogEntryType.Information)
         Else
+            Dim objGS As New GlobalSettings
+            objGS.RegistrationState = GlobalSettings.RegistrationStates.Unregistered
+            objGS.Save()
+            m_objGlobalSettings.Refresh()
+
             g_objLogger.Log("Registration was refused by the main server - " & stcReply.strMsg, EventLogEntryType.Warning)
         End If
     End Sub

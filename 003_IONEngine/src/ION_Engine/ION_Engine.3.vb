@@ -205,6 +205,7 @@ Partial Public Class ION_Engine
 
                 Case EventTypes.VersionAvailableReply
 
+                    UpdateRepliesCollection(strXML, e, objRemoteStation, DateTime.Now, intTransmissionID)
                     SendMessageToIONclient(strXML, intTransmissionID)
 
                 Case EventTypes.VersionUpdateRequest
