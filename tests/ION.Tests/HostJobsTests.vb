@@ -89,6 +89,7 @@ Public Class HostJobsTests
         Do Until objRestore.IsFinished OrElse Date.Now > dteEnd
             Threading.Thread.Sleep(100)
         Loop
+        Assert.True(objRestore.IsFinished, "the restore did not end")
 
         Dim objRecord As New RestoreRecords
         Assert.Equal(BaseObj.ReturnValue.Success, objRecord.SetByID(objRestore.RestoreOp.ID))
@@ -129,18 +130,37 @@ Public Class HostJobsTests
         Assert.False(Directory.Exists(Path.Combine(strOperation, "Exchange")))
     End Sub
 
+    ''' <summary>
+    ''' System State is backed up by Windows' ntbackup, found on the PATH; here a small script stands in
+    ''' for it, writing the .bkf it is given and a log where ntbackup keeps its logs.
+    ''' </summary>
     <Fact>
-    Public Sub ASystemStateBackupNeedsNtbackupAndRecordsItsAbsence()
+    Public Sub ASystemStateBackupRunsNtbackupIntoTheOperationFolderAndReadsItsLog()
         Dim objJob As BackupJob = MakeJob()
         AddFile(objJob, "System State")
-
-        Dim strOperation As String = RunBackup(objJob, False, False)
+        Dim strBin As String = Path.Combine(m_objWorkingFolder.Folder, "bin")
+        Directory.CreateDirectory(strBin)
+        File.WriteAllText(Path.Combine(strBin, "ntbackup.exe"), "#!/bin/sh" & vbLf &
+            "for a; do [ ""$p"" = /F ] && f=$(echo ""$a"" | tr '\\' /); p=$a; done" & vbLf &
+            "echo ""$*"" > ""$f""" & vbLf &
+            "d=""$XDG_DATA_HOME/Microsoft/Windows NT/NTbackup/Data""; mkdir -p ""$d""; echo ""Backup completed."" > ""$d/backup01.log""" & vbLf)
+        Programs.RunTool("chmod", "+x """ & Path.Combine(strBin, "ntbackup.exe") & """")
+        Dim strPreviousPath As String = Environment.GetEnvironmentVariable("PATH")
+        Dim strPreviousData As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+        Environment.SetEnvironmentVariable("PATH", strBin & Path.PathSeparator & strPreviousPath)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(m_objWorkingFolder.Folder, "data"))
+        Dim strOperation As String
+        Try
+            strOperation = RunBackup(objJob, False, False)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPreviousPath)
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", strPreviousData)
+        End Try
 
         Dim objIndex As New BackupFilesIndex(Path.Combine(strOperation, "FileIndex.xml"), False)
-        Assert.Equal(1, objIndex.Count)
         Assert.Equal("System State", objIndex.SourcePath)
-        Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedDueToError, objIndex.Status)
-        Assert.Contains("ntbackup", objIndex.Message)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, objIndex.Status)
+        Assert.Contains("backup systemstate /F", File.ReadAllText(Path.Combine(strOperation, "System State", "System State.bkf")))
     End Sub
 
     <Fact>
