@@ -90,9 +90,13 @@ Public Class BackupJobTests
     End Sub
 
     <Fact>
-    Public Sub APausedRunCopiesNothingAndAStopEndsItAsStoppedByUser()
+    Public Sub APausedRunCopiesNothingUntilResumedAndAStopEndsItOnceAsStoppedByUser()
         Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt", "b.txt"))
         Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
+        Dim intStops As Integer = 0
+        AddHandler objProcess.BackupStoppedByUser, Sub(objStoppedJob As BackupJob, objStoppedRecord As BackupRecords) intStops += 1
+        ' The user stops the run once its first file is copied.
+        AddHandler objProcess.FileProcessed, Sub(s1 As String, s2 As String, l1 As Long, l2 As Long, d1 As Date, d2 As Date, l3 As Long) objProcess.StopJob()
         objProcess.PauseRequested = True
         License()
         objProcess.StartJobAsync()
@@ -104,11 +108,12 @@ Public Class BackupJobTests
         Assert.False(objProcess.IsFinished)
         Assert.Equal(0, objProcess.BackupRecord.FilesProcessed)
 
-        objProcess.StopJob()
+        objProcess.PauseRequested = False
         Dim objRecord As BackupRecords = RunBackupWait(objJob.ID, objProcess)
 
         Assert.Equal(BackupRecords.JobRunStatuses.StoppedByUser, objRecord.Status)
-        Assert.Equal(0, objRecord.FilesProcessed)
+        Assert.Equal(1, objRecord.FilesProcessed)
+        Assert.Equal(1, intStops)
     End Sub
 
     Private Function MakeFolder(ByVal strName As String, ByVal ParamArray strFiles As String()) As String

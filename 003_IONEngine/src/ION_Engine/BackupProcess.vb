@@ -1015,9 +1015,8 @@ Public Class BackupProcess
             RaiseEvent StateChanged("Processing files...", True)
             PerformFileBackup2(Me.Job)
 
-            'Check to see if job has been stopped by user
+            'Check to see if job has been stopped by user (PerformFileBackup2 has told of a user's stop)
             If StopRequested Then
-                If UserStopRequested Then RaiseEvent BackupStoppedByUser(Me.Job, m_objBackupRecord)
                 Return
             End If
 
