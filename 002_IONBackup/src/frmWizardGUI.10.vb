@@ -467,7 +467,8 @@ Partial Public Class frmWizardGUI
         optScheduleWeekly.CheckedChanged, optScheduleMonthly.CheckedChanged, optScheduleEveryWeekday.CheckedChanged, _
         chkSunday.CheckedChanged, chkMonday.CheckedChanged, chkTuesday.CheckedChanged, chkWednesday.CheckedChanged, _
         chkThursday.CheckedChanged, chkFriday.CheckedChanged, chkSaturday.CheckedChanged, cboScheduleWeekDay.SelectedIndexChanged, _
-        cboScheduleMonthDay.SelectedIndexChanged, nudScheduleHours.ValueChanged, cboBackupParentJob.SelectedIndexChanged
+        cboScheduleMonthDay.SelectedIndexChanged, nudScheduleHours.ValueChanged, cboBackupParentJob.SelectedIndexChanged, _
+        optScheduleEveryDay.KeyUp, optScheduleEveryWeekday.KeyUp, optScheduleHourly.KeyUp, optScheduleMonthly.KeyUp, optScheduleWeekly.KeyUp
 
         Try
 

@@ -427,7 +427,7 @@ Partial Public Class frmWizardGUI
 
     End Sub
 
-    Private Sub tabConfirmation_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tabConfirmation_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabJobConfirm.Enter
 
         Try
 

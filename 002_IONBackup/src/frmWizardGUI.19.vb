@@ -542,7 +542,7 @@ Partial Public Class frmWizardGUI
         End Try
     End Sub
 
-    Private Sub SelectOutlookFilesBySimpleOptionSelected()
+    Private Sub SelectOutlookFilesBySimpleOptionSelected() Handles optSimpleOutlookAll.CheckedChanged, optSimpleOutlookChoose.CheckedChanged
         ' With neither option checked, the list stays disabled. "All" checks every item.
         Me.lvwSimpleOutlookFiles.Enabled = False
         If Me.optSimpleOutlookAll.Checked Then
