@@ -118,6 +118,7 @@ Partial Public Class frmWizardGUI
         m_dtIncomingTransfers = New DataTable
         m_colJobProcessingStats = New JobProcessingStatsCollection
         m_colMessageReplies = New RemoteStation.MessageReplyCollection
+        BaseObj.MessageReplies = m_colMessageReplies
 
         ' "/d" skips the engine check entirely, so the application goes on to connect even if no
         ' engine was found or started.
