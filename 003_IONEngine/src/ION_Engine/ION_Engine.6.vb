@@ -37,7 +37,7 @@ Partial Public Class ION_Engine
             'Determine if remote access is allowed.
             '---------------------------------------------------------
             If IONClient IsNot Nothing AndAlso IONClient.Connected AndAlso _
-                (m_objGlobalSettings.StationID <> IONClient.StationID) And _
+                (m_objGlobalSettings.StationID <> IONClient.StationID) AndAlso _
                 (IONClient.StationID <> objRM.StationID) Then
 
                 blnAllowRemoteAccess = False
