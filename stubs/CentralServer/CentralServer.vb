@@ -4,7 +4,8 @@
 ' (LocalStation, RemoteStation, MessageTranslator) and listens on 127.0.0.1 only. It
 '   - confirms every transmission that carries an ID (TransmissionConfirmation, 400);
 '   - refuses registration, customer ID validation and every licence request (registration,
-'     server authentication, licence list, apply licence): it never registers or licenses anyone;
+'     server authentication, licence list, apply licence): it never registers or licenses anyone,
+'     so the list of a customer's stations it sends is always empty;
 '   - answers version checks from an updates folder of its own: the newest "[version].zip" placed
 '     there is offered, and sent whole (VersionUpdateRequest) or in chunks (VersionUpdateRequest2);
 '   - answers a listener test by trying to connect back to the station on the port it names, and an
@@ -134,6 +135,9 @@ Public Class CentralServerStation
                     Dim stcRequest As MessageTranslator.ListenerTestRequest = MessageTranslator.GetListenerTestRequest(strXML)
                     Dim strError As String = TryConnectBack(objStation.IPAddress, stcRequest.intPort)
                     objStation.SendMessage(MessageTranslator.CreateListenerTestReply(strError = "", strError))
+
+                Case MessageTranslator.EventTypes.RemoteStationsRequest
+                    Reply(objStation, MessageTranslator.CreateRemoteStationsReply(New MessageTranslator.RemoteStationsInfo() {}), intTransmissionID)
 
                 Case MessageTranslator.EventTypes.StationIPupdateNotification
                     Reply(objStation, MessageTranslator.CreateStationIPupdateConfirmation(), intTransmissionID)

@@ -160,9 +160,7 @@ Partial Public Class ION_Engine
 
                     End If
 
-                    SendRegisterStationRequest(objStationInfo.FunID, objStationInfo.UserGivenName, strUPmacAddress)
-
-
+                    'the name is saved before the request goes, so the reply's registration state is not overwritten by it
                     If m_objGlobalSettings.UserGivenStationName <> objStationInfo.UserGivenName Then
 
                         Dim GS As New GlobalSettings
@@ -172,6 +170,8 @@ Partial Public Class ION_Engine
                         m_objGlobalSettings.Refresh()
 
                     End If
+
+                    SendRegisterStationRequest(objStationInfo.FunID, objStationInfo.UserGivenName, strUPmacAddress)
 
                     If IONClient Is Nothing OrElse IONClient.Connected = False Then
 

@@ -51,6 +51,8 @@ Partial Public Class ION_Engine
             Return m_locLocalStation
         End Get
         Set(ByVal Value As LocalStation)
+            'the connections the replaced station made or accepted (the central server's, the client's) still bring their messages
+            If m_locLocalStation IsNot Nothing AndAlso Value IsNot m_locLocalStation Then AddHandler m_locLocalStation.ReceiveComplete, AddressOf LocalStation_ReceiveComplete
             m_locLocalStation = Value
         End Set
     End Property

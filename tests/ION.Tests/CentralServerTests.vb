@@ -1,0 +1,363 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports ION_Engine
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' The engine's work with the central server (its stand-in): registration and licence requests,
+''' the listener test and IP update, the send-messages timer, the settings it forwards, the uploads
+''' the server asks for, updates, and the client and power control that go with them. Each test has
+''' its own working folder (station database) and free ports on 127.0.0.1.
+''' </summary>
+Public Class CentralServerTests
+    Implements IDisposable
+
+    Private Const m_strSETTINGS_KEY As String = "SOFTWARE\TalroTix\ION\Settings"
+    Private Const m_strSERVICE_PORT_VALUE As String = "Service Port"
+
+    Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
+    Private ReadOnly m_objPreviousServicePort As Object
+    Private ReadOnly m_intEnginePort As Integer = GetFreePort()
+    Private ReadOnly m_objServer As CentralServer.CentralServerStation
+    Private ReadOnly m_objEngine As New Global.ION_Engine.ION_Engine
+    Private ReadOnly m_colReplies As New RemoteStation.MessageReplyCollection
+    Private ReadOnly m_colPushed As New BlockingCollection(Of String)
+    Private m_rmsEngine As RemoteStation
+    Private m_blnEngineStarted As Boolean
+
+    Public Sub New()
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strSETTINGS_KEY)
+            m_objPreviousServicePort = objKey.GetValue(m_strSERVICE_PORT_VALUE)
+            objKey.SetValue(m_strSERVICE_PORT_VALUE, m_intEnginePort)
+        End Using
+        m_objServer = New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates"))
+        Dim objSettings As New GlobalSettings
+        objSettings.ServerPort = m_objServer.Port
+        objSettings.Save()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_rmsEngine IsNot Nothing AndAlso m_rmsEngine.Connected Then m_rmsEngine.Disconnect()
+        If m_blnEngineStarted Then m_objEngine.StopEngine(MessageTranslator.IOClosedByReasons.User, False)
+        m_objServer.Stop()
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strSETTINGS_KEY)
+            If m_objPreviousServicePort Is Nothing Then
+                objKey.DeleteValue(m_strSERVICE_PORT_VALUE, False)
+            Else
+                objKey.SetValue(m_strSERVICE_PORT_VALUE, m_objPreviousServicePort)
+            End If
+        End Using
+        m_objWorkingFolder.Dispose()
+    End Sub
+
+#Region "Registration and licensing"
+
+    ''' <summary>
+    ''' A station that was registered asks again; the engine adds this machine's ID, the stand-in
+    ''' refuses, the refusal is stored and the client hears it.
+    ''' </summary>
+    <Fact>
+    Public Sub ARefusedRegistrationLeavesTheStationUnregistered()
+        SetLicence(GlobalSettings.RegistrationStates.Registered)
+        StartEngineAndConnectClient()
+
+        Dim stcInfo As New MessageTranslator.StationInfo
+        m_rmsEngine.SendMessage(MessageTranslator.CreateRegisterStationRequest("CUSTOMER-1", "Office", "127.0.0.1", stcInfo))
+
+        Dim strReply As String = WaitForPushed(MessageTranslator.EventTypes.RegistrationReply)
+        Assert.False(MessageTranslator.GetRegisterStationReply(strReply).blnSuccess)
+        Dim stcSent As MessageTranslator.StationInfo = MessageTranslator.GetRegisterStationRequest(WaitForReceived(MessageTranslator.EventTypes.RegistrationRequest))
+        Assert.Equal("CUSTOMER-1", stcSent.FunID)
+        Assert.Equal(New LocalComputer().GetUniqueID(), stcSent.UniqueID)
+        Dim objSettings As New GlobalSettings
+        Assert.Equal(GlobalSettings.RegistrationStates.Unregistered, objSettings.RegistrationState)
+        Assert.Equal("Office", objSettings.UserGivenStationName)
+    End Sub
+
+    ''' <summary>
+    ''' The client names only the licence; the engine asks for it for this station.
+    ''' </summary>
+    <Fact>
+    Public Sub ALicenceIsAppliedForThisStation()
+        Dim objSettings As New GlobalSettings
+        objSettings.StationID = 7
+        objSettings.Save()
+        StartEngineAndConnectClient()
+
+        m_rmsEngine.SendMessage(MessageTranslator.CreateApplyLicenseRequest(0, 3))
+
+        Dim stcSent As MessageTranslator.ApplyLicenseRequest = MessageTranslator.GetApplyLicenseRequest(WaitForReceived(MessageTranslator.EventTypes.ApplyLicenseRequest))
+        Assert.Equal(7, stcSent.intStationID)
+        Assert.Equal(3, stcSent.intLicenseID)
+        Assert.False(MessageTranslator.GetApplyLicenseReply(WaitForPushed(MessageTranslator.EventTypes.ApplyLicenseReply)).blnSuccess)
+    End Sub
+
+#End Region
+
+#Region "Connectivity"
+
+    ''' <summary>
+    ''' The engine listens on the port asked for, the server connects back, the client hears of it,
+    ''' and the engine listens on its own port again.
+    ''' </summary>
+    <Fact>
+    Public Sub AListenerTestOnAnotherPortSucceedsAndTheEngineReturnsToItsPort()
+        StartEngineAndConnectClient()
+        Dim intTestPort As Integer = GetFreePort()
+
+        Dim objReply As RemoteStation.MessageReply = Request(MessageTranslator.CreateListenerTestRequest(0, intTestPort), MessageTranslator.EventTypes.ListenerTestReply, 40)
+
+        Assert.True(MessageTranslator.GetListenerTestReply(objReply.Message).blnSuccess)
+        Assert.Equal(intTestPort, MessageTranslator.GetListenerTestRequest(WaitForReceived(MessageTranslator.EventTypes.ListenerTestRequest)).intPort)
+        Assert.True(WaitUntil(Function() CanConnect(m_intEnginePort)), "the engine does not listen on its port again")
+        ' The server's connection still reaches the engine.
+        m_rmsEngine.SendMessage(MessageTranslator.CreateStationIPupdateNotification(0, ""))
+        WaitForPushed(MessageTranslator.EventTypes.StationIPupdateConfirmation)
+    End Sub
+
+    <Fact>
+    Public Sub AnIPUpdateIsSentWithTheEnginesPortAndConfirmedToTheClient()
+        StartEngineAndConnectClient()
+
+        m_rmsEngine.SendMessage(MessageTranslator.CreateStationIPupdateNotification(0, ""), 4242, Date.Now)
+
+        Assert.Equal(m_intEnginePort, MessageTranslator.GetStationIPupdateNotification(WaitForReceived(MessageTranslator.EventTypes.StationIPupdateNotification)).intPort)
+        WaitForPushed(MessageTranslator.EventTypes.StationIPupdateConfirmation)
+    End Sub
+
+#End Region
+
+#Region "Housekeeping"
+
+    ''' <summary>
+    ''' The first tick of the send-messages timer of a licensed station reports its version, asks
+    ''' for a newer one, and sends again what the server has not confirmed for ten minutes, until
+    ''' it confirms.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTimerReportsTheVersionAndResendsWhatTheServerHasNotConfirmed()
+        SetLicence(GlobalSettings.RegistrationStates.Registered)
+        Dim strQueued As String = MessageTranslator.CreateAllocatedSpaceUpdate(500, 120)
+        Dim objQueued As EventTransmissions = EventTransmissions.CreateEventTransmission("127.0.0.1", strQueued, MessageTranslator.EventTypes.AllocatedSpaceUpdateNotification, EventTransmissions.TransmissionStatuses.ConfirmPending)
+        objQueued.CreateDate = Date.Now.AddMinutes(-11)
+        objQueued.Save()
+        StartEngine()
+
+        WaitForReceived(MessageTranslator.EventTypes.StationInfoUpdateNotification, 40)
+        WaitForReceived(MessageTranslator.EventTypes.AllocatedSpaceUpdateNotification, 20)
+        WaitForReceived(MessageTranslator.EventTypes.VersionAvailableRequest, 20)
+        Assert.True(WaitUntil(Function()
+                                  Dim objRow As New EventTransmissions
+                                  objRow.SetByID(objQueued.ID)
+                                  Return objRow.Status = EventTransmissions.TransmissionStatuses.Confirmed
+                              End Function), "the resent message was not confirmed")
+    End Sub
+
+    ''' <summary>
+    ''' The stand-in knows no station of the customer, so the stored stations are emptied.
+    ''' </summary>
+    <Fact>
+    Public Sub TheStoredStationsAreRefreshedFromTheServer()
+        Dim objStation As New StoredStations
+        objStation.Add()
+        objStation.ID = 12
+        objStation.Name = "Branch"
+        objStation.Save()
+        StartEngineAndConnectClient()
+
+        m_rmsEngine.SendMessage(MessageTranslator.CreateRemoteStationRequest(""), 99, Date.Now)
+
+        WaitForPushed(MessageTranslator.EventTypes.RemoteStationsReply)
+        Assert.True(WaitUntil(Function() New StoredStations().SetByID(12) = BaseObj.ReturnValue.Failed), "the station was kept")
+    End Sub
+
+    ''' <summary>
+    ''' The client changes the e-mail notification settings; the engine tells the server through
+    ''' its outbox, and the server confirms.
+    ''' </summary>
+    <Fact>
+    Public Sub NotificationSettingsAreForwardedToTheServer()
+        StartEngineAndConnectClient()
+
+        Dim objSettings As New GlobalSettings(m_rmsEngine)
+        objSettings.EmailNotificationAddresses = "Admin|admin@example.com"
+        objSettings.EmailNotificationSubject = "ION report"
+        Assert.Equal(BaseObj.ReturnValue.Success, objSettings.Save())
+
+        Dim strSent As String = WaitForReceived(MessageTranslator.EventTypes.StationEmailNotficationUpdateNotification)
+        Assert.Contains("admin@example.com", strSent)
+        Assert.True(WaitUntil(Function()
+                                  Dim objRows As New EventTransmissions
+                                  Return objRows.SetByStatus(EventTransmissions.TransmissionStatuses.Confirmed) = BaseObj.ReturnValue.Success AndAlso objRows.MessageType = MessageTranslator.EventTypes.StationEmailNotficationUpdateNotification
+                              End Function), "the server's confirmation was not recorded")
+    End Sub
+
+#End Region
+
+#Region "Uploads on the server's request"
+
+    <Fact>
+    Public Sub TheServerGetsTheStationDatabaseOnRequest()
+        StartEngine()
+
+        m_objServer.SendToStations(MessageTranslator.CreateStationDBRequest())
+
+        Dim strUpload As String = WaitForUpload("*.udb")
+        Assert.Equal(File.ReadAllBytes(BaseObj.GetDatabasePath()).Take(16), File.ReadAllBytes(strUpload).Take(16))
+    End Sub
+
+    <Fact>
+    Public Sub TheServerGetsTheEngineLogOnRequest()
+        StartEngine()
+
+        m_objServer.SendToStations(MessageTranslator.CreateEventLogTransfer())
+
+        Dim strUpload As String = WaitForUpload("*.log")
+        Assert.Contains("Connecting to TalroTix server", File.ReadAllText(strUpload))
+    End Sub
+
+#End Region
+
+#Region "Client and power control"
+
+    ''' <summary>
+    ''' A backup run now whose job says Suspend asks the client to suspend the machine when it ends.
+    ''' </summary>
+    <Fact>
+    Public Sub ABackupWithTheSuspendPowerOptionAsksTheClientToSuspend()
+        Dim strSource As String = Path.Combine(m_objWorkingFolder.Folder, "data")
+        Directory.CreateDirectory(strSource)
+        File.WriteAllText(Path.Combine(strSource, "a.txt"), "a file")
+        Dim objJob As BackupJob = BackupProcessTests.MakeJob(strSource, Path.Combine(m_objWorkingFolder.Folder, "backups"), "")
+        objJob.PowerOption = Job.PowerOptions.Suspend
+        objJob.Save()
+        SetLicence(GlobalSettings.RegistrationStates.Registered)
+        StartEngineAndConnectClient()
+
+        objJob.RunNow = True
+        objJob.Save()
+
+        WaitForPushed(MessageTranslator.EventTypes.IONSuspendRequest, 60)
+    End Sub
+
+#End Region
+
+#Region "Helpers"
+
+    ''' <summary>
+    ''' The columns a station that registered earlier has, as the server's reply wrote them.
+    ''' </summary>
+    Private Shared Sub SetLicence(ByVal enmRegistration As GlobalSettings.RegistrationStates)
+        Dim objSettings As New GlobalSettings
+        objSettings.RegistrationState = enmRegistration
+        objSettings.LicenseState = GlobalSettings.LicenseStates.Licensed
+        objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
+        objSettings.LastCommunicationWithServer = Date.Now
+        objSettings.Save()
+    End Sub
+
+    Private Sub StartEngine()
+        m_objServer.Start()
+        m_objEngine.StartEngine()
+        m_blnEngineStarted = True
+    End Sub
+
+    ''' <summary>
+    ''' As the client: a connection to the engine that it takes for its client (the customer ID
+    ''' check does that without touching the licence), replies filed where BaseObj waits for them.
+    ''' </summary>
+    Private Sub StartEngineAndConnectClient()
+        StartEngine()
+        BaseObj.MessageReplies = m_colReplies
+        Dim objClient As New LocalStation(IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
+        AddHandler objClient.ReceiveComplete,
+            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
+                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
+                Dim objReply As New RemoteStation.MessageReply
+                objReply.Message = strXML
+                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
+                objReply.RemoteStation = objFrom
+                objReply.DateReceived = Date.Now
+                objReply.TransmissionID = intTransmissionID
+                m_colReplies.Add(objReply)
+                m_colPushed.Add(strXML)
+            End Sub
+        m_rmsEngine = objClient.CreateRemoteStation("127.0.0.1", m_intEnginePort, 131072, 262144)
+        m_rmsEngine.Connect()
+        Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "the client could not connect to the engine")
+        m_rmsEngine.SendMessage(MessageTranslator.CreateValidateFunIDRequest("CUSTOMER-1"))
+        WaitForPushed(MessageTranslator.EventTypes.ValidateFunIDReply)
+    End Sub
+
+    Private Function Request(ByVal strMessage As String, ByVal enmReplyType As MessageTranslator.EventTypes, ByVal intSeconds As Integer) As RemoteStation.MessageReply
+        Dim intID As Integer = MessageTranslator.GetRandomTransmissionID()
+        m_rmsEngine.SendMessage(strMessage, intID, Date.Now)
+        Assert.True(WaitUntil(Function() m_colReplies.Contains(enmReplyType, intID), intSeconds), "no " & enmReplyType.ToString)
+        Return m_colReplies(enmReplyType, intID)
+    End Function
+
+    Private Function WaitForPushed(ByVal enmType As MessageTranslator.EventTypes, Optional ByVal intSeconds As Integer = 20) As String
+        Dim strXML As String = Nothing
+        Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)
+        Do
+            Dim intLeft As Integer = CInt(Math.Max(0, (dteEnd - Date.Now).TotalMilliseconds))
+            Assert.True(m_colPushed.TryTake(strXML, intLeft), "no " & enmType.ToString & " reached the client")
+        Loop Until MessageTranslator.DetermineMessageType(strXML) = enmType
+        Return strXML
+    End Function
+
+    Private Function WaitForReceived(ByVal enmType As MessageTranslator.EventTypes, Optional ByVal intSeconds As Integer = 20) As String
+        Dim strFound As String = Nothing
+        Assert.True(WaitUntil(Function()
+                                  strFound = m_objServer.Received.FirstOrDefault(Function(strXML) MessageTranslator.DetermineMessageType(strXML) = enmType)
+                                  Return strFound IsNot Nothing
+                              End Function, intSeconds), "the server got no " & enmType.ToString)
+        Return strFound
+    End Function
+
+    Private Function WaitForUpload(ByVal strPattern As String) As String
+        Dim strFound As String = Nothing
+        Assert.True(WaitUntil(Function()
+                                  If Not Directory.Exists(m_objServer.UploadsFolder) Then Return False
+                                  strFound = Directory.GetFiles(m_objServer.UploadsFolder, strPattern).FirstOrDefault()
+                                  Return strFound IsNot Nothing
+                              End Function), "nothing was uploaded")
+        Return strFound
+    End Function
+
+    Friend Shared Function WaitUntil(ByVal fncCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 20) As Boolean
+        Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)
+        Do Until fncCondition()
+            If Date.Now > dteEnd Then Return False
+            Thread.Sleep(100)
+        Loop
+        Return True
+    End Function
+
+    Friend Shared Function GetFreePort() As Integer
+        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
+        objListener.Stop()
+        Return intPort
+    End Function
+
+    Private Shared Function CanConnect(ByVal intPort As Integer) As Boolean
+        Try
+            Using objClient As New TcpClient
+                objClient.Connect(IPAddress.Loopback, intPort)
+            End Using
+            Return True
+        Catch ex As SocketException
+            Return False
+        End Try
+    End Function
+
+#End Region
+
+End Class
