@@ -17,6 +17,62 @@ Public Class BackupJobTests
         m_objWorkingFolder.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The engine started on its own working folder, licensed as a registered station's database
+    ''' has it, with the central server's stand-in: the client's Run Now (jo_run_now) makes its
+    ''' scheduler back up a job of two folders with an excluded pattern, and the central server
+    ''' hears of the start and the completion.
+    ''' </summary>
+    <Fact>
+    Public Sub TheEnginesSchedulerBacksUpAJobSetToRunNow()
+        Dim objJob As BackupJob = MakeJob("Docs", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt", "b.tmp"), MakeFolder("photos", "p.jpg"))
+        Dim objRule As New JobExcludeRules
+        objRule.Add()
+        objRule.JobID = objJob.ID
+        objRule.Rule = JobExcludeRules.JobFilterRules.EndsWith
+        objRule.Value = ".tmp"
+        objRule.Save()
+        objJob.RunNow = True
+        objJob.Save()
+        Dim objServer As New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(m_strRoot, "CentralServerUpdates"))
+        Dim objSettings As New GlobalSettings
+        objSettings.ServicePort = GetFreePort()
+        objSettings.ServerPort = objServer.Port
+        objSettings.RegistrationState = GlobalSettings.RegistrationStates.Registered
+        objSettings.LicenseState = GlobalSettings.LicenseStates.Licensed
+        objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
+        objSettings.Save()
+
+        objServer.Start()
+        Dim objEngine As New Global.ION_Engine.ION_Engine
+        Dim objRecord As New BackupRecords
+        Try
+            objEngine.StartEngine()
+            Dim dteEnd As Date = Date.Now.AddSeconds(30)
+            Do Until (objRecord.SetToMostRecentRun(objJob.ID) = BaseObj.ReturnValue.Success AndAlso objRecord.Status <> BackupRecords.JobRunStatuses.InProgress) OrElse Date.Now > dteEnd
+                Threading.Thread.Sleep(100)
+            Loop
+            Threading.Thread.Sleep(500)
+        Finally
+            objEngine.StopEngine(MessageTranslator.IOClosedByReasons.User, False)
+            objServer.Stop()
+        End Try
+
+        Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
+        Assert.Equal(2, objRecord.FilesProcessed)
+        Dim htStatus As Hashtable = ReadIndex(objRecord.Destination)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("p.jpg"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose, htStatus("b.tmp"))
+        Assert.True(File.Exists(Path.Combine(objRecord.Destination, "BackupRecord.xml")))
+        Assert.False(New BackupJob(objJob.ID).RunNow)
+        Dim lstTypes As New List(Of MessageTranslator.EventTypes)
+        For Each strMessage As String In objServer.Received
+            lstTypes.Add(MessageTranslator.DetermineMessageType(strMessage))
+        Next
+        Assert.Contains(MessageTranslator.EventTypes.BackupInitiatedNotification, lstTypes)
+        Assert.Contains(MessageTranslator.EventTypes.BackupCompletedNotification2, lstTypes)
+    End Sub
+
     <Fact>
     Public Sub AnIncrementalRunTakesOnlyChangedAndNewFilesAndLeavesOutTheGlobalRulesMatches()
         Dim strDocs As String = MakeFolder("docs", "a.txt", "b.txt", "c.log")
@@ -115,6 +171,14 @@ Public Class BackupJobTests
         Assert.Equal(1, objRecord.FilesProcessed)
         Assert.Equal(1, intStops)
     End Sub
+
+    Private Shared Function GetFreePort() As Integer
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+        objListener.Stop()
+        Return intPort
+    End Function
 
     Private Function MakeFolder(ByVal strName As String, ByVal ParamArray strFiles As String()) As String
         Dim strFolder As String = Path.Combine(m_strRoot, strName)
