@@ -109,6 +109,19 @@ Public Class BackupJobTests
 
 
     <Fact>
+    Public Sub AMissingIncludedPathIsAnErrorInARowOfItsOwnAndTheOtherFilesAreBackedUp()
+        Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt", "b.txt"), Path.Combine(m_strRoot, "gone"))
+
+        Dim objRecord As BackupRecords = RunBackup(objJob.ID)
+
+        Dim htStatus As Hashtable = ReadIndex(objRecord.Destination)
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("a.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("b.txt"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedDueToError, htStatus("gone"))
+        Assert.Equal(1, objRecord.Errors)
+    End Sub
+
+    <Fact>
     Public Sub PurgeByCountKeepsTheNewestCopiesOfTheJob()
         Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt"))
         objJob.PurgeRule = Job.PurgeRules.ByCount
@@ -208,7 +221,9 @@ Public Class BackupJobTests
     ''' </summary>
     Private Shared Function RunBackup(ByVal intJobID As Integer, Optional ByVal objProcess As BackupProcess = Nothing) As BackupRecords
         License()
-        If objProcess Is Nothing Then objProcess = New BackupProcess(Nothing, Nothing, intJobID)
+        ' The central server's station as the engine has it while the server cannot be reached.
+        Dim rmsCentralServer As RemoteStation = New LocalStation(Net.IPAddress.Loopback, 0, 0, 131072, 262144, Nothing).CreateRemoteStation("127.0.0.1", GetFreePort(), 131072, 262144)
+        If objProcess Is Nothing Then objProcess = New BackupProcess(Nothing, rmsCentralServer, intJobID)
         objProcess.StartJobAsync()
         Return RunBackupWait(intJobID, objProcess)
     End Function

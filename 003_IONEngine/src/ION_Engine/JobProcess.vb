@@ -313,7 +313,7 @@ Public Class JobProcess
     ''' rules match, nor ION's own record and index files when blnSkipIONFiles. Each file listed
     ''' raises FileRetrievedForProcessingInBase; each file left out raises it and then
     ''' FileSkippedInBase (SkippedWithPurpose), so the index keeps it as skipped on purpose. A path
-    ''' that does not exist raises FileSkippedInBase as an error. Folders are counted in
+    ''' that does not exist raises both, FileSkippedInBase as an error. Folders are counted in
     ''' intDirectoryCount and the listed sizes summed in lngTotalSize.
     ''' </summary>
     Friend Function GetAllFilesToBeProcessed(ByVal intJobID As Integer, ByVal objFiles As JobFiles, ByVal blnSkipIONFiles As Boolean, ByRef intDirectoryCount As Integer, ByRef lngTotalSize As Long) As ArrayList
@@ -338,6 +338,8 @@ Public Class JobProcess
             ElseIf Directory.Exists(strPath) Then
                 AddFolder(strPath, objFiles.IncludeSubFolders, lstRules, blnSkipIONFiles, htSeen, lstFiles, intDirectoryCount, lngTotalSize)
             Else
+                ' The missing path gets its own index row, which the skip then marks.
+                RaiseEvent FileRetrievedForProcessingInBase(strPath, 0)
                 RaiseEvent FileSkippedInBase(strPath, 0, "", Date.Now, m_strSOURCE_FILE_NOT_FOUND, BackupFilesIndex.FileIndexStatuses.SkippedDueToError)
             End If
             If StopRequested Then Exit For
@@ -353,7 +355,8 @@ Public Class JobProcess
             strFiles = Directory.GetFiles(strFolder)
             If blnSubFolders Then strFolders = Directory.GetDirectories(strFolder)
         Catch ex As Exception
-            ' An unreadable folder is reported once and its contents are left out.
+            ' An unreadable folder is reported once, in a row of its own, and its contents are left out.
+            RaiseEvent FileRetrievedForProcessingInBase(strFolder, 0)
             RaiseEvent FileSkippedInBase(strFolder, 0, "", Date.Now, ex.Message, BackupFilesIndex.FileIndexStatuses.SkippedDueToError)
             Return
         End Try
