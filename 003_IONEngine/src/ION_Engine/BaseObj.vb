@@ -687,7 +687,8 @@ Namespace ION_Engine
             Dim dteStart As Date = Date.Now
             Do Until m_colMessageReplies.Contains(enmReplyType, intTransmissionID)
                 ' On a thread with a message loop (the client's window) the reply is handed over through it.
-                If Application.MessageLoop Then Application.DoEvents()
+                ' Mono stops reporting the loop once a modal dialog has closed, so open forms count too.
+                If Application.MessageLoop OrElse Application.OpenForms.Count > 0 Then Application.DoEvents()
                 Thread.Sleep(10)
                 If Date.Now.Subtract(dteStart).TotalSeconds > m_intReplyTimeout Then Return Nothing
             Loop
