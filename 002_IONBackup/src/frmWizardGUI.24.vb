@@ -593,7 +593,7 @@ Partial Public Class frmWizardGUI
     End Sub
 
     Private Sub HideTabMonitor()
-        tbcIO.TabPages.Remove(tabStations)
+        CloseTab(tabStations)
     End Sub
 
     Private Sub ShowTabCustomerID()

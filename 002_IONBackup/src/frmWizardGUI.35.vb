@@ -305,7 +305,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbMonitoringClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbMonitoringClose.Click
         Try
-            tbcIO.TabPages.Remove(tabMonitoring)
+            CloseTab(tabMonitoring)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)
@@ -735,7 +735,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbIncomingTransferClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbIncomingTransferClose.Click, upbIncomingTransfersCurrentClose.Click
         Try
-            tbcIO.TabPages.Remove(tabIncomingTransfers)
+            CloseTab(tabIncomingTransfers)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)
@@ -743,6 +743,18 @@ Partial Public Class frmWizardGUI
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Takes a page out of the wizard. The Welcome page is selected first when the page is the one
+    ''' shown (as HideAllTabsExceptWelcome does), so the tab control never points past its pages.
+    ''' </summary>
+    Private Sub CloseTab(ByVal tabPage As TabPage)
+        If tbcIO.SelectedTab Is tabPage AndAlso tbcIO.TabPages.Contains(tabWelcome) Then
+            tbcIO.SelectedTab = tabWelcome
+            Application.DoEvents()
+        End If
+        tbcIO.TabPages.Remove(tabPage)
+    End Sub
 
 #Region "Tray"
 
