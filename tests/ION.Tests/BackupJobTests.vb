@@ -74,9 +74,9 @@ Public Class BackupJobTests
     End Sub
 
     <Fact>
-    Public Sub AnIncrementalRunTakesOnlyChangedAndNewFilesAndLeavesOutTheGlobalRulesMatches()
+    Public Sub AnIncrementalRunTakesOnlyChangedAndNewFilesMarksRemovedOnesAndLeavesOutTheGlobalRulesMatches()
         Dim strDocs As String = MakeFolder("docs", "a.txt", "b.txt", "c.log")
-        Dim strMail As String = MakeFolder("mail", "m.txt")
+        Dim strMail As String = MakeFolder("mail", "m.txt", "old.txt")
         Dim objGlobalRule As New GlobalExcludeRules
         objGlobalRule.Add()
         objGlobalRule.Rule = GlobalExcludeRules.FilterRules.EndsWith
@@ -88,6 +88,7 @@ Public Class BackupJobTests
         File.WriteAllText(Path.Combine(strDocs, "b.txt"), "b changed")
         File.SetLastWriteTime(Path.Combine(strDocs, "b.txt"), Date.Now.AddMinutes(1))
         File.WriteAllText(Path.Combine(strMail, "n.txt"), "new")
+        File.Delete(Path.Combine(strMail, "old.txt"))
         Dim objIncremental As BackupJob = MakeJob("Incr", Job.BackupTypes.Incremental, objFull.ID)
         Dim objRecord As BackupRecords = RunBackup(objIncremental.ID)
 
@@ -98,6 +99,8 @@ Public Class BackupJobTests
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("n.txt"))
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.NotChanged, htStatus("m.txt"))
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose, htStatus("c.log"))
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.Deleted, htStatus("old.txt"))
+        Assert.Equal(6, New BackupFilesIndex(Path.Combine(objRecord.Destination, "FileIndex.xml"), False).Count)
         Assert.Equal(2, objRecord.FilesProcessed)
 
         ' The next incremental run chains on this one: nothing changed, nothing is copied.

@@ -776,6 +776,8 @@ Public Class BackupProcess
                 'Compare parent full to most recent full and determine actions
                 g_objLogger.Log("Organizing files", EventLogEntryType.Information)
                 RaiseEvent StateChanged("Organzing files for " & Me.Job.BackupType.ToString.ToLower, True)
+                ' The skips raised below are counted; the row they mark is a loose one, not a gathered file's.
+                m_objFileIndex.CreateNewRow()
                 For i As Integer = 0 To fileIndex.Count - 1
                     fileIndex.CurrentRowPosition = i
 
