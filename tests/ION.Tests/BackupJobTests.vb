@@ -21,10 +21,10 @@ Public Class BackupJobTests
     ''' The engine started on its own working folder, licensed as a registered station's database
     ''' has it, with the central server's stand-in: the client's Run Now (jo_run_now) makes its
     ''' scheduler back up a job of two folders with an excluded pattern, and the central server
-    ''' hears of the start and the completion.
+    ''' hears of the start and the completion; an hourly job last run an hour ago runs too.
     ''' </summary>
     <Fact>
-    Public Sub TheEnginesSchedulerBacksUpAJobSetToRunNow()
+    Public Sub TheEnginesSchedulerBacksUpAJobSetToRunNowAndAnHourlyJobThatIsDue()
         Dim objJob As BackupJob = MakeJob("Docs", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt", "b.tmp"), MakeFolder("photos", "p.jpg"))
         Dim objRule As New JobExcludeRules
         objRule.Add()
@@ -34,6 +34,16 @@ Public Class BackupJobTests
         objRule.Save()
         objJob.RunNow = True
         objJob.Save()
+        ' An hourly job is due when the minute of its last run comes round again.
+        If Date.Now.Second > 50 Then Threading.Thread.Sleep((61 - Date.Now.Second) * 1000)
+        Dim objHourly As BackupJob = MakeJob("Hourly", Job.BackupTypes.Full, 0, MakeFolder("mail", "m.txt"))
+        objHourly.Scheduled = True
+        objHourly.ScheduleType = Job.ScheduleTypes.Hourly
+        objHourly.ScheduleInterval = 1
+        objHourly.Sunday = True : objHourly.Monday = True : objHourly.Tuesday = True : objHourly.Wednesday = True
+        objHourly.Thursday = True : objHourly.Friday = True : objHourly.Saturday = True
+        objHourly.LastRan = Date.Now.AddHours(-1)
+        objHourly.Save()
         Dim objServer As New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(m_strRoot, "CentralServerUpdates"))
         Dim objSettings As New GlobalSettings
         objSettings.ServicePort = GetFreePort()
@@ -46,10 +56,12 @@ Public Class BackupJobTests
         objServer.Start()
         Dim objEngine As New Global.ION_Engine.ION_Engine
         Dim objRecord As New BackupRecords
+        Dim objHourlyRecord As New BackupRecords
         Try
             objEngine.StartEngine()
             Dim dteEnd As Date = Date.Now.AddSeconds(30)
-            Do Until (objRecord.SetToMostRecentRun(objJob.ID) = BaseObj.ReturnValue.Success AndAlso objRecord.Status <> BackupRecords.JobRunStatuses.InProgress) OrElse Date.Now > dteEnd
+            Do Until (objRecord.SetToMostRecentRun(objJob.ID) = BaseObj.ReturnValue.Success AndAlso objRecord.Status <> BackupRecords.JobRunStatuses.InProgress AndAlso _
+                      objHourlyRecord.SetToMostRecentRun(objHourly.ID) = BaseObj.ReturnValue.Success AndAlso objHourlyRecord.Status <> BackupRecords.JobRunStatuses.InProgress) OrElse Date.Now > dteEnd
                 Threading.Thread.Sleep(100)
             Loop
             Threading.Thread.Sleep(500)
@@ -60,6 +72,7 @@ Public Class BackupJobTests
 
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
         Assert.Equal(2, objRecord.FilesProcessed)
+        Assert.Equal(BackupRecords.JobRunStatuses.Completed, objHourlyRecord.Status)
         Dim htStatus As Hashtable = ReadIndex(objRecord.Destination)
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("p.jpg"))
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose, htStatus("b.tmp"))
