@@ -138,6 +138,33 @@ Public Class BackupJobTests
     End Sub
 
     <Fact>
+    Public Sub APreCommandRunsBeforeTheFilesAreGatheredAndAPostCommandAfterTheyAreCopied()
+        Dim strDocs As String = MakeFolder("docs", "a.txt")
+        Dim strBackups As String = Path.Combine(m_strRoot, "backups")
+        Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, strDocs)
+        Dim objCommands As New JobCommands
+        For Each objCommand As Object() In New Object() {
+                New Object() {JobCommands.JobCommandTypes.Post, "find . -name '*.zip' > ../copied.txt", strBackups},
+                New Object() {JobCommands.JobCommandTypes.Pre, "echo dump > dump.sql", strDocs}}
+            objCommands.Add()
+            objCommands.JobID = objJob.ID
+            objCommands.Type = CType(objCommand(0), JobCommands.JobCommandTypes)
+            objCommands.Command = "/bin/sh"
+            objCommands.Arguments = "-c """ & CStr(objCommand(1)) & """"
+            objCommands.WorkingPath = CStr(objCommand(2))
+            objCommands.Timeout = 30
+            objCommands.Save()
+        Next
+
+        Dim objRecord As BackupRecords = RunBackup(objJob.ID)
+
+        Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, ReadIndex(objRecord.Destination)("dump.sql"))
+        Dim strCopied As String = File.ReadAllText(Path.Combine(m_strRoot, "copied.txt"))
+        Assert.Contains("a.txt.zip", strCopied)
+        Assert.Contains("dump.sql.zip", strCopied)
+    End Sub
+
+    <Fact>
     Public Sub PurgeByCountKeepsTheNewestCopiesOfTheJob()
         Dim objJob As BackupJob = MakeJob("Daily", Job.BackupTypes.Full, 0, MakeFolder("docs", "a.txt"))
         objJob.PurgeRule = Job.PurgeRules.ByCount
