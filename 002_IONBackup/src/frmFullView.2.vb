@@ -45,14 +45,13 @@ Partial Public Class frmFullView
             upbSave.Enabled = False
 
             Me.StartPosition = FormStartPosition.CenterScreen
-            ' Making the form visible forces its handle and controls to exist, so the populate
-            ' step can set layout and text on them.
-            Me.Visible = True
+            ' Creating the handle forces the form's controls to exist, so the populate step can
+            ' set layout and text on them. (A form shown and hidden again before ShowDialog takes
+            ' no input on Mono.)
+            Me.CreateControl()
             Me.PopulateControlsFromJob(m_objJob)
+            ' CenterParent is set before ShowDialog so the dialog centres on the owner.
             Me.StartPosition = FormStartPosition.CenterParent
-            ' The base ShowDialog throws if the form is already visible, so it must be hidden
-            ' again first. CenterParent is set before this so the dialog centres on the owner.
-            Me.Visible = False
 
             ' Re-enable the save and close buttons
             upbClose.Enabled = True
