@@ -57,7 +57,8 @@ Public Class CentralServerStation
     ''' </summary>
     Public Sub SendToStations(ByVal strMessage As String)
         For intPos As Integer = m_locStation.RemoteStations.Count - 1 To 0 Step -1
-            If m_locStation.RemoteStations.Item(intPos).Connected Then m_locStation.RemoteStations.Item(intPos).SendMessage(strMessage)
+            Dim objStation As RemoteStation = m_locStation.RemoteStations.Item(intPos)
+            If objStation IsNot Nothing AndAlso objStation.Connected Then objStation.SendMessage(strMessage)
         Next
     End Sub
 
@@ -76,8 +77,10 @@ Public Class CentralServerStation
     Public Sub [Stop]()
         If m_locStation Is Nothing Then Exit Sub
         m_locStation.StopListening()
+        'a station that disconnects meanwhile leaves the list
         For intPos As Integer = m_locStation.RemoteStations.Count - 1 To 0 Step -1
-            If m_locStation.RemoteStations.Item(intPos).Connected Then m_locStation.RemoteStations.Item(intPos).Disconnect()
+            Dim objStation As RemoteStation = m_locStation.RemoteStations.Item(intPos)
+            If objStation IsNot Nothing AndAlso objStation.Connected Then objStation.Disconnect()
         Next
     End Sub
 

@@ -213,17 +213,89 @@ Public Class CentralServerTests
 
     <Fact>
     Public Sub TheServerGetsTheEngineLogOnRequest()
-        StartEngine()
+        ' The log stays where the process's first working folder was (an earlier test's, perhaps).
+        Dim strLogFolder As String = Path.GetDirectoryName(g_objLogger.LogFilePath)
+        Dim blnMade As Boolean = Not Directory.Exists(strLogFolder)
+        Directory.CreateDirectory(strLogFolder)
+        Try
+            StartEngine()
 
-        m_objServer.SendToStations(MessageTranslator.CreateEventLogTransfer())
+            m_objServer.SendToStations(MessageTranslator.CreateEventLogTransfer())
 
-        Dim strUpload As String = WaitForUpload("*.log")
-        Assert.Contains("Connecting to TalroTix server", File.ReadAllText(strUpload))
+            Dim strUpload As String = WaitForUpload("*.log")
+            Assert.Contains("Connecting to TalroTix server", File.ReadAllText(strUpload))
+        Finally
+            If blnMade Then Directory.Delete(strLogFolder, True)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Updates"
+
+    ''' <summary>
+    ''' The engine, installed and running as a program, finds a newer version on the server at its
+    ''' first timer tick and downloads it; asked to restart with the update, it puts the updater in
+    ''' place, starts it with its process ID and ends; the updater replaces the files and starts the
+    ''' new client.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUpdateOnTheServerIsDownloadedAndAppliedByTheUpdater()
+        Dim strInstall As String = InstallEngine()
+        CompileProgram(String.Format(CLIENT_SOURCE, "1.0.0.0"), Path.Combine(strInstall, "ION_Backup.exe"))
+        Dim strNew As String = Path.Combine(strInstall, "new")
+        Directory.CreateDirectory(strNew)
+        CompileProgram(String.Format(CLIENT_SOURCE, "2.0.0.0"), Path.Combine(strNew, "ION_Backup.exe"))
+        File.Copy(Path.Combine(BinFolder, "ION_Updater.exe"), Path.Combine(strNew, "ION_Updater.exe"))
+        File.WriteAllText(Path.Combine(strNew, "readme.txt"), "version 2")
+        Directory.CreateDirectory(Path.Combine(strInstall, "CentralServerUpdates"))
+        Dim strOffered As String = Path.Combine(strInstall, "CentralServerUpdates", "[2.0.0.0].zip")
+        ZipFile.CreateFromDirectory(strNew, strOffered)
+        Directory.Delete(strNew, True)
+        SetLicence(GlobalSettings.RegistrationStates.Registered)
+        m_objServer.Start()
+
+        Using objEngine As Process = StartProgram(strInstall, "ION_Engine.exe")
+            Dim strDownloaded As String = Path.Combine(strInstall, "Updates", "[2.0.0.0].zip")
+            Assert.True(WaitUntil(Function() File.Exists(strDownloaded), 60), "the update was not downloaded")
+            Assert.Equal(File.ReadAllBytes(strOffered), File.ReadAllBytes(strDownloaded))
+
+            m_objServer.SendToStations(MessageTranslator.CreateIONRestartRequest(MessageTranslator.IONrestartOptions.Restart, False, True))
+            Assert.True(EndsWithin(objEngine, 60), "the engine did not stop for the update")
+        End Using
+
+        Dim strStarted As String = Path.Combine(strInstall, "started.txt")
+        Assert.True(WaitUntil(Function() File.Exists(strStarted), 60), "the updater did not start the new client")
+        Assert.Equal("2.0.0.0 /s", File.ReadAllText(strStarted))
+        Assert.Equal("version 2", File.ReadAllText(Path.Combine(strInstall, "readme.txt")))
     End Sub
 
 #End Region
 
 #Region "Client and power control"
+
+    ''' <summary>
+    ''' The server asks the engine to start the client again: it starts the client beside it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheEngineStartsTheClientOnRequest()
+        Dim strInstall As String = InstallEngine()
+        CompileProgram(String.Format(CLIENT_SOURCE, "1.0.0.0"), Path.Combine(strInstall, "ION_Backup.exe"))
+        m_objServer.Start()
+
+        Using objEngine As Process = StartProgram(strInstall, "ION_Engine.exe")
+            Try
+                Assert.True(WaitUntil(Function() m_objServer.Received.Count > 0 OrElse CanConnect(m_intEnginePort), 30), "the engine did not start")
+                Assert.True(WaitUntil(Function()
+                                          m_objServer.SendToStations(MessageTranslator.CreateIONClientRestartRequest())
+                                          Return WaitUntil(Function() File.Exists(Path.Combine(strInstall, "started.txt")), 5)
+                                      End Function, 30), "the client was not started")
+                Assert.Equal("1.0.0.0 /s", File.ReadAllText(Path.Combine(strInstall, "started.txt")))
+            Finally
+                objEngine.Kill()
+            End Try
+        End Using
+    End Sub
 
     ''' <summary>
     ''' A backup run now whose job says Suspend asks the client to suspend the machine when it ends.
@@ -247,7 +319,45 @@ Public Class CentralServerTests
 
 #End Region
 
+#Region "Database migration"
+
+    ''' <summary>
+    ''' A version 2 database beside the station's: the engine ends at once, so the client can
+    ''' migrate it.
+    ''' </summary>
+    <Fact>
+    Public Sub AVersion2DatabaseStopsTheEngineForTheMigration()
+        Dim strInstall As String = InstallEngine()
+        File.WriteAllText(Path.Combine(strInstall, "ION2.udb"), "")
+
+        Using objEngine As Process = StartProgram(strInstall, "ION_Engine.exe")
+            Assert.True(EndsWithin(objEngine, 30), "the engine went on")
+        End Using
+        Assert.Contains("data migration", File.ReadAllText(Path.Combine(strInstall, "ION_Engine.log")))
+        Assert.False(CanConnect(m_intEnginePort))
+    End Sub
+
+#End Region
+
 #Region "Helpers"
+
+    ''' <summary>A stand-in client of the given version that notes its version and arguments.</summary>
+    Private Const CLIENT_SOURCE As String =
+        "[assembly: System.Reflection.AssemblyFileVersion(""{0}"")]" & vbLf &
+        "class P {{ static void Main(string[] a) {{ System.IO.File.WriteAllText(""started.txt"", ""{0} "" + string.Join("" "", a)); }} }}"
+
+    ''' <summary>
+    ''' The engine installed in the test's working folder (the folder of its database), as the
+    ''' installer puts it beside its libraries.
+    ''' </summary>
+    Private Function InstallEngine() As String
+        Dim strInstall As String = m_objWorkingFolder.Folder
+        For Each strFile As String In Directory.GetFiles(BinFolder, "*.dll")
+            File.Copy(strFile, Path.Combine(strInstall, Path.GetFileName(strFile)))
+        Next
+        File.Copy(Path.Combine(BinFolder, "ION_Engine.exe"), Path.Combine(strInstall, "ION_Engine.exe"))
+        Return strInstall
+    End Function
 
     ''' <summary>
     ''' The columns a station that registered earlier has, as the server's reply wrote them.
