@@ -116,8 +116,11 @@ Partial Public Class ION_Engine
             End If
 
             If m_objGlobalSettings IsNot Nothing Then
-                m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.ShuttingDown
-                m_objGlobalSettings.Save()
+                'a message handler saves settings and refreshes this copy on its own thread meanwhile
+                SyncLock m_objGlobalSettings
+                    m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.ShuttingDown
+                    m_objGlobalSettings.Save()
+                End SyncLock
             End If
 
             Try
@@ -152,8 +155,10 @@ Partial Public Class ION_Engine
             End If
 
             If m_objGlobalSettings IsNot Nothing Then
-                m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.Off
-                m_objGlobalSettings.Save()
+                SyncLock m_objGlobalSettings
+                    m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.Off
+                    m_objGlobalSettings.Save()
+                End SyncLock
             End If
 
             g_objLogger.Log("ION Engine has stopped.", EventLogEntryType.Information)

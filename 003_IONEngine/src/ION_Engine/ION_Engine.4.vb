@@ -303,13 +303,17 @@ Partial Public Class ION_Engine
     End Function
 
     Private Sub UpdateServerLastCommunicationTime()
-        Dim objMST As New GlobalSettings
+        Dim objMST As GlobalSettings
 
         ' The setting is saved through a separate instance. Refresh must come after Save so the
-        ' event-bound copy sees the new time.
-        objMST.LastCommunicationWithServer = Now
-        objMST.Save()
-        m_objGlobalSettings.Refresh()
+        ' event-bound copy sees the new time. The lock keeps the engine's start and stop from
+        ' saving that copy in between (the server's first message may come while they run).
+        SyncLock m_objGlobalSettings
+            objMST = New GlobalSettings
+            objMST.LastCommunicationWithServer = Now
+            objMST.Save()
+            m_objGlobalSettings.Refresh()
+        End SyncLock
 
         g_objLogger.Log("Updated server last communication time", EventLogEntryType.Information)
     End Sub

@@ -166,8 +166,10 @@ Partial Public Class ION_Engine
             ' whether or not startup completed. Steps after the failing one, including the
             ' throttler, are skipped.
             Thread.Sleep(500)
-            m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.Running
-            m_objGlobalSettings.Save()
+            SyncLock m_objGlobalSettings
+                m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.Running
+                m_objGlobalSettings.Save()
+            End SyncLock
         End Try
 
     End Sub
