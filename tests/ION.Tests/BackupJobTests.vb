@@ -273,10 +273,12 @@ Public Class BackupJobTests
 
     Private Shared Function RunBackupWait(ByVal intJobID As Integer, ByVal objProcess As BackupProcess) As BackupRecords
         Dim dteEnd As Date = Date.Now.AddSeconds(60)
-        Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
+        ' The run counts as finished once its end is told; its index is saved after that, until it
+        ' no longer runs.
+        Do Until (objProcess.IsFinished AndAlso Not objProcess.IsRunning) OrElse Date.Now > dteEnd
             Threading.Thread.Sleep(50)
         Loop
-        Assert.True(objProcess.IsFinished, "the backup did not end")
+        Assert.True(objProcess.IsFinished AndAlso Not objProcess.IsRunning, "the backup did not end")
         Dim objRecord As New BackupRecords
         objRecord.SetToMostRecentRun(intJobID)
         Return objRecord
