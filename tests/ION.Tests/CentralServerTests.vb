@@ -285,11 +285,10 @@ Public Class CentralServerTests
 
         Using objEngine As Process = StartProgram(strInstall, "ION_Engine.exe")
             Try
-                Assert.True(WaitUntil(Function() m_objServer.Received.Count > 0 OrElse CanConnect(m_intEnginePort), 30), "the engine did not start")
-                Assert.True(WaitUntil(Function()
-                                          m_objServer.SendToStations(MessageTranslator.CreateIONClientRestartRequest())
-                                          Return WaitUntil(Function() File.Exists(Path.Combine(strInstall, "started.txt")), 5)
-                                      End Function, 30), "the client was not started")
+                ' It connects to the server before it listens.
+                Assert.True(WaitUntil(Function() CanConnect(m_intEnginePort), 30), "the engine did not start")
+                m_objServer.SendToStations(MessageTranslator.CreateIONClientRestartRequest())
+                Assert.True(WaitUntil(Function() File.Exists(Path.Combine(strInstall, "started.txt"))), "the client was not started")
                 Assert.Equal("1.0.0.0 /s", File.ReadAllText(Path.Combine(strInstall, "started.txt")))
             Finally
                 objEngine.Kill()
