@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The engine's file backup job as the scheduler runs it, and the rules it rests on: what an
-''' incremental run takes, the global exclude rules, the purge after a backup, a pause and a stop.
+''' incremental run takes, the global exclude rules, a missing path, the commands before and after,
+''' the purge after a backup, a pause, a resume and a stop.
 ''' Each test has its own working folder, and so its own station database.
 ''' </summary>
 Public Class BackupJobTests
@@ -32,6 +33,10 @@ Public Class BackupJobTests
         objRule.Rule = JobExcludeRules.JobFilterRules.EndsWith
         objRule.Value = ".tmp"
         objRule.Save()
+        ' Zipped with AES and a password, each copy verified against its source.
+        objJob.Encryption = Dart.PowerTCP.Zip.Encryption.AES256
+        objJob.Password = "s3cret"
+        objJob.VerificationMode = Job.VerificationModes.AllFiles
         objJob.RunNow = True
         objJob.Save()
         ' An hourly job is due when the minute of its last run comes round again.
@@ -72,6 +77,8 @@ Public Class BackupJobTests
 
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
         Assert.Equal(2, objRecord.FilesProcessed)
+        Assert.Equal(2, objRecord.VerifiedFiles)
+        Assert.Equal(0, objRecord.VerificationFailures)
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, objHourlyRecord.Status)
         Dim htStatus As Hashtable = ReadIndex(objRecord.Destination)
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, htStatus("p.jpg"))
