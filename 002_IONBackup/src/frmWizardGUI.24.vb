@@ -509,6 +509,9 @@ Partial Public Class frmWizardGUI
         Dim intCount As Integer
 
         'Remove all tabs
+        ' No page is selected while they go: Mono otherwise reads the removed selected page when the
+        ' focus leaves it.
+        tbcIO.SelectedIndex = -1
         For intCount = tbcIO.TabCount - 1 To 0 Step -1
             ' Pages are removed from the last index down so that each removal cannot shift pages
             ' not yet visited.
