@@ -130,6 +130,24 @@ Public Class CentralServerTests
         WaitForPushed(MessageTranslator.EventTypes.StationIPupdateConfirmation)
     End Sub
 
+    ''' <summary>
+    ''' The client moves the engine to another port; the connections made before still carry the
+    ''' server's answers to the client.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterAPortChangeTheServersAnswersStillReachTheClient()
+        StartEngineAndConnectClient()
+        Dim intNewPort As Integer = GetFreePort()
+
+        Dim objSettings As New GlobalSettings(m_rmsEngine)
+        objSettings.ServicePort = intNewPort
+        Assert.Equal(BaseObj.ReturnValue.Success, objSettings.Save())
+
+        Assert.True(WaitUntil(Function() CanConnect(intNewPort)), "the engine does not listen on the new port")
+        m_rmsEngine.SendMessage(MessageTranslator.CreateStationIPupdateNotification(0, ""))
+        WaitForPushed(MessageTranslator.EventTypes.StationIPupdateConfirmation)
+    End Sub
+
 #End Region
 
 #Region "Housekeeping"

@@ -223,7 +223,7 @@ Namespace ION_Engine
                         Try
                             g_objLogger.Log("Changing ION Engine listening port from " & LocalStation.ListeningPort.ToString & " to " & m_objGlobalSettings.ServicePort.ToString, EventLogEntryType.Information)
                             LocalStation.StopListening()
-                            m_locLocalStation = New LocalStation(IPAddress.Any, m_objGlobalSettings.ServicePort, m_objGlobalSettings.StationID, m_objGlobalSettings.SendBufferSize, m_objGlobalSettings.ReceiveBufferSize, m_isyInvoker)
+                            LocalStation = New LocalStation(IPAddress.Any, m_objGlobalSettings.ServicePort, m_objGlobalSettings.StationID, m_objGlobalSettings.SendBufferSize, m_objGlobalSettings.ReceiveBufferSize, m_isyInvoker)
                             LocalStation.Listen(m_objGlobalSettings.ServicePort)
                         Catch Ex As Exception
                             g_objLogger.Log(Ex, "Error changin listening port")
