@@ -21,6 +21,10 @@ Friend Module Programs
         objInfo.WorkingDirectory = strFolder
         objInfo.UseShellExecute = False
         objInfo.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A temp folder of its own (and for the programs it starts): the updater runs as a single
+        ' instance, found through a pipe in the temp folder, and an updater of another run on this
+        ' machine would otherwise take over its start.
+        objInfo.EnvironmentVariables("TMPDIR") = Directory.CreateDirectory(Path.Combine(strFolder, "Temp")).FullName
         Return Process.Start(objInfo)
     End Function
 
