@@ -539,6 +539,8 @@ Partial Public Class frmWizardGUI
                 Case Else
                     DeleteSelectedBackupRecordsFromHistoryTab()
             End Select
+            ' A delete reloads the grid; the filter chosen stays in force.
+            ApplyFilterToDataGridView(dgvJobHistory, cboJobHistFilterColumn.Text, cboJobHistFilterValue.Text)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)
