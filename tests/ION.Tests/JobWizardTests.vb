@@ -1,0 +1,316 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports ION_Backup
+Imports ION_Engine
+Imports Xunit
+
+''' <summary>
+''' The job wizard of frmWizardGUI driven page by page through its own handlers against an engine
+''' started in this process on a working folder of its own, and the checks of its pages.
+''' </summary>
+Public Class JobWizardTests
+    Implements IDisposable
+
+    Private Const m_strSETTINGS_KEY As String = "SOFTWARE\TalroTix\ION\Settings"
+    Private Const m_strSERVICE_PORT_VALUE As String = "Service Port"
+    Private Const m_intSTATION_ID As Integer = 15
+
+    Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
+    Private ReadOnly m_strRoot As String = m_objWorkingFolder.Folder
+    Private ReadOnly m_objPreviousServicePort As Object
+    Private ReadOnly m_intEnginePort As Integer = GetFreePort()
+    Private ReadOnly m_objEngine As New Global.ION_Engine.ION_Engine
+    Private ReadOnly m_colReplies As New RemoteStation.MessageReplyCollection
+    Private m_rmsEngine As RemoteStation
+    Private m_frm As frmWizardGUI
+
+    Public Sub New()
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strSETTINGS_KEY)
+            m_objPreviousServicePort = objKey.GetValue(m_strSERVICE_PORT_VALUE)
+            objKey.SetValue(m_strSERVICE_PORT_VALUE, m_intEnginePort)
+        End Using
+        ' No central server: the station keeps the licence its database gives it, sending included.
+        Dim objSettings As New GlobalSettings
+        objSettings.ServerPort = GetFreePort()
+        objSettings.RegistrationState = GlobalSettings.RegistrationStates.Registered
+        objSettings.LicenseState = GlobalSettings.LicenseStates.Licensed
+        objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredWorkstation
+        objSettings.CanBackup = True
+        objSettings.CanSend = True
+        objSettings.LastCommunicationWithServer = Date.Now
+        objSettings.Save()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_frm IsNot Nothing Then m_frm.Dispose()
+        If m_rmsEngine IsNot Nothing AndAlso m_rmsEngine.Connected Then m_rmsEngine.Disconnect()
+        m_objEngine.StopEngine(MessageTranslator.IOClosedByReasons.User, False)
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strSETTINGS_KEY)
+            If m_objPreviousServicePort Is Nothing Then
+                objKey.DeleteValue(m_strSERVICE_PORT_VALUE, False)
+            Else
+                objKey.SetValue(m_strSERVICE_PORT_VALUE, m_objPreviousServicePort)
+            End If
+        End Using
+        m_objWorkingFolder.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' A local backup of a folder: name, type, the folder checked in the tree, destination, and
+    ''' Next on every page up to Save, which leaves the job with that folder and destination.
+    ''' </summary>
+    <Fact>
+    Public Sub ALocalBackupJobIsBuiltPageByPageAndSaved()
+        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        Dim strBackups As String = MakeFolder("backups")
+        OpenForm()
+
+        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+        m_frm.txtJobName.Text = "Docs"
+        Run("uscStartBackup_NextClicked")
+        Assert.Same(m_frm.tabJobBackupType, m_frm.tbcIO.SelectedTab)
+        Run("uscBackupType_NextClicked")
+        Assert.Same(m_frm.tabJobWhat, m_frm.tbcIO.SelectedTab)
+        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
+        Run("uscWhatBackup_NextClicked")
+        m_frm.txtJobDestination.Text = strBackups
+        Run("uscWhereBackup_NextClicked")
+        Assert.Same(m_frm.tabJobOutput, m_frm.tbcIO.SelectedTab)
+        Run("uscOutput_NextClicked")
+        Run("uscSchedule_NextClicked")
+        Run("uscPurge_NextClicked")
+        Run("uscPowerOptions_NextClicked")
+        Run("uscExtraSettings_NextClicked")
+        Assert.Same(m_frm.tabJobConfirm, m_frm.tbcIO.SelectedTab)
+        Run("upbJobSave_Click", m_frm.upbJobSave, EventArgs.Empty)
+
+        Assert.True(m_frm.tbcIO.TabPages.Contains(m_frm.tabJobDone))
+        Dim objJob As New Job
+        Assert.Equal(BaseObj.ReturnValue.Success, objJob.SetByName("Docs"))
+        Assert.Equal(Job.JobTypes.Backup, objJob.Type)
+        Assert.Equal(strBackups, objJob.Destination)
+        Dim objFiles As JobFiles = objJob.Files
+        Assert.Equal(1, objFiles.Count)
+        Assert.Equal(strFolder, objFiles.Path)
+    End Sub
+
+    ''' <summary>
+    ''' An off-site backup: no station chosen is refused; choosing one in My Stations makes it the
+    ''' destination that Save stores.
+    ''' </summary>
+    <Fact>
+    Public Sub ATransferJobGoesToTheStoredStationChosen()
+        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        AddStoredStation()
+        OpenForm()
+
+        Run("upbBackupTypeOffsite_Click", m_frm.upbBackupTypeOffsite, EventArgs.Empty)
+        m_frm.txtJobName.Text = "Offsite"
+        Run("uscStartBackup_NextClicked")
+        Run("uscBackupType_NextClicked")
+        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
+        Run("uscWhatBackup_NextClicked")
+        Assert.Same(m_frm.tabJobWhereTransfer, m_frm.tbcIO.SelectedTab)
+        Assert.False(CBool(Run("IsSimpleWhereTransferTabValid", False)))
+
+        ' A list takes a selection once its window exists (the shown page has made it).
+        Dim hdlList As IntPtr = m_frm.lvwTransferMyStations.Handle
+        m_frm.lvwTransferMyStations.Items(0).Selected = True
+        Run("lvwTransferMyStations_SelectedIndexChanged", m_frm.lvwTransferMyStations, EventArgs.Empty)
+        Assert.Equal("Offsite Box", m_frm.lblJobCurrentSelectedRemoteStation.Text)
+        Run("uscWhereTransfer_NextClicked")
+        Run("uscOutput_NextClicked")
+        Run("uscSchedule_NextClicked")
+        Run("uscPowerOptions_NextClicked")
+        Run("uscExtraSettings_NextClicked")
+        Run("upbJobSave_Click", m_frm.upbJobSave, EventArgs.Empty)
+
+        Dim objJob As New Job
+        Assert.Equal(BaseObj.ReturnValue.Success, objJob.SetByName("Offsite"))
+        Assert.Equal(Job.JobTypes.Transfer, objJob.Type)
+        Assert.Equal(m_intSTATION_ID, objJob.DestinationStationID)
+    End Sub
+
+    ''' <summary>
+    ''' The name must be given, usable as a folder name and not taken; a differential backup needs
+    ''' the full backup it works off; the destination folder must exist.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePagesRefuseWhatTheJobCannotUse()
+        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        MakeJob("Taken", strFolder)
+        OpenForm()
+        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+
+        m_frm.txtJobName.Text = "  "
+        Assert.False(CBool(Run("IsSimpleStartTabValid", False)))
+        m_frm.txtJobName.Text = "a/b"
+        Assert.False(CBool(Run("IsSimpleStartTabValid", False)))
+        m_frm.txtJobName.Text = "Taken"
+        Assert.False(CBool(Run("IsSimpleStartTabValid", False)))
+        m_frm.txtJobName.Text = "New"
+        Assert.True(CBool(Run("IsSimpleStartTabValid", False)))
+
+        m_frm.cboBackupType.Text = "Differential"
+        Assert.False(CBool(Run("IsSimpleBackupTypeTabValid", False)))
+        m_frm.cboBackupParentJob.Text = "Taken"
+        Assert.True(CBool(Run("IsSimpleBackupTypeTabValid", False)))
+
+        m_frm.txtJobDestination.Text = Path.Combine(m_strRoot, "missing")
+        Assert.False(CBool(Run("IsSimpleWhereBackupTabValid", False)))
+        m_frm.txtJobDestination.Text = strFolder
+        Assert.True(CBool(Run("IsSimpleWhereBackupTabValid", False)))
+    End Sub
+
+    ''' <summary>
+    ''' The System State box checks the tree's node, and clearing the node clears the box.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSystemStateBoxAndTheTreeFollowEachOther()
+        OpenForm()
+        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+        Dim nodSystemState As TreeNode = m_frm.utvWhat.FindNodeByPath("System State")
+
+        m_frm.chkSimpleWhatSystemState.Checked = True
+        Assert.Equal(UniverseTreeView.CheckBoxStates.Checked, DirectCast(nodSystemState.Tag, UniverseTreeView.NodeInfo).enmCheckState)
+        m_frm.utvWhat.ToggleTreeNodeState(nodSystemState)
+        Assert.False(m_frm.chkSimpleWhatSystemState.Checked)
+    End Sub
+
+#Region "Helpers"
+
+    ''' <summary>
+    ''' The form as the client has it after start-up: connected to the engine, its replies filed
+    ''' where it waits for them. Its window exists but is not shown (showing it loads the client).
+    ''' </summary>
+    Private Sub OpenForm()
+        m_objEngine.StartEngine()
+        Dim objClient As New LocalStation(IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
+        AddHandler objClient.ReceiveComplete,
+            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
+                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
+                Dim objReply As New RemoteStation.MessageReply
+                objReply.Message = strXML
+                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
+                objReply.RemoteStation = objFrom
+                objReply.DateReceived = Date.Now
+                objReply.TransmissionID = intTransmissionID
+                m_colReplies.Add(objReply)
+            End Sub
+        m_rmsEngine = objClient.CreateRemoteStation("127.0.0.1", m_intEnginePort, 131072, 262144)
+        m_rmsEngine.Connect()
+        Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "no connection to the engine")
+        BaseObj.MessageReplies = m_colReplies
+
+        m_frm = New frmWizardGUI
+        Dim hdlWindow As IntPtr = m_frm.Handle
+        GetType(frmWizardGUI).GetField("m_colMessageReplies", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, m_colReplies)
+        SetMember("m_rmsIONengine", m_rmsEngine)
+        SetMember("m_objEssentialSettings", New EssentialSettings)
+        SetMember("m_objGlobalSettings", New GlobalSettings)
+        SetMember("m_objGlobalSettingsThisMachine", New GlobalSettings)
+        ' The wizard's lists as the form's start fills them.
+        Run("InitializeTheLittleStuff")
+    End Sub
+
+    Private Function Run(ByVal strMethod As String, ByVal ParamArray aryArgs() As Object) As Object
+        Return GetType(frmWizardGUI).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m_frm, aryArgs)
+    End Function
+
+    ''' <summary>A member of the form, a field or (for WithEvents) the property over it.</summary>
+    Private Sub SetMember(ByVal strName As String, ByVal objValue As Object)
+        Dim objProperty As PropertyInfo = GetType(frmWizardGUI).GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
+        If objProperty IsNot Nothing Then
+            objProperty.SetValue(m_frm, objValue)
+        Else
+            GetType(frmWizardGUI).GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(m_frm, objValue)
+        End If
+    End Sub
+
+    ''' <summary>Another station of this customer, as the central server's list would leave it.</summary>
+    Private Sub AddStoredStation()
+        Dim objStation As New StoredStations
+        objStation.Add()
+        objStation.ID = m_intSTATION_ID
+        objStation.Name = "Offsite Box"
+        objStation.ExternalIP = "127.0.0.1"
+        objStation.LocalIP = "127.0.0.1"
+        objStation.AlternateIPAddress = ""
+        objStation.Port = GetFreePort()
+        objStation.LicenseType = "Registered Workstation"
+        objStation.Status = StoredStations.RemoteStationStatuses.Online
+        objStation.Save()
+    End Sub
+
+    Private Function MakeFolder(ByVal strName As String, ByVal ParamArray strFiles As String()) As String
+        Dim strFolder As String = Path.Combine(m_strRoot, strName)
+        Directory.CreateDirectory(strFolder)
+        For Each strFile As String In strFiles
+            File.WriteAllText(Path.Combine(strFolder, strFile), strFile & " in " & strName)
+        Next
+        Return strFolder
+    End Function
+
+    ''' <summary>A full local backup job of one folder.</summary>
+    Private Sub MakeJob(ByVal strName As String, ByVal strFolder As String)
+        Dim objJob As New BackupJob
+        objJob.Add()
+        With objJob
+            .Name = strName
+            .Description = ""
+            .Type = Job.JobTypes.Backup
+            .Status = Job.JobStatuses.Active
+            .BackupType = Job.BackupTypes.Full
+            .Destination = Path.Combine(m_strRoot, "backups")
+            .NamingConvention = "[Job Name] HH.mm.ss"
+            .OutputFileType = MessageTranslator.OutputFileTypes.SameAsOriginal
+            .ProcessType = Job.ProcessTypes.Update
+            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
+            .Encryption = Dart.PowerTCP.Zip.Encryption.None
+            .Password = ""
+            .VerificationMode = Job.VerificationModes.Off
+            .PurgeRule = Job.PurgeRules.None
+            .PowerOption = Job.PowerOptions.None
+            .ProcessPriority = Threading.ThreadPriority.Normal
+            .Monitored = Job.MonitorFlags.NotMonitored
+            .SkipIONFiles = True
+            .Scheduled = False
+            .RunNow = False
+            .LastRan = #1/1/1900#
+        End With
+        objJob.Save()
+        Dim objFiles As New JobFiles
+        objFiles.Add()
+        objFiles.JobID = objJob.ID
+        objFiles.Path = strFolder
+        objFiles.IncludeSubFolders = True
+        objFiles.Status = JobFiles.JobFileStatus.Included
+        objFiles.Save()
+    End Sub
+
+    ''' <summary>Waits while the form's window messages are handled, as its own waits do.</summary>
+    Private Shared Function WaitUntil(ByVal fncCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 30) As Boolean
+        Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)
+        Do Until fncCondition()
+            If Date.Now > dteEnd Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    Private Shared Function GetFreePort() As Integer
+        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
+        objListener.Stop()
+        Return intPort
+    End Function
+
+#End Region
+
+End Class
