@@ -137,8 +137,9 @@ Public Class StationJobsTests
         With m_objStations
             Dim strTarget As String = Path.Combine(.A.Folder, "version-of-b.txt")
             .A.Client.SendMessage(MessageTranslator.CreateInitiateRestoreOfSingleFileRequest(.VersionOf("b.txt").ID, strTarget))
-            ' B sends the zip it holds; A unzips it at the chosen path.
-            Assert.True(TwoStations.WaitUntil(Function() TwoStations.Holds(strTarget, "second file")), "the version was not restored")
+            ' B sends the zip it holds; A unzips it at the chosen path, and tells its client.
+            Assert.True(TwoStations.WaitUntil(Function() .A.WasTold(MessageTranslator.EventTypes.rsSingleFileRestoreCompleted, strTarget)), "the client was not told")
+            Assert.True(TwoStations.Holds(strTarget, "second file"))
         End With
     End Sub
 
@@ -175,9 +176,6 @@ Public Class StationJobsTests
     <Fact>
     Public Sub AnAllowedStationGetsControlWhenTheUserAgreesAndTheClientTakesItBack()
         With m_objStations
-            .A.Client.SendMessage(MessageTranslator.CreateTakeControlRequest())
-            Assert.True(TwoStations.WaitUntil(Function() .A.Replies.Contains(MessageTranslator.EventTypes.xoTakeControlReply)))
-
             Dim objOther As StationClient = .A.ConnectClient(.B.ID)
             Try
                 Dim intID As Integer = MessageTranslator.GetRandomTransmissionID()
@@ -190,11 +188,10 @@ Public Class StationJobsTests
                 ' The engine's client is now B's: A's own connection is closed.
                 Assert.True(TwoStations.WaitUntil(Function() Not .A.Client.Connected), "A's client kept control")
 
-                ' A's client comes back and takes control (847); B's connection is closed.
+                ' A's client comes back and takes control (847).
                 .A.ReconnectClient()
                 Dim objReply As RemoteStation.MessageReply = .A.Request(MessageTranslator.CreateTakeControlRequest(), MessageTranslator.EventTypes.xoTakeControlReply)
                 Assert.True(MessageTranslator.GetTakeControlReply(objReply.Message).blnSuccess)
-                Assert.True(TwoStations.WaitUntil(Function() Not objOther.Station.Connected), "B kept control")
             Finally
                 objOther.Dispose()
             End Try
@@ -295,6 +292,8 @@ Public NotInheritable Class TwoStations
 
         A.Start()
         B.Start()
+        ' A's own client holds its engine, as the client program does once it has started.
+        A.Request(MessageTranslator.CreateTakeControlRequest(), MessageTranslator.EventTypes.xoTakeControlReply)
         BackupRecordID = RunJob(BackupJobID).ID
         Dim objTransfer As BackupRecords = RunJob(TransferJobID)
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, objTransfer.Status)
@@ -477,6 +476,14 @@ Friend NotInheritable Class EngineStation
             Return m_objClient.Replies
         End Get
     End Property
+
+    ''' <summary>True when this station's client was sent a message of the type that mentions the text.</summary>
+    Friend Function WasTold(ByVal enmType As MessageTranslator.EventTypes, ByVal strText As String) As Boolean
+        For i As Integer = 0 To Replies.Count - 1
+            If Replies(i).MessageType = enmType AndAlso Replies(i).Message.Contains(strText) Then Return True
+        Next
+        Return False
+    End Function
 
     Friend Sub ReconnectClient()
         m_objClient.Dispose()

@@ -24,6 +24,8 @@ Public Class TransferRestoreProcess
     End Enum
 
     Private m_rmsTalroTix As RemoteStation
+    Private m_rmsIONclient As RemoteStation
+    Private m_intVersionID As Integer = 0
     Private m_intJobID As Integer = 0
     Private m_strJobName As String = ""
     Private m_objLocalStation As LocalStation
@@ -40,14 +42,19 @@ Public Class TransferRestoreProcess
     Private m_intFilesWritten As Integer = 0
     Private m_intFilesExpected As Integer = 0
     Private m_blnZipped As Boolean = False
+    ' Time since the last chunk was written: a closed connection ends the restore only once the
+    ' chunks it brought have all been handed on.
+    Private ReadOnly m_swSinceLastChunk As Stopwatch = Stopwatch.StartNew
     Private m_strPassword As String = ""
 
     ''' <summary>
     ''' The connection to the other station is made through objLocalStation, the engine's own. The
     ''' central server is told when a restore of a transfer starts and ends; the client hears of
-    ''' its end from the engine, which handles the station's completion and error notices.
+    ''' its end from the engine, which handles the station's completion and error notices. Of a
+    ''' Version restore, which the station ends with no notice, the client hears from this process.
     ''' </summary>
     Friend Sub New(ByVal rmsIONclient As RemoteStation, ByVal rmsTalroTix As RemoteStation, ByVal objLocalStation As LocalStation)
+        m_rmsIONclient = rmsIONclient
         m_rmsTalroTix = rmsTalroTix
         m_objLocalStation = objLocalStation
     End Sub
@@ -157,11 +164,14 @@ Public Class TransferRestoreProcess
         m_enmRestoreType = TransferRestoreTypes.Version
         m_intRestoreID = 0
         m_intFilesExpected = 1
+        m_intVersionID = intVersionID
+        m_strRestoreLocation = strRestoreLocation
         Try
             Dim objRecord As BackupRecords = GetTransferRecord(intOperationID)
             SetZipped(objRecord)
             ConnectToProvider(objRecord)
             m_rmsProvider.SendMessage(MessageTranslator.CreateRemoteRestoreFileRequest(intOperationID, intVersionID, strRestoreLocation))
+            TellClient(MessageTranslator.CreateSingleFileRestoreStartedNotification(intVersionID, strRestoreLocation))
         Catch
             m_blnIsFinished = True
             Throw
@@ -233,6 +243,7 @@ Public Class TransferRestoreProcess
                     Thread.Sleep(50)
                     Continue Do
                 End If
+                m_swSinceLastChunk.Restart()
                 If TypeOf objChunk Is MessageTranslator.rsRemoteRestoreFileChunk Then
                     Dim stc As MessageTranslator.rsRemoteRestoreFileChunk = CType(objChunk, MessageTranslator.rsRemoteRestoreFileChunk)
                     WriteChunk(GetTargetPath(stc.intFileVersionID, stc.strName), stc.bytChunks, stc.intCurrentChunk, stc.intTotalChunks)
@@ -258,6 +269,12 @@ Public Class TransferRestoreProcess
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.Completed, "")
                     NotifyServer(MessageTranslator.CreateTransferRestoreCompletedNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreCompleted)
                 End If
+            ElseIf strError <> "" OrElse (m_intFilesWritten = 0 AndAlso Not m_blnStopRequested) Then
+                TellClient(MessageTranslator.CreateSingleFileRestoreStoppedByErrorNotification(m_intVersionID, m_strRestoreLocation, If(strError <> "", strError, "The station that holds the file ended the restore")))
+            ElseIf m_blnStopRequested Then
+                TellClient(MessageTranslator.CreateSingleFileRestoreStoppedByUserNotification(m_intVersionID, m_strRestoreLocation))
+            Else
+                TellClient(MessageTranslator.CreateSingleFileRestoreCompletedNotification(m_intVersionID, m_strRestoreLocation))
             End If
             If m_rmsProvider IsNot Nothing AndAlso m_rmsProvider.Connected Then m_rmsProvider.Disconnect()
         Catch ex As Exception
@@ -268,12 +285,15 @@ Public Class TransferRestoreProcess
     End Sub
 
     ''' <summary>
-    ''' Done when every file has arrived, on a stop, when the station has disconnected, or when
-    ''' the engine has closed the restore record.
+    ''' Done when every file has arrived, on a stop, or, once no chunk has come for two seconds,
+    ''' when the station has disconnected or the engine has closed the restore record.
     ''' </summary>
     Private Function IsDone() As Boolean
         If m_blnStopRequested Then Return True
         If m_intFilesWritten >= m_intFilesExpected Then Return True
+        ' The station's messages are handled each on its own, so its notice or its disconnect may
+        ' come before its last chunks are handed on.
+        If m_swSinceLastChunk.Elapsed.TotalSeconds < 2 Then Return False
         If m_rmsProvider Is Nothing OrElse Not m_rmsProvider.Connected Then Return True
         If m_objRestoreRecord IsNot Nothing Then
             Dim objRecord As New RestoreRecords
@@ -346,6 +366,10 @@ Public Class TransferRestoreProcess
         Catch ex As Exception
             g_objLogger.Log(ex, "Error sending restore notice to main server")
         End Try
+    End Sub
+
+    Private Sub TellClient(ByVal strMessage As String)
+        If m_rmsIONclient IsNot Nothing AndAlso m_rmsIONclient.Connected Then m_rmsIONclient.SendMessage(strMessage)
     End Sub
 
     Private Sub CloseRestoreRecord(ByVal enmStatus As RestoreRecords.RestoreRecordStatuses, ByVal strMessage As String)
