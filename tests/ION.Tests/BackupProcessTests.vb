@@ -86,10 +86,11 @@ Public Class BackupProcessTests
         Dim objProcess As New BackupProcess(Nothing, Nothing, objJob.ID)
         objProcess.StartJobAsync()
         Dim dteEnd As Date = Date.Now.AddSeconds(60)
-        Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
+        ' The outcome events set IsFinished before the run's last step saves the indexes; it ends when it no longer runs.
+        Do Until (objProcess.IsFinished AndAlso Not objProcess.IsRunning) OrElse Date.Now > dteEnd
             Threading.Thread.Sleep(100)
         Loop
-        Assert.True(objProcess.IsFinished, "the backup did not end")
+        Assert.True(objProcess.IsFinished AndAlso Not objProcess.IsRunning, "the backup did not end")
         Return Path.Combine(objJob.Destination, objJob.Name)
     End Function
 
