@@ -142,7 +142,7 @@ Public Class JobWizardTests
     <Fact>
     Public Sub ThePagesRefuseWhatTheJobCannotUse()
         Dim strFolder As String = MakeFolder("docs", "a.txt")
-        MakeJob("Taken", strFolder)
+        MakeFolderBackupJob("Taken", strFolder, Path.Combine(m_strRoot, "backups"))
         OpenForm()
         Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
 
@@ -255,42 +255,6 @@ Public Class JobWizardTests
         Return strFolder
     End Function
 
-    ''' <summary>A full local backup job of one folder.</summary>
-    Private Sub MakeJob(ByVal strName As String, ByVal strFolder As String)
-        Dim objJob As New BackupJob
-        objJob.Add()
-        With objJob
-            .Name = strName
-            .Description = ""
-            .Type = Job.JobTypes.Backup
-            .Status = Job.JobStatuses.Active
-            .BackupType = Job.BackupTypes.Full
-            .Destination = Path.Combine(m_strRoot, "backups")
-            .NamingConvention = "[Job Name] HH.mm.ss"
-            .OutputFileType = MessageTranslator.OutputFileTypes.SameAsOriginal
-            .ProcessType = Job.ProcessTypes.Update
-            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
-            .Encryption = Dart.PowerTCP.Zip.Encryption.None
-            .Password = ""
-            .VerificationMode = Job.VerificationModes.Off
-            .PurgeRule = Job.PurgeRules.None
-            .PowerOption = Job.PowerOptions.None
-            .ProcessPriority = Threading.ThreadPriority.Normal
-            .Monitored = Job.MonitorFlags.NotMonitored
-            .SkipIONFiles = True
-            .Scheduled = False
-            .RunNow = False
-            .LastRan = #1/1/1900#
-        End With
-        objJob.Save()
-        Dim objFiles As New JobFiles
-        objFiles.Add()
-        objFiles.JobID = objJob.ID
-        objFiles.Path = strFolder
-        objFiles.IncludeSubFolders = True
-        objFiles.Status = JobFiles.JobFileStatus.Included
-        objFiles.Save()
-    End Sub
 
     ''' <summary>Waits while the form's window messages are handled, as its own waits do.</summary>
     Private Shared Function WaitUntil(ByVal fncCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 30) As Boolean

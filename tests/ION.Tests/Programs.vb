@@ -1,4 +1,5 @@
 Imports System.IO
+Imports ION_Engine
 
 ''' <summary>Runs the built programs the way their users do: from an install folder, under Mono.</summary>
 Friend Module Programs
@@ -66,6 +67,44 @@ Friend Module Programs
             objProcess.WaitForExit()
             Return strOut
         End Using
+    End Function
+
+    ''' <summary>A full local backup job of one folder into the destination, each run in a folder of its own.</summary>
+    Friend Function MakeFolderBackupJob(ByVal strName As String, ByVal strFolder As String, ByVal strDestination As String) As Integer
+        Dim objJob As New BackupJob
+        objJob.Add()
+        With objJob
+            .Name = strName
+            .Description = ""
+            .Type = Job.JobTypes.Backup
+            .Status = Job.JobStatuses.Active
+            .BackupType = Job.BackupTypes.Full
+            .Destination = strDestination
+            .NamingConvention = "[Job Name] HH.mm.ss"
+            .OutputFileType = MessageTranslator.OutputFileTypes.SameAsOriginal
+            .ProcessType = Job.ProcessTypes.Update
+            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
+            .Encryption = Dart.PowerTCP.Zip.Encryption.None
+            .Password = ""
+            .VerificationMode = Job.VerificationModes.Off
+            .PurgeRule = Job.PurgeRules.None
+            .PowerOption = Job.PowerOptions.None
+            .ProcessPriority = Threading.ThreadPriority.Normal
+            .Monitored = Job.MonitorFlags.NotMonitored
+            .SkipIONFiles = True
+            .Scheduled = False
+            .RunNow = False
+            .LastRan = #1/1/1900#
+        End With
+        objJob.Save()
+        Dim objFiles As New JobFiles
+        objFiles.Add()
+        objFiles.JobID = objJob.ID
+        objFiles.Path = strFolder
+        objFiles.IncludeSubFolders = True
+        objFiles.Status = JobFiles.JobFileStatus.Included
+        objFiles.Save()
+        Return objJob.ID
     End Function
 
 End Module

@@ -108,7 +108,7 @@ Public Class RunRestoreHistoryTests
     <Fact>
     Public Sub TheRestoreWizardRestoresTheChosenFileToAnotherFolder()
         Dim strSource As String = MakeFolder("docs", "a.txt", "b.txt")
-        RunBackup(MakeJob("Docs", strSource))
+        RunBackup(MakeFolderBackupJob("Docs", strSource, Path.Combine(m_strRoot, "backups")))
         Dim strTarget As String = Path.Combine(m_strRoot, "restored")
         Directory.CreateDirectory(strTarget)
         OpenForm()
@@ -145,11 +145,11 @@ Public Class RunRestoreHistoryTests
     ''' </summary>
     <Fact>
     Public Sub TheHistoryFiltersTheOperationsAndDeletesTheOneChosen()
-        Dim intJobID As Integer = MakeJob("Docs", MakeFolder("docs", "a.txt"))
+        Dim intJobID As Integer = MakeFolderBackupJob("Docs", MakeFolder("docs", "a.txt"), Path.Combine(m_strRoot, "backups"))
         Dim objFirst As BackupRecords = RunBackup(intJobID)
         Threading.Thread.Sleep(1100)
         RunBackup(intJobID)
-        RunBackup(MakeJob("Mail", MakeFolder("mail", "m.txt")))
+        RunBackup(MakeFolderBackupJob("Mail", MakeFolder("mail", "m.txt"), Path.Combine(m_strRoot, "backups")))
         OpenForm()
         m_frm.tbcIO.TabPages.Add(m_frm.tabJobHistory)
 
@@ -301,43 +301,6 @@ Public Class RunRestoreHistoryTests
         Return strFolder
     End Function
 
-    ''' <summary>A local backup job of one folder into backups\, each run in a folder of its own.</summary>
-    Private Function MakeJob(ByVal strName As String, ByVal strFolder As String) As Integer
-        Dim objJob As New BackupJob
-        objJob.Add()
-        With objJob
-            .Name = strName
-            .Description = ""
-            .Type = Job.JobTypes.Backup
-            .Status = Job.JobStatuses.Active
-            .BackupType = Job.BackupTypes.Full
-            .Destination = Path.Combine(m_strRoot, "backups")
-            .NamingConvention = "[Job Name] HH.mm.ss"
-            .OutputFileType = MessageTranslator.OutputFileTypes.SameAsOriginal
-            .ProcessType = Job.ProcessTypes.Update
-            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
-            .Encryption = Dart.PowerTCP.Zip.Encryption.None
-            .Password = ""
-            .VerificationMode = Job.VerificationModes.Off
-            .PurgeRule = Job.PurgeRules.None
-            .PowerOption = Job.PowerOptions.None
-            .ProcessPriority = Threading.ThreadPriority.Normal
-            .Monitored = Job.MonitorFlags.NotMonitored
-            .SkipIONFiles = True
-            .Scheduled = False
-            .RunNow = False
-            .LastRan = #1/1/1900#
-        End With
-        objJob.Save()
-        Dim objFiles As New JobFiles
-        objFiles.Add()
-        objFiles.JobID = objJob.ID
-        objFiles.Path = strFolder
-        objFiles.IncludeSubFolders = True
-        objFiles.Status = JobFiles.JobFileStatus.Included
-        objFiles.Save()
-        Return objJob.ID
-    End Function
 
     Private Function RunBackup(ByVal intJobID As Integer) As BackupRecords
         Dim objProcess As New BackupProcess(Nothing, Nothing, intJobID)
