@@ -235,14 +235,6 @@ Public Class BackupJobTests
         Assert.Equal(1, intStops)
     End Sub
 
-    Private Shared Function GetFreePort() As Integer
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
     Private Function MakeFolder(ByVal strName As String, ByVal ParamArray strFiles As String()) As String
         Dim strFolder As String = Path.Combine(m_strRoot, strName)
         Directory.CreateDirectory(strFolder)

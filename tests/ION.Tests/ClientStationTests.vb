@@ -262,14 +262,6 @@ Public Class ClientStationTests
         Return True
     End Function
 
-    Private Shared Function GetFreePort() As Integer
-        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
 #End Region
 
 End Class

@@ -88,12 +88,4 @@ Public Class ClientTests
         xmlValues.Save(Path.Combine(strKeyFolder, "values.xml"))
     End Sub
 
-    Private Shared Function GetFreePort() As Integer
-        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
 End Class

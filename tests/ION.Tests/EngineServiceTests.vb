@@ -168,14 +168,6 @@ Public Class EngineServiceTests
         Return True
     End Function
 
-    Private Shared Function GetFreePort() As Integer
-        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
     Private Shared Function CanConnect(ByVal intPort As Integer) As Boolean
         Try
             Using objClient As New TcpClient

@@ -250,14 +250,6 @@ Public Class HostJobsTests
         Return Path.Combine(objJob.Destination, objJob.Name)
     End Function
 
-    Friend Shared Function GetFreePort() As Integer
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
     Private Shared Function ReadRecord(ByVal strOperation As String) As BackupRecords
         Dim objRecord As New BackupRecords
         objRecord.SetFromFile(Path.Combine(strOperation, "BackupRecord.xml"))
@@ -364,12 +356,12 @@ Friend NotInheritable Class RunningEngine
     Private ReadOnly m_rmsEngine As RemoteStation
 
     Friend Sub New()
-        Dim intEnginePort As Integer = HostJobsTests.GetFreePort()
+        Dim intEnginePort As Integer = GetFreePort()
         Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(m_strSETTINGS_KEY)
             m_objPreviousServicePort = objKey.GetValue(m_strSERVICE_PORT_VALUE)
             objKey.SetValue(m_strSERVICE_PORT_VALUE, intEnginePort)
         End Using
-        m_objServer = New CentralServer.CentralServerStation(HostJobsTests.GetFreePort(), Path.Combine(Path.GetTempPath(), "ion-cs-" & Guid.NewGuid().ToString("N")))
+        m_objServer = New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(Path.GetTempPath(), "ion-cs-" & Guid.NewGuid().ToString("N")))
         Dim objSettings As New GlobalSettings
         objSettings.ServerPort = m_objServer.Port
         objSettings.Save()

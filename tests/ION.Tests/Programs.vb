@@ -69,6 +69,15 @@ Friend Module Programs
         End Using
     End Function
 
+    ''' <summary>A port of 127.0.0.1 that nothing listens on now.</summary>
+    Friend Function GetFreePort() As Integer
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+        objListener.Stop()
+        Return intPort
+    End Function
+
     ''' <summary>A full local backup job of one folder into the destination, each run in a folder of its own.</summary>
     Friend Function MakeFolderBackupJob(ByVal strName As String, ByVal strFolder As String, ByVal strDestination As String) As Integer
         Dim objJob As New BackupJob

@@ -322,14 +322,6 @@ Public Class RunRestoreHistoryTests
         Return True
     End Function
 
-    Private Shared Function GetFreePort() As Integer
-        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
-
 #End Region
 
 End Class

@@ -247,7 +247,7 @@ Public NotInheritable Class TwoStations
     Friend ReadOnly BackupFolder As String
 
     Public Sub New()
-        m_objServer = New CentralServer.CentralServerStation(EngineStation.GetFreePort(), Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates"))
+        m_objServer = New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates"))
         m_objServer.Start()
         A = New EngineStation(10, "Station A", m_objServer.Port)
         B = New EngineStation(20, "Station B", m_objServer.Port)
@@ -521,14 +521,6 @@ Friend NotInheritable Class EngineStation
         Dim xmlValues As New Xml.Linq.XElement("values", New Xml.Linq.XElement("value", New Xml.Linq.XAttribute("name", strName), New Xml.Linq.XAttribute("type", strType), strValue))
         xmlValues.Save(Path.Combine(strKeyFolder, "values.xml"))
     End Sub
-
-    Friend Shared Function GetFreePort() As Integer
-        Dim objListener As New TcpListener(IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
-        objListener.Stop()
-        Return intPort
-    End Function
 
 End Class
 
