@@ -214,6 +214,10 @@ Public Class HostJobsTests
             Dim stcEntries As MessageTranslator.FolderAndFileInfo() = MessageTranslator.GetSubFolderAndFileReply(objEngine.Ask(MessageTranslator.CreateSubFoldersAndFilesRequest(strFolder), MessageTranslator.EventTypes.xoGetSubFolderAndFilesReply))
             Assert.Equal({"sub", "a.txt"}, stcEntries.Select(Function(e) Path.GetFileName(e.strPath)).ToArray())
             Assert.Equal({False, True}, stcEntries.Select(Function(e) e.blnIsFile).ToArray())
+            File.WriteAllText(Path.Combine(strFolder, "sub", "b.txt"), "bbb")
+            Dim stcFolderSize As MessageTranslator.xoGetFolderSizeReply = MessageTranslator.GetGetFolderSizeReply(objEngine.Ask(MessageTranslator.CreateGetFolderSizeRequest(strFolder), MessageTranslator.EventTypes.xoGetFolderSizeReply))
+            Assert.Equal({4L, 2L}, {stcFolderSize.lngSize, stcFolderSize.lngNumberOfFiles})
+            Assert.Equal(3L, MessageTranslator.GetGetFileSizeReply(objEngine.Ask(MessageTranslator.CreateGetFileSizeRequest(Path.Combine(strFolder, "sub", "b.txt")), MessageTranslator.EventTypes.xoGetFileSizeReply)).lngSize)
 
             Assert.True(MessageTranslator.GetSQLokReply(objEngine.Ask(MessageTranslator.CreateSQLokRequest(), MessageTranslator.EventTypes.xoSQLokReply)).blnAvailable)
             Assert.Contains(m_strSqlServer, MessageTranslator.GetSQLAvailableInstancesReply(objEngine.Ask(MessageTranslator.CreateSQLAvailableInstancesRequest(), MessageTranslator.EventTypes.xoSQLAvailableInstancesReply)).Cast(Of String)())

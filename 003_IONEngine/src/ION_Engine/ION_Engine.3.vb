@@ -364,6 +364,10 @@ Partial Public Class ION_Engine
                     HandleSubFolderAndFileRequest(objRemoteStation, MessageTranslator.GetSubFoldersAndFilesRequest(strXML), intTransmissionID)
 
                 Case EventTypes.xoGetFolderSizeRequest
+                    HandleGetSizeOfFolderOrFileRequest(objRemoteStation, MessageTranslator.GetGetFolderSizeRequest(strXML))
+
+                Case EventTypes.xoGetFileSizeRequest
+                    HandleGetSizeOfFolderOrFileRequest(objRemoteStation, MessageTranslator.GetGetFileSizeRequest(strXML))
 
                 Case EventTypes.xoRemoteAccessAuthorizationReply
                     UpdateRepliesCollection(strXML, e, objRemoteStation, dteDateInitiated, intTransmissionID)

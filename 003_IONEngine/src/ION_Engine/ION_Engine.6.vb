@@ -174,8 +174,10 @@ Partial Public Class ION_Engine
 
         If File.Exists(strPath) Then
             lngFileSize = JobProcess.GetFileSize(strPath)
+            objRM.SendMessage(MessageTranslator.CreateGetFileSizeReply(strPath, lngFileSize))
         ElseIf Directory.Exists(strPath) Then
             lngFolderSize = GetSizeOfFolder(strPath, False, lngSize)
+            objRM.SendMessage(MessageTranslator.CreateGetFolderSizeReply(strPath, lngFolderSize, lngSize))
         Else
             'This path is invalid - should never happen
         End If

@@ -768,6 +768,17 @@ Partial Friend Class MessageTranslator
         Friend strPath As String
     End Structure
 
+    Friend Structure xoGetFolderSizeReply
+        Friend strPath As String
+        Friend lngSize As Long
+        Friend lngNumberOfFiles As Long
+    End Structure
+
+    Friend Structure xoGetFileSizeReply
+        Friend strPath As String
+        Friend lngSize As Long
+    End Structure
+
     Friend Structure xoSQLDatabaseRequest
         Friend strServerName As String
         Friend strUserName As String

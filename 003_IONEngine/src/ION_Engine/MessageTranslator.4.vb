@@ -363,6 +363,65 @@ Partial Friend Class MessageTranslator
         GetPathExistsReply = stc
 
     End Function
+
+    Friend Shared Function CreateGetFolderSizeRequest(ByVal strPath As String) As String
+        Dim nnv As New NodeNameAndValueCollection
+        nnv.Add("PA", strPath)
+
+        CreateGetFolderSizeRequest = CreateXML(EventTypes.xoGetFolderSizeRequest, nnv)
+    End Function
+
+    Friend Shared Function GetGetFolderSizeRequest(ByVal strMsg As String) As String
+        GetGetFolderSizeRequest = GetTopNode(strMsg).SelectSingleNode("PA").InnerText
+    End Function
+
+    ''' <summary>
+    ''' The folder's size in bytes (SI) and the number of files under it (NF), with its path (PA).
+    ''' </summary>
+    Friend Shared Function CreateGetFolderSizeReply(ByVal strPath As String, ByVal lngSize As Long, ByVal lngNumberOfFiles As Long) As String
+        Dim nnv As New NodeNameAndValueCollection
+        nnv.Add("PA", strPath)
+        nnv.Add("SI", lngSize.ToString)
+        nnv.Add("NF", lngNumberOfFiles.ToString)
+
+        CreateGetFolderSizeReply = CreateXML(EventTypes.xoGetFolderSizeReply, nnv)
+    End Function
+
+    Friend Shared Function GetGetFolderSizeReply(ByVal strMsg As String) As xoGetFolderSizeReply
+        Dim nod As System.Xml.XmlNode = GetTopNode(strMsg)
+        Dim stc As MessageTranslator.xoGetFolderSizeReply
+        stc.strPath = nod.SelectSingleNode("PA").InnerText
+        stc.lngSize = CLng(nod.SelectSingleNode("SI").InnerText)
+        stc.lngNumberOfFiles = CLng(nod.SelectSingleNode("NF").InnerText)
+        GetGetFolderSizeReply = stc
+    End Function
+
+    Friend Shared Function CreateGetFileSizeRequest(ByVal strPath As String) As String
+        Dim nnv As New NodeNameAndValueCollection
+        nnv.Add("PA", strPath)
+
+        CreateGetFileSizeRequest = CreateXML(EventTypes.xoGetFileSizeRequest, nnv)
+    End Function
+
+    Friend Shared Function GetGetFileSizeRequest(ByVal strMsg As String) As String
+        GetGetFileSizeRequest = GetTopNode(strMsg).SelectSingleNode("PA").InnerText
+    End Function
+
+    Friend Shared Function CreateGetFileSizeReply(ByVal strPath As String, ByVal lngSize As Long) As String
+        Dim nnv As New NodeNameAndValueCollection
+        nnv.Add("PA", strPath)
+        nnv.Add("SI", lngSize.ToString)
+
+        CreateGetFileSizeReply = CreateXML(EventTypes.xoGetFileSizeReply, nnv)
+    End Function
+
+    Friend Shared Function GetGetFileSizeReply(ByVal strMsg As String) As xoGetFileSizeReply
+        Dim nod As System.Xml.XmlNode = GetTopNode(strMsg)
+        Dim stc As MessageTranslator.xoGetFileSizeReply
+        stc.strPath = nod.SelectSingleNode("PA").InnerText
+        stc.lngSize = CLng(nod.SelectSingleNode("SI").InnerText)
+        GetGetFileSizeReply = stc
+    End Function
 #End Region
 
 #Region "Job Notifications"
