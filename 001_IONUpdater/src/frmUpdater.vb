@@ -125,7 +125,7 @@ Public Class frmUpdater
                         End If
                     Else
                         m_objEventLog.WriteEntry("Attempting to stop ION engine...", EventLogEntryType.Information)
-                        Dim lstIONServer() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName("ION_Engine")
+                        Dim lstIONServer() As System.Diagnostics.Process = GetProgramProcesses("ION_Engine")
                         If lstIONServer.Length > 0 Then
                             If Not WaitForProcessToExit(lstIONServer(0), 15000) Then
                                 MessageBox.Show("Updater could not continue because ION engine is still running.", "Updater", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

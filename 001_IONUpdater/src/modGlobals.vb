@@ -52,4 +52,32 @@ Module modGlobals
 
     End Function
 
+    ''' <summary>
+    ''' The processes of one of ION's programs, found by process name. Under Mono every managed
+    ''' program is named mono-sgen, so where no process has the name, the processes whose command
+    ''' line (/proc/[pid]/cmdline) runs the program's .exe are returned.
+    ''' </summary>
+    Friend Function GetProgramProcesses(ByVal strProgramName As String) As System.Diagnostics.Process()
+
+        Dim objProcesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName(strProgramName)
+        If objProcesses.Length > 0 OrElse Not Directory.Exists("/proc") Then Return objProcesses
+
+        Dim lstProcesses As New List(Of System.Diagnostics.Process)
+        For Each objProcess As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+            Try
+                For Each strArgument As String In File.ReadAllText("/proc/" & objProcess.Id.ToString & "/cmdline").Split(ChrW(0))
+                    If String.Equals(Path.GetFileName(strArgument), strProgramName & ".exe", StringComparison.OrdinalIgnoreCase) Then
+                        lstProcesses.Add(objProcess)
+                        Exit For
+                    End If
+                Next
+            Catch ex As Exception
+                'the process ended meanwhile
+            End Try
+        Next
+
+        Return lstProcesses.ToArray
+
+    End Function
+
 End Module

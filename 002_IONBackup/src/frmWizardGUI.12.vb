@@ -899,9 +899,9 @@ Partial Public Class frmWizardGUI
 
                 utvWhat.Dispose()
 
-                ' The engine is stopped only on a shutdown request. A close for an update or a
-                ' client-only restart leaves the engine running.
-                If m_blnShutDownRequested Then
+                ' The engine is stopped on a shutdown request and for an update (the updater waits
+                ' for it to end, with the reason Update). A client-only restart leaves it running.
+                If m_blnShutDownRequested Or m_blnShutDownForUpdate Then
 
                     StopIONengine(enmCloseReason)
 
@@ -948,7 +948,7 @@ Partial Public Class frmWizardGUI
 
         Dim objProcess() As Diagnostics.Process
 
-        objProcess = Diagnostics.Process.GetProcessesByName("ION_Engine")
+        objProcess = ION_Engine.ION_Engine.GetProgramProcesses("ION_Engine")
 
         Dim intID As Integer
 
@@ -1011,8 +1011,13 @@ Partial Public Class frmWizardGUI
                 End If
 
                 ' The engine gets 3000 ms to exit after the request. After that it is killed. Only
-                ' the first process with this name is waited on or killed.
-                If Not objProcess(0).WaitForExit(3000) Then
+                ' the first process with this name is waited on or killed. HasExited is polled, as
+                ' under Mono WaitForExit returns at once for a process this program did not start.
+                Dim dteKill As Date = Date.Now.AddMilliseconds(3000)
+                Do Until objProcess(0).HasExited OrElse Date.Now > dteKill
+                    System.Threading.Thread.Sleep(250)
+                Loop
+                If Not objProcess(0).HasExited Then
 
                     g_objLogger.Log("Client must kill engine process because engine has not shut down in alloted time.", EventLogEntryType.Error)
 

@@ -338,7 +338,7 @@ Partial Public Class frmWizardGUI
     Private Function CheckIfIONserviceIsRunning() As Boolean
 
         'Check if the ION engine is running.  Return true if it's running or we can start it
-        Dim aryIONengine As Process() = Process.GetProcessesByName("ION_Engine")
+        Dim aryIONengine As Process() = ION_Engine.ION_Engine.GetProgramProcesses("ION_Engine")
         Dim blnReturn As Boolean = False
 
         If aryIONengine.Length > 0 Then

@@ -54,13 +54,39 @@ Partial Public Class ION_Engine
     End Function
 
     Friend Shared Function IsIONclientRunningOnThisMachine() As Boolean
-        Dim pcsProcesses As Process() = System.Diagnostics.Process.GetProcessesByName("ION_Backup")
+        Dim pcsProcesses As Process() = GetProgramProcesses("ION_Backup")
         If pcsProcesses.Length > 0 Then Return True
 
         pcsProcesses = System.Diagnostics.Process.GetProcessesByName("ION_Backup.vshost")
         If pcsProcesses.Length > 0 Then Return True
 
         Return False
+    End Function
+
+    ''' <summary>
+    ''' The processes of one of ION's programs, found by process name. Under Mono every managed
+    ''' program is named mono-sgen, so where no process has the name, the processes whose command
+    ''' line (/proc/[pid]/cmdline) runs the program's .exe are returned.
+    ''' </summary>
+    Public Shared Function GetProgramProcesses(ByVal strProgramName As String) As Process()
+        Dim pcsProcesses As Process() = System.Diagnostics.Process.GetProcessesByName(strProgramName)
+        If pcsProcesses.Length > 0 OrElse Not Directory.Exists("/proc") Then Return pcsProcesses
+
+        Dim lstProcesses As New List(Of Process)
+        For Each objProcess As Process In System.Diagnostics.Process.GetProcesses()
+            Try
+                For Each strArgument As String In File.ReadAllText("/proc/" & objProcess.Id.ToString & "/cmdline").Split(ChrW(0))
+                    If String.Equals(Path.GetFileName(strArgument), strProgramName & ".exe", StringComparison.OrdinalIgnoreCase) Then
+                        lstProcesses.Add(objProcess)
+                        Exit For
+                    End If
+                Next
+            Catch ex As Exception
+                'the process ended meanwhile
+            End Try
+        Next
+
+        Return lstProcesses.ToArray
     End Function
 
     Private Sub PurgeOldMessagesFromCollection()

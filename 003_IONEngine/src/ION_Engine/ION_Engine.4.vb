@@ -67,12 +67,17 @@ Partial Public Class ION_Engine
     Private Sub KillIONClient(ByVal blnRestart As Boolean, Optional ByVal blnRestartSilent As Boolean = False)
         Try
             ' Only the first process named ION_Backup is closed or killed.
-            Dim objProcesses() As Process = Process.GetProcessesByName("ION_Backup")
+            Dim objProcesses() As Process = GetProgramProcesses("ION_Backup")
             If objProcesses.Length > 0 Then
                 objProcesses(0).CloseMainWindow()
                 ' CloseMainWindow only asks the client to exit. It gets 5000 ms (5 s) before it is
-                ' killed.
-                If Not objProcesses(0).WaitForExit(5000) Then
+                ' killed. HasExited is polled, as under Mono WaitForExit returns at once for a
+                ' process this program did not start.
+                Dim dteKill As Date = Date.Now.AddMilliseconds(5000)
+                Do Until objProcesses(0).HasExited OrElse Date.Now > dteKill
+                    Thread.Sleep(250)
+                Loop
+                If Not objProcesses(0).HasExited Then
                     g_objLogger.Log("Could not close ION Client so using kill command.", EventLogEntryType.Warning)
                     objProcesses(0).Kill()
                 End If
@@ -82,7 +87,7 @@ Partial Public Class ION_Engine
             Try
                 ' If the graceful close threw, the process list is read again and a kill is
                 ' attempted. Failures are only logged, so the restart below still runs.
-                Dim objProcesses() As Process = Process.GetProcessesByName("ION_Backup")
+                Dim objProcesses() As Process = GetProgramProcesses("ION_Backup")
                 If objProcesses.Length > 0 Then
                     objProcesses(0).Kill()
                 End If
