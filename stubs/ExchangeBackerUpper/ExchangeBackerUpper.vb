@@ -58,7 +58,8 @@ Public Class ExchangeBackerUpper
         If Not strDestination.EndsWith("\") AndAlso Not strDestination.EndsWith("/") Then strDestination &= "\"
         Dim strArgs As String = "backup ""@" & strBKSPath.Replace("""", "") & """ /J """ & strJobName.Replace("""", "") & """ /D """ & _
             strDescription.Replace("""", "") & """ /F """ & (strDestination & "Exchange.bkf").Replace("""", "") & """ /L:s"
-        Dim strLogFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Microsoft\Windows NT\NTBackup\Data")
+        ' ntbackup's log folder, spelt as the engine's WindowsBackup spells it: here the case of a name counts.
+        Dim strLogFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Microsoft\Windows NT\NTbackup\Data")
         Dim dteBefore As Date = NewestLogTime(strLogFolder)
 
         Dim psi As New ProcessStartInfo(strNtBackup, strArgs)

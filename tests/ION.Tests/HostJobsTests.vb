@@ -115,6 +115,14 @@ Public Class HostJobsTests
         Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.SkippedDueToError, objIndex.Status)
         Assert.Contains("did not successfully complete", objIndex.Message)
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, ReadRecord(strOperation).Status)
+
+        ' A differential job backs up the storage groups of the job it belongs to.
+        Dim objChild As BackupJob = MakeJob("Host Differential")
+        objChild.BackupType = Job.BackupTypes.Differential
+        objChild.ParentJobID = objJob.ID
+        objChild.Save()
+        Dim objChildIndex As New BackupExchangeIndex(Path.Combine(RunBackup(objChild, False, True), "ExchangeIndex.xml"), False)
+        Assert.Equal("MAIL01", objChildIndex.ServerName)
     End Sub
 
     <Fact>
@@ -131,13 +139,14 @@ Public Class HostJobsTests
     End Sub
 
     ''' <summary>
-    ''' System State is backed up by Windows' ntbackup, found on the PATH; here a small script stands in
-    ''' for it, writing the .bkf it is given and a log where ntbackup keeps its logs.
+    ''' System State and Exchange are backed up by Windows' ntbackup, found on the PATH; here a small script
+    ''' stands in for it, writing the .bkf it is given and a log where ntbackup keeps its logs.
     ''' </summary>
     <Fact>
-    Public Sub ASystemStateBackupRunsNtbackupIntoTheOperationFolderAndReadsItsLog()
+    Public Sub ASystemStateAndExchangeBackupRunNtbackupIntoTheOperationFolderAndReadItsLog()
         Dim objJob As BackupJob = MakeJob()
         AddFile(objJob, "System State")
+        AddExchangeServer(objJob)
         Dim strBin As String = Path.Combine(m_objWorkingFolder.Folder, "bin")
         Directory.CreateDirectory(strBin)
         File.WriteAllText(Path.Combine(strBin, "ntbackup.exe"), "#!/bin/sh" & vbLf &
@@ -151,7 +160,7 @@ Public Class HostJobsTests
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(m_objWorkingFolder.Folder, "data"))
         Dim strOperation As String
         Try
-            strOperation = RunBackup(objJob, False, False)
+            strOperation = RunBackup(objJob, False, True)
         Finally
             Environment.SetEnvironmentVariable("PATH", strPreviousPath)
             Environment.SetEnvironmentVariable("XDG_DATA_HOME", strPreviousData)
@@ -161,6 +170,9 @@ Public Class HostJobsTests
         Assert.Equal("System State", objIndex.SourcePath)
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, objIndex.Status)
         Assert.Contains("backup systemstate /F", File.ReadAllText(Path.Combine(strOperation, "System State", "System State.bkf")))
+        Dim objExchangeIndex As New BackupExchangeIndex(Path.Combine(strOperation, "ExchangeIndex.xml"), False)
+        Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.Success, objExchangeIndex.Status)
+        Assert.Contains("backup @", File.ReadAllText(Path.Combine(strOperation, "Exchange", "Exchange.bkf")))
     End Sub
 
     <Fact>
@@ -309,12 +321,12 @@ Public Class HostJobsTests
         objDatabases.Save()
     End Sub
 
-    ''' <summary>A full backup job with no files, zipping into an operation folder named after it.</summary>
-    Private Function MakeJob() As BackupJob
+    ''' <summary>A full backup job with no files, zipping into an operation folder named after it (a job is saved under its name).</summary>
+    Private Function MakeJob(Optional ByVal strName As String = "Host") As BackupJob
         Dim objJob As New BackupJob
         objJob.Add()
         With objJob
-            .Name = "Host"
+            .Name = strName
             .Description = ""
             .Type = Job.JobTypes.Backup
             .Status = Job.JobStatuses.Active

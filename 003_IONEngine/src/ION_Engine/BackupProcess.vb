@@ -1231,7 +1231,7 @@ Public Class BackupProcess
                     .LastModifedDate = Now()
                     .Message = ""
                     .ProcessingTime = 0
-                    .ServerName = Me.Job.ExchangeServers.ServerName
+                    .ServerName = objServer.ServerName
                     .StartTime = Now()
                     .Status = BackupExchangeIndex.ExchangeIndexStatuses.Pending
                     .StorageGroup = objStorageGroups.Name
