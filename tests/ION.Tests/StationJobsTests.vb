@@ -137,8 +137,10 @@ Public Class StationJobsTests
         With m_objStations
             Dim strTarget As String = Path.Combine(.A.Folder, "version-of-b.txt")
             .A.Client.SendMessage(MessageTranslator.CreateInitiateRestoreOfSingleFileRequest(.VersionOf("b.txt").ID, strTarget))
-            ' B sends the zip it holds; A unzips it at the chosen path, and tells its client.
+            ' B sends the zip it holds; A unzips it at the chosen path, and tells its client (whose
+            ' progress window waits for the start before it shows its bar) that it started and ended.
             Assert.True(TwoStations.WaitUntil(Function() .A.WasTold(MessageTranslator.EventTypes.rsSingleFileRestoreCompleted, strTarget)), "the client was not told")
+            Assert.True(.A.WasTold(MessageTranslator.EventTypes.rsSingleFileRestoreStarted, strTarget), "the client was not told of the start")
             Assert.True(TwoStations.Holds(strTarget, "second file"))
         End With
     End Sub
