@@ -278,8 +278,16 @@ Public Class CentralServerTests
             Assert.True(WaitUntil(Function() File.Exists(strDownloaded), 60), "the update was not downloaded")
             Assert.Equal(File.ReadAllBytes(strOffered), File.ReadAllBytes(strDownloaded))
 
-            m_objServer.SendToStations(MessageTranslator.CreateIONRestartRequest(MessageTranslator.IONrestartOptions.Restart, False, True))
-            Assert.True(EndsWithin(objEngine, 60), "the engine did not stop for the update")
+            ' A client that runs, not connected to the engine, is closed before the update: it is
+            ' found by its command line, as mono names its process mono-sgen.
+            Dim strRunning As String = Path.Combine(strInstall, "running")
+            Directory.CreateDirectory(strRunning)
+            CompileProgram("class P { static void Main() { System.Threading.Thread.Sleep(120000); } }", Path.Combine(strRunning, "ION_Backup.exe"))
+            Using objClient As Process = StartProgram(strRunning, "ION_Backup.exe")
+                m_objServer.SendToStations(MessageTranslator.CreateIONRestartRequest(MessageTranslator.IONrestartOptions.Restart, False, True))
+                Assert.True(EndsWithin(objEngine, 60), "the engine did not stop for the update")
+                Assert.True(EndsWithin(objClient, 5), "the running client was not closed for the update")
+            End Using
         End Using
 
         Dim strStarted As String = Path.Combine(strInstall, "started.txt")

@@ -30,11 +30,18 @@ Public Class UpdaterTests
         Directory.Delete(strNew, True)
         Dim lngUpdater As Long = New FileInfo(Path.Combine(strInstall, "ION_Updater.exe")).Length
 
-        ' The engine starts the updater with its own PID and then stops; the updater waits for it.
-        Using objEngine As Process = Process.Start("sleep", "2"),
-              objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe", objEngine.Id.ToString)
+        ' The client starts the updater with its own PID and then ends; the engine, run by mono (its
+        ' process is named mono-sgen, so it is found by its command line), ends later. The updater
+        ' waits for both.
+        Dim strRunning As String = Path.Combine(strInstall, "running")
+        Directory.CreateDirectory(strRunning)
+        CompileProgram("class P { static void Main() { System.Threading.Thread.Sleep(8000); } }", Path.Combine(strRunning, "ION_Engine.exe"))
+        Using objEngine As Process = StartProgram(strRunning, "ION_Engine.exe"),
+              objClient As Process = Process.Start("sleep", "2"),
+              objUpdater As Process = StartProgram(strInstall, "ION_Updater.exe", objClient.Id.ToString)
             Assert.True(EndsWithin(objUpdater, 60), "the updater did not end")
             Assert.True(objEngine.HasExited, "the updater went on before the engine ended")
+            Assert.True(objClient.HasExited, "the updater went on before the client ended")
         End Using
 
         Assert.Equal("engine 2", File.ReadAllText(Path.Combine(strInstall, "ION_Engine.exe")))
