@@ -17,23 +17,28 @@ Public Class HostJobsTests
     Private ReadOnly m_objWorkingFolder As New EngineWorkingFolder
     ' A server of the SQL-DMO stand-in's setting, named for this test alone and removed after it.
     Private ReadOnly m_strSqlServer As String = "IONTEST-" & Guid.NewGuid().ToString("N").Substring(0, 8)
-    Private ReadOnly m_strSqlSetting As String = Path.Combine(Path.GetDirectoryName(GetType(SQLDMO.Database).Assembly.Location), "SQLDMO.txt")
+    Private Shared ReadOnly m_strSqlSetting As String = Path.Combine(Path.GetDirectoryName(GetType(SQLDMO.Database).Assembly.Location), "SQLDMO.txt")
 
     ' The central server's station the engine hands each run; nothing listens at its port, as when the server is down.
     Private ReadOnly m_rmsCentralServer As RemoteStation = New LocalStation(Net.IPAddress.Loopback, 0, 0, 131072, 262144, Nothing).CreateRemoteStation("127.0.0.1", GetFreePort(), 131072, 262144)
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveSqlServer(m_strSqlServer)
+        m_objWorkingFolder.Dispose()
+    End Sub
+
+    ''' <summary>Takes the server out of the SQL-DMO stand-in's setting.</summary>
+    Friend Shared Sub RemoveSqlServer(ByVal strServer As String)
         If File.Exists(m_strSqlSetting) Then
-            Dim strLines As String() = File.ReadAllLines(m_strSqlSetting).Where(Function(s) Not s.StartsWith(m_strSqlServer)).ToArray()
+            Dim strLines As String() = File.ReadAllLines(m_strSqlSetting).Where(Function(s) Not s.StartsWith(strServer)).ToArray()
             If strLines.Length = 0 Then File.Delete(m_strSqlSetting) Else File.WriteAllLines(m_strSqlSetting, strLines)
         End If
-        m_objWorkingFolder.Dispose()
     End Sub
 
     <Fact>
     Public Sub ASqlServerBackupWritesEachDatabasesBackupFileAndItsIndex()
         Dim objJob As BackupJob = MakeJob()
-        AddSqlServer(objJob, "Sales", "Stock")
+        AddSqlServer(objJob, m_strSqlServer, "Sales", "Stock")
 
         Dim strOperation As String = RunBackup(objJob, True, False)
 
@@ -51,7 +56,7 @@ Public Class HostJobsTests
     <Fact>
     Public Sub AStationNotLicensedForSqlServerBacksUpNoDatabaseAndCountsAnError()
         Dim objJob As BackupJob = MakeJob()
-        AddSqlServer(objJob, "Sales", "Stock")
+        AddSqlServer(objJob, m_strSqlServer, "Sales", "Stock")
 
         Dim strOperation As String = RunBackup(objJob, False, False)
 
@@ -72,7 +77,7 @@ Public Class HostJobsTests
     <Fact>
     Public Sub ADatabaseIsRestoredFromItsBackupUnderANewNameAndTheRestoreIsRecorded()
         Dim objJob As BackupJob = MakeJob()
-        AddSqlServer(objJob, "Sales")
+        AddSqlServer(objJob, m_strSqlServer, "Sales")
         Dim strOperation As String = RunBackup(objJob, True, False)
         Dim objInfo As New DatabaseRestoreInfo
         objInfo.SourceDatabaseName = "Sales"
@@ -214,7 +219,7 @@ Public Class HostJobsTests
     ''' </summary>
     <Fact>
     Public Sub AClientAsksTheEngineAboutItsHostAndReadsTheAnswers()
-        AddSqlServer(MakeJob(), "Sales")
+        AddSqlServer(MakeJob(), m_strSqlServer, "Sales")
         Dim strFolder As String = Path.Combine(m_objWorkingFolder.Folder, "data")
         Directory.CreateDirectory(Path.Combine(strFolder, "sub"))
         File.WriteAllText(Path.Combine(strFolder, "a.txt"), "a")
@@ -298,14 +303,14 @@ Public Class HostJobsTests
     End Sub
 
     ''' <summary>The job's SQL Server (Windows login) with the given databases; the stand-in's setting knows them.</summary>
-    Private Sub AddSqlServer(ByVal objJob As BackupJob, ByVal ParamArray strDatabases As String())
+    Friend Shared Sub AddSqlServer(ByVal objJob As BackupJob, ByVal strServer As String, ByVal ParamArray strDatabases As String())
         For Each strDatabase As String In strDatabases
-            File.AppendAllText(m_strSqlSetting, m_strSqlServer & vbTab & strDatabase & vbTab & "3" & Environment.NewLine)
+            File.AppendAllText(m_strSqlSetting, strServer & vbTab & strDatabase & vbTab & "3" & Environment.NewLine)
         Next
         Dim objServer As New JobDatabaseServers(Nothing)
         objServer.Add()
         objServer.JobID = objJob.ID
-        objServer.ServerName = m_strSqlServer
+        objServer.ServerName = strServer
         objServer.UserName = ""
         objServer.Password = ""
         objServer.AuthenticationType = JobDatabaseServers.ServerAuthenticationTypes.Windows

@@ -30,16 +30,27 @@ Public Class StationJobsTests
             Dim objRecord As New ReceiveRecords
             Assert.Equal(BaseObj.ReturnValue.Success, objRecord.SetBy(.A.ID, .TransferRecordID))
             Assert.Equal(ReceiveRecords.ReceiveRecordStatuses.Complete, objRecord.Status)
-            Assert.Equal(2, objRecord.FilesProcessed)
+            Assert.Equal(3, objRecord.FilesProcessed)
             Dim strLocation As String = objRecord.Location
             Assert.True(File.Exists(strLocation & "ReceiveRecord.xml"))
             Dim objIndex As New ReceiveFileRecordIndex(strLocation & "ReceiveFileIndex.xml", False)
-            Assert.Equal(2, objIndex.Count)
-            ' The backup's zip of each file is held there as it was sent.
+            Assert.Equal(3, objIndex.Count)
+            ' The backup's zip of each file is held there as it was sent, the database's .bak as it is.
             For i As Integer = 0 To objIndex.Count - 1
                 objIndex.CurrentRowPosition = i
                 Assert.True(File.Exists(strLocation & objIndex.Destination), objIndex.Destination)
             Next
+            Assert.Single(Directory.GetFiles(strLocation, .SqlServer & "-Sales.bak", SearchOption.AllDirectories))
+
+            ' A records the database sent as a version of this transfer; its client, asking A's engine as
+            ' its off-site restore view does, reads it with its server and database.
+            BaseObj.MessageReplies = .A.Replies
+            Dim objDatabases As New TransferDatabaseRecordVersions(.A.Client)
+            Assert.Equal(BaseObj.ReturnValue.Success, objDatabases.SetByBackupRecordID(.TransferRecordID, True))
+            Assert.Equal(1, objDatabases.Count)
+            Assert.Equal(.SqlServer, objDatabases.ServerName)
+            Assert.Equal("Sales", objDatabases.Database)
+            Assert.Equal(TransferFileRecordVersions.FileRecordStatuses.BackedUp, objDatabases.Status)
         End With
     End Sub
 
@@ -231,7 +242,8 @@ End Class
 
 ''' <summary>
 ''' Stations A and B with the central server's stand-in; A has a backup job of a folder (a.txt,
-''' sub/b.txt) and a transfer job sending that backup to B, and both have run once.
+''' sub/b.txt) and a SQL Server database (Sales, on the SQL-DMO stand-in) and a transfer job sending
+''' that backup to B, and both have run once.
 ''' </summary>
 Public NotInheritable Class TwoStations
     Implements IDisposable
@@ -247,6 +259,7 @@ Public NotInheritable Class TwoStations
     Friend ReadOnly BackupRecordID As Integer
     Friend ReadOnly TransferRecordID As Integer
     Friend ReadOnly BackupFolder As String
+    Friend ReadOnly SqlServer As String = "IONTEST-" & Guid.NewGuid().ToString("N").Substring(0, 8)
 
     Public Sub New()
         m_objServer = New CentralServer.CentralServerStation(GetFreePort(), Path.Combine(m_objWorkingFolder.Folder, "CentralServerUpdates"))
@@ -264,6 +277,10 @@ Public NotInheritable Class TwoStations
         Dim objBackupJob As BackupJob = BackupProcessTests.MakeJob(SourceFolder, Path.Combine(A.Folder, "backups"), "")
         BackupJobID = objBackupJob.ID
         BackupFolder = Path.Combine(objBackupJob.Destination, objBackupJob.Name)
+        HostJobsTests.AddSqlServer(objBackupJob, SqlServer, "Sales")
+        Dim objSettings As New GlobalSettings
+        objSettings.AllowSQLServer = True
+        objSettings.Save()
         Dim objTransferJob As New Job
         objTransferJob.Add()
         With objTransferJob
@@ -307,6 +324,7 @@ Public NotInheritable Class TwoStations
         B.Dispose()
         m_objServer.Stop()
         m_objWorkingFolder.Dispose()
+        HostJobsTests.RemoveSqlServer(SqlServer)
     End Sub
 
     ''' <summary>

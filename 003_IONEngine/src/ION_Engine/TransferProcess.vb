@@ -28,11 +28,20 @@ Public Class TransferProcess
     Private m_strRefusal As String = ""
     Private m_rmsDestination As RemoteStation
 
-    ''' <summary>One file to send: the path sent as its name, the file read, its version ID.</summary>
+    ''' <summary>
+    ''' One file to send: the path sent as its name, the file read, its version ID, whether it is a
+    ''' zip already; for a database's backup file its server, database and size, for Exchange's the
+    ''' server and storage group of each group it holds.
+    ''' </summary>
     Private Structure TransferItem
         Friend strName As String
         Friend strPath As String
         Friend intVersionID As Integer
+        Friend blnZipped As Boolean
+        Friend strServerName As String
+        Friend strDatabase As String
+        Friend lngDatabaseSize As Long
+        Friend lstStorageGroups As List(Of KeyValuePair(Of String, String))
     End Structure
 
     Friend Sub New(ByVal rmsION As RemoteStation, ByVal rmsTalroTix As RemoteStation, ByVal intJobID As Integer)
@@ -136,11 +145,12 @@ Public Class TransferProcess
                     If StopRequested Then Exit For
                     Dim objVersion As TransferFileRecordVersions = RecordVersion(stcItem)
                     Dim intSkipped As Integer = m_objBackupRecord.FilesSkipped
-                    SendFile(stcItem, blnZipped, intChunkSize)
+                    SendFile(stcItem, stcItem.blnZipped, intChunkSize)
                     If m_objBackupRecord.FilesSkipped > intSkipped Then
                         objVersion.Status = TransferFileRecordVersions.FileRecordStatuses.SkippedDueToError
                         objVersion.Save()
                     End If
+                    RecordDatabaseVersions(stcItem, objVersion.Status)
                     While PauseRequested AndAlso Not StopRequested
                         Thread.Sleep(500)
                     End While
@@ -212,7 +222,8 @@ Public Class TransferProcess
     ''' <summary>
     ''' The files to send. For a backup job, the backed-up files of the owning job's latest
     ''' successful run, named by their path there (without the .zip of a zipped backup), with
-    ''' its operation folder as parent path. For files, the job's own files gathered through its
+    ''' its operation folder as parent path, then the backup files of its databases and Exchange
+    ''' storage groups. For files, the job's own files gathered through its
     ''' exclude rules. Each is numbered here; its version row gives the ID it is sent with.
     ''' </summary>
     Private Function GetItemsToTransfer(ByRef strParentBackupPath As String, ByRef blnZipped As Boolean, ByRef lngTotalBytes As Long) As List(Of TransferItem)
@@ -237,9 +248,12 @@ Public Class TransferProcess
                 stcItem.strName = stcItem.strPath
                 If blnZipped AndAlso stcItem.strName.ToLower.EndsWith(".zip") Then stcItem.strName = stcItem.strName.Substring(0, stcItem.strName.Length - 4)
                 stcItem.intVersionID = objIndex.ID
+                stcItem.blnZipped = blnZipped
                 lstItems.Add(stcItem)
                 lngTotalBytes += GetFileSize(stcItem.strPath)
             Next
+            AddDatabaseItems(strParentBackupPath, lstItems, lngTotalBytes)
+            AddExchangeItems(strParentBackupPath, lstItems, lngTotalBytes)
         Else
             Dim intDirectories As Integer = 0
             Dim lstFiles As ArrayList = GetAllFilesToBeProcessed(Me.Job.ID, Me.Job.Files, Me.Job.SkipIONFiles, intDirectories, lngTotalBytes)
@@ -254,6 +268,57 @@ Public Class TransferProcess
         End If
         Return lstItems
     End Function
+
+    ''' <summary>
+    ''' The .bak file of each database the backup backed up (its DatabaseIndex.xml names it below
+    ''' the operation folder). It is no zip: its chunks are zipped on the way as a file's are.
+    ''' </summary>
+    Private Sub AddDatabaseItems(ByVal strParentBackupPath As String, ByVal lstItems As List(Of TransferItem), ByRef lngTotalBytes As Long)
+        Dim strIndexPath As String = GetDatabaseIndexPath(strParentBackupPath)
+        If Not File.Exists(strIndexPath) Then Return
+        Dim objIndex As New BackupDatabasesIndex(strIndexPath, False)
+        For i As Integer = 0 To objIndex.Count - 1
+            objIndex.CurrentRowPosition = i
+            If objIndex.Status <> BackupFilesIndex.FileIndexStatuses.BackedUp Then Continue For
+            Dim stcItem As New TransferItem
+            stcItem.strPath = strParentBackupPath & objIndex.DestinationPath.TrimStart("\"c, "/"c)
+            stcItem.strName = stcItem.strPath
+            stcItem.strServerName = objIndex.ServerName
+            stcItem.strDatabase = objIndex.Database
+            stcItem.lngDatabaseSize = objIndex.DatabaseSize
+            lstItems.Add(stcItem)
+            lngTotalBytes += GetFileSize(stcItem.strPath)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The files of the Exchange backup (the folder its ExchangeIndex.xml names below the operation
+    ''' folder), each carrying the storage groups backed up into it.
+    ''' </summary>
+    Private Sub AddExchangeItems(ByVal strParentBackupPath As String, ByVal lstItems As List(Of TransferItem), ByRef lngTotalBytes As Long)
+        Dim strIndexPath As String = GetExchangeIndexPath(strParentBackupPath)
+        If Not File.Exists(strIndexPath) Then Return
+        Dim objIndex As New BackupExchangeIndex(strIndexPath, False)
+        Dim lstGroups As New List(Of KeyValuePair(Of String, String))
+        Dim strDestination As String = ""
+        For i As Integer = 0 To objIndex.Count - 1
+            objIndex.CurrentRowPosition = i
+            If objIndex.Status <> BackupExchangeIndex.ExchangeIndexStatuses.Success Then Continue For
+            lstGroups.Add(New KeyValuePair(Of String, String)(objIndex.ServerName, objIndex.StorageGroup))
+            strDestination = strParentBackupPath & objIndex.DestinationPath.TrimStart("\"c, "/"c)
+        Next
+        If lstGroups.Count = 0 Then Return
+        Dim arrFiles As String() = {strDestination}
+        If Directory.Exists(strDestination) Then arrFiles = Directory.GetFiles(strDestination)
+        For Each strFile As String In arrFiles
+            Dim stcItem As New TransferItem
+            stcItem.strPath = strFile
+            stcItem.strName = strFile
+            stcItem.lstStorageGroups = lstGroups
+            lstItems.Add(stcItem)
+            lngTotalBytes += GetFileSize(strFile)
+        Next
+    End Sub
 
     ''' <summary>
     ''' Connects to the job's destination station at the address its connect type names, and
@@ -367,6 +432,67 @@ Public Class TransferProcess
         stcItem.intVersionID = objVersion.ID
         Return objVersion
     End Function
+
+    ''' <summary>
+    ''' A database's backup file sent is recorded as a version of its database (database_record_versions,
+    ''' under this job's database_records row of its server and database, added when missing), an
+    ''' Exchange backup file as a version of each storage group it holds (exchange_record_versions,
+    ''' likewise); with the status of its file version, the station as destination.
+    ''' </summary>
+    Private Sub RecordDatabaseVersions(ByVal stcItem As TransferItem, ByVal enmStatus As TransferFileRecordVersions.FileRecordStatuses)
+        Dim lngSize As Long = GetFileSize(stcItem.strPath)
+        If stcItem.strDatabase IsNot Nothing Then
+            Dim objRecord As New TransferDatabaseRecords
+            If objRecord.SetByServerAndDatabase(stcItem.strServerName, stcItem.strDatabase, Me.Job.ID) <> BaseObj.ReturnValue.Success Then
+                objRecord.Add()
+                objRecord.JobID = Me.Job.ID
+                objRecord.ServerName = stcItem.strServerName
+                objRecord.Database = stcItem.strDatabase
+                objRecord.CreateDate = Date.Now
+            End If
+            objRecord.LastBackup = Date.Now
+            objRecord.Status = enmStatus
+            objRecord.Save()
+
+            Dim objVersion As New TransferDatabaseRecordVersions
+            objVersion.Add()
+            objVersion.DatabaseID = objRecord.ID
+            objVersion.BackupID = m_objBackupRecord.ID
+            objVersion.BackupDate = Date.Now
+            objVersion.SourceSize = stcItem.lngDatabaseSize
+            objVersion.DestinationSize = lngSize
+            objVersion.Destination = m_objBackupRecord.Destination
+            objVersion.Message = ""
+            objVersion.Status = enmStatus
+            objVersion.Save()
+        End If
+        If stcItem.lstStorageGroups IsNot Nothing Then
+            For Each kvpGroup As KeyValuePair(Of String, String) In stcItem.lstStorageGroups
+                Dim objRecord As New TransferExchangeRecords
+                If objRecord.SetByServerAndStorageGroup(kvpGroup.Key, kvpGroup.Value, Me.Job.ID) <> BaseObj.ReturnValue.Success Then
+                    objRecord.Add()
+                    objRecord.JobID = Me.Job.ID
+                    objRecord.ServerName = kvpGroup.Key
+                    objRecord.StorageGroup = kvpGroup.Value
+                    objRecord.CreateDate = Date.Now
+                End If
+                objRecord.LastBackup = Date.Now
+                objRecord.Status = enmStatus
+                objRecord.Save()
+
+                Dim objVersion As New TransferExchangeRecordVersions
+                objVersion.Add()
+                objVersion.ExchangeID = objRecord.ID
+                objVersion.BackupID = m_objBackupRecord.ID
+                objVersion.BackupDate = Date.Now
+                objVersion.FileSize = lngSize
+                objVersion.Destination = m_objBackupRecord.Destination
+                objVersion.Message = ""
+                objVersion.Status = enmStatus
+                objVersion.Save()
+            Next
+        End If
+    End Sub
 
     Private Sub SkipFile(ByVal stcItem As TransferItem, ByVal lngSize As Long, ByVal strReason As String)
         g_objLogger.Log("File skipped during transfer [" & stcItem.strPath & "] - " & strReason, EventLogEntryType.Warning)

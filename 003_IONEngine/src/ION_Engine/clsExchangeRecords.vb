@@ -211,6 +211,23 @@ Namespace ION_Engine
             End If
         End Function
 
+        ''' <summary>
+        ''' The job's record of the server and storage group, matched without regard to case as the
+        ''' columns compare; the job's records stay loaded, and on a miss CurrentRow is Nothing.
+        ''' </summary>
+        Friend Function SetByServerAndStorageGroup(ByVal strServer As String, ByVal strStorageGroup As String, ByVal intJobID As Integer) As ReturnValue
+            SetByJobID(intJobID)
+            For Each rowRecord As DataRow In Me.DataTable.Rows
+                If String.Equals(rowRecord.Item(m_strFLD_SERVER_NAME).ToString, strServer, StringComparison.OrdinalIgnoreCase) AndAlso _
+                   String.Equals(rowRecord.Item(m_strFLD_STORAGE_GROUP).ToString, strStorageGroup, StringComparison.OrdinalIgnoreCase) Then
+                    CurrentRow = rowRecord
+                    Return ReturnValue.Success
+                End If
+            Next
+            CurrentRow = Nothing
+            Return ReturnValue.Failed
+        End Function
+
     End Class
 
     ''' <summary>
