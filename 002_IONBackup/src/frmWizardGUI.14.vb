@@ -558,7 +558,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbLicensingClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbLicensingClose.Click
         Try
-            tbcIO.TabPages.Remove(tabLicensing)
+            CloseTab(tabLicensing)
 
         Catch ex As Exception
             g_objLogger.Log(ex, "")

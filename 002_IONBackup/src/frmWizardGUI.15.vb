@@ -127,7 +127,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbSettingsClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbSettingsClose.Click
         Try
-            tbcIO.TabPages.Remove(tabSettings)
+            CloseTab(tabSettings)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)
@@ -136,7 +136,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbJobHistClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles upbJobHistClose.Click
         Try
-            tbcIO.TabPages.Remove(tabJobHistory)
+            CloseTab(tabJobHistory)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)

@@ -220,7 +220,7 @@ Partial Public Class frmWizardGUI
     Private Sub upbSavedJobsClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles upbSavedJobsClose.Click
         Try
             'hide the 'SavedJobs' tab
-            tbcIO.TabPages.Remove(tabSavedJobs)
+            CloseTab(tabSavedJobs)
         Catch ex As Exception
             'just log exception and move on
             g_objLogger.Log(ex, "")
@@ -544,7 +544,7 @@ Partial Public Class frmWizardGUI
 
         Try
             'hide the 'RunNow' tab and take the display away
-            tbcIO.TabPages.Remove(tabRunNow)
+            CloseTab(tabRunNow)
             Application.DoEvents()
 
             SendCurrentDisplayJobMessageToIONengine("")

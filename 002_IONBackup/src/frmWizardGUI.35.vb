@@ -746,12 +746,15 @@ Partial Public Class frmWizardGUI
 
     ''' <summary>
     ''' Takes a page out of the wizard. The Welcome page is selected first when the page is the one
-    ''' shown (as HideAllTabsExceptWelcome does), so the tab control never points past its pages.
+    ''' shown (as HideAllTabsExceptWelcome does), or no page where Welcome is not there (as
+    ''' HideAllTabs does), so the tab control never points past its pages.
     ''' </summary>
     Private Sub CloseTab(ByVal tabPage As TabPage)
         If tbcIO.SelectedTab Is tabPage AndAlso tbcIO.TabPages.Contains(tabWelcome) Then
             tbcIO.SelectedTab = tabWelcome
             Application.DoEvents()
+        ElseIf tbcIO.SelectedTab Is tabPage Then
+            tbcIO.SelectedIndex = -1
         End If
         tbcIO.TabPages.Remove(tabPage)
     End Sub

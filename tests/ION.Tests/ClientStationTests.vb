@@ -165,6 +165,28 @@ Public Class ClientStationTests
     End Sub
 
     ''' <summary>
+    ''' A page's Close leaves the tab control on a page it holds: Welcome where it is there, else
+    ''' none (Mono otherwise goes on painting the removed page).
+    ''' </summary>
+    <Fact>
+    Public Sub ClosingAPageLeavesTheTabControlOnAPageItHolds()
+        OpenForm()
+        m_frm.tbcIO.TabPages.Clear()
+        m_frm.tbcIO.TabPages.Add(m_frm.tabWelcome)
+        m_frm.tbcIO.TabPages.Add(m_frm.tabSettings)
+        m_frm.tbcIO.SelectedTab = m_frm.tabSettings
+        Run("upbSettingsClose_Click", m_frm.upbSettingsClose, EventArgs.Empty)
+        Assert.Same(m_frm.tabWelcome, m_frm.tbcIO.SelectedTab)
+
+        m_frm.tbcIO.TabPages.Clear()
+        m_frm.tbcIO.TabPages.Add(m_frm.tabLicensing)
+        m_frm.tbcIO.SelectedTab = m_frm.tabLicensing
+        Run("upbLicensingClose_Click", m_frm.upbLicensingClose, EventArgs.Empty)
+        Assert.Equal(0, m_frm.tbcIO.TabCount)
+        Assert.Equal(-1, m_frm.tbcIO.SelectedIndex)
+    End Sub
+
+    ''' <summary>
     ''' Close ION in the tray, confirmed, closes the window and leaves the engine running.
     ''' </summary>
     <Fact>
