@@ -321,8 +321,9 @@ Partial Public Class frmWizardGUI
         m_blnShutDownForUpdate = True
         Me.Close()
         ' The updater waits for this process to end. Under Mono a DoEvents run after the close (a
-        ' button's mouse-up, a timer) can take the closed window's quit message, so it ends here.
-        If Me.IsDisposed Then End
+        ' button's mouse-up, a timer) can take the closed window's quit message, so the client's
+        ' own run (this window its main form) ends here.
+        If Me.IsDisposed AndAlso My.Application.ApplicationContext.MainForm Is Me Then End
     End Sub
 
 #End Region
