@@ -204,7 +204,7 @@ Public Class frmUpdater
             strFiles = GetFiles(strCurrentDirectory)
 
             For Each strFile As String In strFiles
-                If strFile.ToLower.Contains("ion_backup.exe") Then
+                If GetFileName(strFile).ToLower = "ion_backup.exe" Then
                     strExistingVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(strFile).FileVersion
                     Exit For
                 End If

@@ -14,6 +14,7 @@ Public Class UpdaterTests
     Public Sub AppliesTheNewestUpdateAndBacksUpTheFilesItReplaces()
         Dim strInstall As String = MakeInstallFolder("ION_Updater.exe")
         CompileProgram(String.Format(CLIENT_SOURCE, "1.2.3.4", "old"), Path.Combine(strInstall, "ION_Backup.exe"))
+        File.WriteAllText(Path.Combine(strInstall, "ION_Backup.exe.config"), "<configuration />")
         File.WriteAllText(Path.Combine(strInstall, "ION_Engine.exe"), "engine 1")
         Dim strUpdates As String = Path.Combine(strInstall, "Updates")
         Directory.CreateDirectory(strUpdates)
