@@ -309,7 +309,7 @@ Public Class TransferProcess
         Next
         If lstGroups.Count = 0 Then Return
         Dim arrFiles As String() = {strDestination}
-        If Directory.Exists(strDestination) Then arrFiles = Directory.GetFiles(strDestination)
+        If Directory.Exists(strDestination) Then arrFiles = Directory.GetFiles(strDestination.TrimEnd("\"c, "/"c))
         For Each strFile As String In arrFiles
             Dim stcItem As New TransferItem
             stcItem.strPath = strFile
