@@ -165,25 +165,35 @@ Public Class ClientStationTests
     End Sub
 
     ''' <summary>
-    ''' A page's Close leaves the tab control on a page it holds: Welcome where it is there, else
-    ''' none (Mono otherwise goes on painting the removed page).
+    ''' A page's Close, its focus inside the page, leaves the tab control on a page it holds: Welcome
+    ''' where it is there, else none (Mono otherwise reads the removed page). The tab control is
+    ''' shown in a window of its own, so its buttons can take the focus without the wizard starting.
     ''' </summary>
     <Fact>
     Public Sub ClosingAPageLeavesTheTabControlOnAPageItHolds()
         OpenForm()
-        m_frm.tbcIO.TabPages.Clear()
-        m_frm.tbcIO.TabPages.Add(m_frm.tabWelcome)
-        m_frm.tbcIO.TabPages.Add(m_frm.tabSettings)
-        m_frm.tbcIO.SelectedTab = m_frm.tabSettings
-        Run("upbSettingsClose_Click", m_frm.upbSettingsClose, EventArgs.Empty)
-        Assert.Same(m_frm.tabWelcome, m_frm.tbcIO.SelectedTab)
+        Using frmHost As New Form
+            frmHost.Controls.Add(m_frm.tbcIO)
+            frmHost.Show()
+            m_frm.tbcIO.TabPages.Clear()
+            m_frm.tbcIO.TabPages.Add(m_frm.tabWelcome)
+            m_frm.tbcIO.TabPages.Add(m_frm.tabSettings)
+            m_frm.tbcIO.SelectedTab = m_frm.tabSettings
+            Application.DoEvents()
+            m_frm.upbSettingsClose.Focus()
+            AnswerDialogs(Sub(frmDialog As Form) frmDialog.Close(), Sub() Run("upbSettingsClose_Click", m_frm.upbSettingsClose, EventArgs.Empty))
+            Assert.Same(m_frm.tabWelcome, m_frm.tbcIO.SelectedTab)
 
-        m_frm.tbcIO.TabPages.Clear()
-        m_frm.tbcIO.TabPages.Add(m_frm.tabLicensing)
-        m_frm.tbcIO.SelectedTab = m_frm.tabLicensing
-        Run("upbLicensingClose_Click", m_frm.upbLicensingClose, EventArgs.Empty)
-        Assert.Equal(0, m_frm.tbcIO.TabCount)
-        Assert.Equal(-1, m_frm.tbcIO.SelectedIndex)
+            m_frm.tbcIO.TabPages.Clear()
+            m_frm.tbcIO.TabPages.Add(m_frm.tabLicensing)
+            m_frm.tbcIO.SelectedTab = m_frm.tabLicensing
+            Application.DoEvents()
+            m_frm.upbLicensingClose.Focus()
+            AnswerDialogs(Sub(frmDialog As Form) frmDialog.Close(), Sub() Run("upbLicensingClose_Click", m_frm.upbLicensingClose, EventArgs.Empty))
+            Assert.Equal(0, m_frm.tbcIO.TabCount)
+            Assert.Equal(-1, m_frm.tbcIO.SelectedIndex)
+            Assert.Empty(m_lstDialogs)
+        End Using
     End Sub
 
     ''' <summary>
