@@ -478,6 +478,7 @@ Public Class UniverseDatabaseIndexViewer
         m_arlDatabases.Add(strServer & "\" & strDatabase)
         If Nodes.ContainsKey(strServer) = False Then
             nodServer = Nodes.Add(strServer, strServer, "Database Server", "Database Server")
+            SetCheckState(nodServer, CheckBoxStates.Unchecked)
         Else
             nodServer = Nodes.Item(strServer)
         End If
@@ -516,6 +517,7 @@ Public Class UniverseDatabaseIndexViewer
         m_arlDatabases.Add(strServer & "\" & strDatabase)
         If Nodes.ContainsKey(strServer) = False Then
             nodServer = Nodes.Add(strServer, strServer, "Database Server", "Database Server")
+            SetCheckState(nodServer, CheckBoxStates.Unchecked)
         Else
             nodServer = Nodes.Item(strServer)
         End If

@@ -51,6 +51,14 @@ Public Class StationJobsTests
             Assert.Equal(.SqlServer, objDatabases.ServerName)
             Assert.Equal("Sales", objDatabases.Database)
             Assert.Equal(TransferFileRecordVersions.FileRecordStatuses.BackedUp, objDatabases.Status)
+            ' Its restore page lists the database checked under its server.
+            .A.Use()
+            Dim objBR As New BackupRecords
+            objBR.SetByID(.TransferRecordID)
+            Dim udiDatabases As New ION_Backup.UniverseDatabaseIndexViewer
+            udiDatabases.Load(objBR, objDatabases)
+            Assert.Equal(ION_Backup.UniverseDatabaseIndexViewer.CheckBoxStates.Checked, DirectCast(udiDatabases.Nodes(.SqlServer).Nodes("Sales").Tag, ION_Backup.UniverseDatabaseIndexViewer.NodeInfo).enmCheckState)
+            Assert.Single(udiDatabases.CheckedNodes)
         End With
     End Sub
 
