@@ -63,10 +63,16 @@ Public Class ProcessManager
 
 #Region "Collections"
     ''' <summary>
-    ''' Backup or transfer processes, by position or by job name (ignoring case).
+    ''' Processes by position, for several threads at once. A finished process (as the given test
+    ''' tells) is dropped when a new one is added.
     ''' </summary>
-    Friend Class JobProcessCollection(Of T As JobProcess)
-        Private ReadOnly m_lstProcesses As New List(Of T)
+    Friend Class ProcessCollection(Of T)
+        Protected ReadOnly m_lstProcesses As New List(Of T)
+        Private ReadOnly m_fnIsFinished As Func(Of T, Boolean)
+
+        Friend Sub New(ByVal fnIsFinished As Func(Of T, Boolean))
+            m_fnIsFinished = fnIsFinished
+        End Sub
 
         Friend ReadOnly Property Count() As Integer
             Get
@@ -84,11 +90,37 @@ Public Class ProcessManager
             End Get
         End Property
 
+        Friend Sub Add(ByVal objProcess As T)
+            SyncLock m_lstProcesses
+                m_lstProcesses.RemoveAll(Function(p) m_fnIsFinished(p))
+                m_lstProcesses.Add(objProcess)
+            End SyncLock
+        End Sub
+
+        Friend ReadOnly Property AnyRunning() As Boolean
+            Get
+                SyncLock m_lstProcesses
+                    Return m_lstProcesses.Exists(Function(p) Not m_fnIsFinished(p))
+                End SyncLock
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' Backup or transfer processes, by position or by job name (ignoring case).
+    ''' </summary>
+    Friend Class JobProcessCollection(Of T As JobProcess)
+        Inherits ProcessCollection(Of T)
+
+        Friend Sub New()
+            MyBase.New(Function(p) p.IsFinished)
+        End Sub
+
         ''' <summary>
         ''' The unfinished process of the named job, else the latest one of that name, else
         ''' Nothing.
         ''' </summary>
-        Default Friend ReadOnly Property Item(ByVal strJobName As String) As T
+        Default Friend Overloads ReadOnly Property Item(ByVal strJobName As String) As T
             Get
                 SyncLock m_lstProcesses
                     Dim objLast As T = Nothing
@@ -114,76 +146,22 @@ Public Class ProcessManager
                 Return False
             End SyncLock
         End Function
-
-        Friend Sub Add(ByVal objProcess As T)
-            SyncLock m_lstProcesses
-                m_lstProcesses.RemoveAll(Function(p) p.IsFinished)
-                m_lstProcesses.Add(objProcess)
-            End SyncLock
-        End Sub
-
-        Friend ReadOnly Property AnyRunning() As Boolean
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses.Exists(Function(p) Not p.IsFinished)
-                End SyncLock
-            End Get
-        End Property
     End Class
 
     Friend Class RemoteRestoreProcessCollection
-        Private ReadOnly m_lstProcesses As New List(Of RemoteRestoreProcess)
+        Inherits ProcessCollection(Of RemoteRestoreProcess)
 
-        Friend ReadOnly Property Count() As Integer
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses.Count
-                End SyncLock
-            End Get
-        End Property
-
-        Default Friend ReadOnly Property Item(ByVal intIndex As Integer) As RemoteRestoreProcess
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses(intIndex)
-                End SyncLock
-            End Get
-        End Property
-
-        Friend Sub Add(ByVal objProcess As RemoteRestoreProcess)
-            SyncLock m_lstProcesses
-                m_lstProcesses.RemoveAll(Function(p) p.IsFinished)
-                m_lstProcesses.Add(objProcess)
-            End SyncLock
+        Friend Sub New()
+            MyBase.New(Function(p) p.IsFinished)
         End Sub
-
-        Friend ReadOnly Property AnyRunning() As Boolean
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses.Exists(Function(p) Not p.IsFinished)
-                End SyncLock
-            End Get
-        End Property
     End Class
 
     Friend Class TransferRestoreProcessCollection
-        Private ReadOnly m_lstProcesses As New List(Of TransferRestoreProcess)
+        Inherits ProcessCollection(Of TransferRestoreProcess)
 
-        Friend ReadOnly Property Count() As Integer
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses.Count
-                End SyncLock
-            End Get
-        End Property
-
-        Default Friend ReadOnly Property Item(ByVal intIndex As Integer) As TransferRestoreProcess
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses(intIndex)
-                End SyncLock
-            End Get
-        End Property
+        Friend Sub New()
+            MyBase.New(Function(p) p.IsFinished)
+        End Sub
 
         ''' <summary>
         ''' The unfinished restore with this restore ID, or Nothing.
@@ -196,21 +174,6 @@ Public Class ProcessManager
                 Return Nothing
             End SyncLock
         End Function
-
-        Friend Sub Add(ByVal objProcess As TransferRestoreProcess)
-            SyncLock m_lstProcesses
-                m_lstProcesses.RemoveAll(Function(p) p.IsFinished)
-                m_lstProcesses.Add(objProcess)
-            End SyncLock
-        End Sub
-
-        Friend ReadOnly Property AnyRunning() As Boolean
-            Get
-                SyncLock m_lstProcesses
-                    Return m_lstProcesses.Exists(Function(p) Not p.IsFinished)
-                End SyncLock
-            End Get
-        End Property
     End Class
 #End Region
 
