@@ -298,44 +298,7 @@ Public Class BackupJobTests
     ''' backups\, each run in its own folder named after the job and the time.
     ''' </summary>
     Private Function MakeJob(ByVal strName As String, ByVal enmType As Job.BackupTypes, ByVal intParentID As Integer, ByVal ParamArray strFolders As String()) As BackupJob
-        Dim objJob As New BackupJob
-        objJob.Add()
-        With objJob
-            .Name = strName
-            .Description = ""
-            .Type = Job.JobTypes.Backup
-            .Status = Job.JobStatuses.Active
-            .BackupType = enmType
-            .ParentJobID = intParentID
-            .Destination = Path.Combine(m_strRoot, "backups")
-            .NamingConvention = "[Job Name] HH.mm.ss"
-            .OutputFileType = MessageTranslator.OutputFileTypes.Zip
-            .ProcessType = Job.ProcessTypes.Update
-            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
-            .Encryption = Dart.PowerTCP.Zip.Encryption.None
-            .Password = ""
-            .VerificationMode = Job.VerificationModes.Off
-            .PurgeRule = Job.PurgeRules.None
-            .PurgeValue = 0
-            .PowerOption = Job.PowerOptions.None
-            .ProcessPriority = Threading.ThreadPriority.Normal
-            .Monitored = Job.MonitorFlags.NotMonitored
-            .SkipIONFiles = True
-            .Scheduled = False
-            .RunNow = False
-            .LastRan = #1/1/1900#
-        End With
-        objJob.Save()
-        For Each strFolder As String In strFolders
-            Dim objFiles As New JobFiles
-            objFiles.Add()
-            objFiles.JobID = objJob.ID
-            objFiles.Path = strFolder
-            objFiles.IncludeSubFolders = True
-            objFiles.Status = JobFiles.JobFileStatus.Included
-            objFiles.Save()
-        Next
-        Return New BackupJob(objJob.ID)
+        Return New BackupJob(MakeBackupJob(strName, Path.Combine(m_strRoot, "backups"), "[Job Name] HH.mm.ss", Job.ProcessTypes.Update, MessageTranslator.OutputFileTypes.Zip, #1/1/1900#, enmType, intParentID, strFolders).ID)
     End Function
 
 End Class

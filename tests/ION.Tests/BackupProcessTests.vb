@@ -99,42 +99,7 @@ Public Class BackupProcessTests
     ''' after the job, leaving out names that end as given.
     ''' </summary>
     Friend Shared Function MakeJob(ByVal strSource As String, ByVal strDestination As String, ByVal strExcludeEnding As String) As BackupJob
-        Dim strName As String = "Nightly"
-        Dim objJob As New BackupJob
-        objJob.Add()
-        With objJob
-            .Name = strName
-            .Description = ""
-            .Type = Job.JobTypes.Backup
-            .Status = Job.JobStatuses.Active
-            .BackupType = Job.BackupTypes.Full
-            .Destination = strDestination
-            .NamingConvention = "[Job Name]"
-            .OutputFileType = MessageTranslator.OutputFileTypes.Zip
-            .ProcessType = Job.ProcessTypes.Overwrite
-            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
-            .Encryption = Dart.PowerTCP.Zip.Encryption.None
-            .Password = ""
-            .VerificationMode = Job.VerificationModes.Off
-            .PurgeRule = Job.PurgeRules.None
-            .PurgeValue = 0
-            .PowerOption = Job.PowerOptions.None
-            .ProcessPriority = Threading.ThreadPriority.Normal
-            .Monitored = Job.MonitorFlags.NotMonitored
-            .SkipIONFiles = True
-            .Scheduled = False
-            .RunNow = False
-            .LastRan = Date.Now
-        End With
-        objJob.Save()
-
-        Dim objFiles As New JobFiles
-        objFiles.Add()
-        objFiles.JobID = objJob.ID
-        objFiles.Path = strSource
-        objFiles.IncludeSubFolders = True
-        objFiles.Status = JobFiles.JobFileStatus.Included
-        objFiles.Save()
+        Dim objJob As BackupJob = MakeBackupJob("Nightly", strDestination, "[Job Name]", Job.ProcessTypes.Overwrite, MessageTranslator.OutputFileTypes.Zip, Date.Now, Job.BackupTypes.Full, 0, strSource)
 
         If strExcludeEnding <> "" Then
             Dim objRules As New JobExcludeRules

@@ -409,21 +409,7 @@ Public Class CentralServerTests
     Private Sub StartEngineAndConnectClient()
         StartEngine()
         BaseObj.MessageReplies = m_colReplies
-        Dim objClient As New LocalStation(IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
-        AddHandler objClient.ReceiveComplete,
-            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
-                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
-                Dim objReply As New RemoteStation.MessageReply
-                objReply.Message = strXML
-                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
-                objReply.RemoteStation = objFrom
-                objReply.DateReceived = Date.Now
-                objReply.TransmissionID = intTransmissionID
-                m_colReplies.Add(objReply)
-                m_colPushed.Add(strXML)
-            End Sub
-        m_rmsEngine = objClient.CreateRemoteStation("127.0.0.1", m_intEnginePort, 131072, 262144)
-        m_rmsEngine.Connect()
+        m_rmsEngine = ConnectToEngine(0, m_intEnginePort, m_colReplies, AddressOf m_colPushed.Add)
         Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "the client could not connect to the engine")
         m_rmsEngine.SendMessage(MessageTranslator.CreateValidateFunIDRequest("CUSTOMER-1"))
         WaitForPushed(MessageTranslator.EventTypes.ValidateFunIDReply)

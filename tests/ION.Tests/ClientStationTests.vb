@@ -219,20 +219,7 @@ Public Class ClientStationTests
     ''' </summary>
     Private Sub OpenForm()
         m_objEngine.StartEngine()
-        Dim objClient As New LocalStation(IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
-        AddHandler objClient.ReceiveComplete,
-            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
-                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
-                Dim objReply As New RemoteStation.MessageReply
-                objReply.Message = strXML
-                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
-                objReply.RemoteStation = objFrom
-                objReply.DateReceived = Date.Now
-                objReply.TransmissionID = intTransmissionID
-                m_colReplies.Add(objReply)
-            End Sub
-        m_rmsEngine = objClient.CreateRemoteStation("127.0.0.1", m_intEnginePort, 131072, 262144)
-        m_rmsEngine.Connect()
+        m_rmsEngine = ConnectToEngine(0, m_intEnginePort, m_colReplies)
         Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "no connection to the engine")
         BaseObj.MessageReplies = m_colReplies
 

@@ -24,7 +24,6 @@ Public Class EngineServiceTests
     Private ReadOnly m_objEngine As New Global.ION_Engine.ION_Engine
     Private ReadOnly m_colReplies As New RemoteStation.MessageReplyCollection
     Private ReadOnly m_colPushed As New BlockingCollection(Of String)
-    Private m_objClient As LocalStation
     Private m_rmsEngine As RemoteStation
 
     Public Sub New()
@@ -134,21 +133,7 @@ Public Class EngineServiceTests
         ' As the client: its own station, a connection to the engine at 127.0.0.1, replies filed
         ' where BaseObj waits for them.
         BaseObj.MessageReplies = m_colReplies
-        m_objClient = New LocalStation(IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
-        AddHandler m_objClient.ReceiveComplete,
-            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
-                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
-                Dim objReply As New RemoteStation.MessageReply
-                objReply.Message = strXML
-                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
-                objReply.RemoteStation = objFrom
-                objReply.DateReceived = Date.Now
-                objReply.TransmissionID = intTransmissionID
-                m_colReplies.Add(objReply)
-                m_colPushed.Add(strXML)
-            End Sub
-        m_rmsEngine = m_objClient.CreateRemoteStation("127.0.0.1", m_intEnginePort, 131072, 262144)
-        m_rmsEngine.Connect()
+        m_rmsEngine = ConnectToEngine(0, m_intEnginePort, m_colReplies, AddressOf m_colPushed.Add)
         Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "the client could not connect to the engine")
     End Sub
 

@@ -328,34 +328,7 @@ Public Class HostJobsTests
 
     ''' <summary>A full backup job with no files, zipping into an operation folder named after it (a job is saved under its name).</summary>
     Private Function MakeJob(Optional ByVal strName As String = "Host") As BackupJob
-        Dim objJob As New BackupJob
-        objJob.Add()
-        With objJob
-            .Name = strName
-            .Description = ""
-            .Type = Job.JobTypes.Backup
-            .Status = Job.JobStatuses.Active
-            .BackupType = Job.BackupTypes.Full
-            .Destination = Path.Combine(m_objWorkingFolder.Folder, "backups")
-            .NamingConvention = "[Job Name]"
-            .OutputFileType = MessageTranslator.OutputFileTypes.Zip
-            .ProcessType = Job.ProcessTypes.Overwrite
-            .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
-            .Encryption = Dart.PowerTCP.Zip.Encryption.None
-            .Password = ""
-            .VerificationMode = Job.VerificationModes.Off
-            .PurgeRule = Job.PurgeRules.None
-            .PurgeValue = 0
-            .PowerOption = Job.PowerOptions.None
-            .ProcessPriority = Threading.ThreadPriority.Normal
-            .Monitored = Job.MonitorFlags.NotMonitored
-            .SkipIONFiles = True
-            .Scheduled = False
-            .RunNow = False
-            .LastRan = Date.Now
-        End With
-        objJob.Save()
-        Return objJob
+        Return MakeBackupJob(strName, Path.Combine(m_objWorkingFolder.Folder, "backups"), "[Job Name]", Job.ProcessTypes.Overwrite, MessageTranslator.OutputFileTypes.Zip, Date.Now, Job.BackupTypes.Full, 0)
     End Function
 
 End Class
@@ -389,19 +362,7 @@ Friend NotInheritable Class RunningEngine
         m_objServer.Start()
         m_objEngine.StartEngine()
 
-        Dim objClient As New LocalStation(Net.IPAddress.Loopback, 0, 0, 131072, 262144, Nothing)
-        AddHandler objClient.ReceiveComplete,
-            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
-                Dim objReply As New RemoteStation.MessageReply
-                objReply.Message = SelreLin.Encoder.GetString(bytMessage)
-                objReply.MessageType = MessageTranslator.DetermineMessageType(objReply.Message)
-                objReply.RemoteStation = objFrom
-                objReply.DateReceived = Date.Now
-                objReply.TransmissionID = intTransmissionID
-                m_colReplies.Add(objReply)
-            End Sub
-        m_rmsEngine = objClient.CreateRemoteStation("127.0.0.1", intEnginePort, 131072, 262144)
-        m_rmsEngine.Connect()
+        m_rmsEngine = ConnectToEngine(0, intEnginePort, m_colReplies)
         Dim dteEnd As Date = Date.Now.AddSeconds(20)
         Do Until m_rmsEngine.Connected OrElse Date.Now > dteEnd
             Threading.Thread.Sleep(50)

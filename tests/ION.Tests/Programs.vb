@@ -80,6 +80,16 @@ Friend Module Programs
 
     ''' <summary>A full local backup job of one folder into the destination, each run in a folder of its own.</summary>
     Friend Function MakeFolderBackupJob(ByVal strName As String, ByVal strFolder As String, ByVal strDestination As String) As Integer
+        Return MakeBackupJob(strName, strDestination, "[Job Name] HH.mm.ss", Job.ProcessTypes.Update, MessageTranslator.OutputFileTypes.SameAsOriginal, #1/1/1900#, Job.BackupTypes.Full, 0, strFolder).ID
+    End Function
+
+    ''' <summary>
+    ''' A local backup job (a child job of intParentID takes its parent's) of the given folders with
+    ''' their subfolders, into the destination, its operation folder named by the naming convention.
+    ''' </summary>
+    Friend Function MakeBackupJob(ByVal strName As String, ByVal strDestination As String, ByVal strNamingConvention As String, ByVal enmProcessType As Job.ProcessTypes, _
+                                  ByVal enmOutputType As MessageTranslator.OutputFileTypes, ByVal dteLastRan As Date, ByVal enmBackupType As Job.BackupTypes, _
+                                  ByVal intParentID As Integer, ByVal ParamArray strFolders As String()) As BackupJob
         Dim objJob As New BackupJob
         objJob.Add()
         With objJob
@@ -87,33 +97,62 @@ Friend Module Programs
             .Description = ""
             .Type = Job.JobTypes.Backup
             .Status = Job.JobStatuses.Active
-            .BackupType = Job.BackupTypes.Full
+            .BackupType = enmBackupType
+            .ParentJobID = intParentID
             .Destination = strDestination
-            .NamingConvention = "[Job Name] HH.mm.ss"
-            .OutputFileType = MessageTranslator.OutputFileTypes.SameAsOriginal
-            .ProcessType = Job.ProcessTypes.Update
+            .NamingConvention = strNamingConvention
+            .OutputFileType = enmOutputType
+            .ProcessType = enmProcessType
             .Compression = Dart.PowerTCP.Zip.CompressionLevel.Normal
             .Encryption = Dart.PowerTCP.Zip.Encryption.None
             .Password = ""
             .VerificationMode = Job.VerificationModes.Off
             .PurgeRule = Job.PurgeRules.None
+            .PurgeValue = 0
             .PowerOption = Job.PowerOptions.None
             .ProcessPriority = Threading.ThreadPriority.Normal
             .Monitored = Job.MonitorFlags.NotMonitored
             .SkipIONFiles = True
             .Scheduled = False
             .RunNow = False
-            .LastRan = #1/1/1900#
+            .LastRan = dteLastRan
         End With
         objJob.Save()
-        Dim objFiles As New JobFiles
-        objFiles.Add()
-        objFiles.JobID = objJob.ID
-        objFiles.Path = strFolder
-        objFiles.IncludeSubFolders = True
-        objFiles.Status = JobFiles.JobFileStatus.Included
-        objFiles.Save()
-        Return objJob.ID
+        For Each strFolder As String In strFolders
+            Dim objFiles As New JobFiles
+            objFiles.Add()
+            objFiles.JobID = objJob.ID
+            objFiles.Path = strFolder
+            objFiles.IncludeSubFolders = True
+            objFiles.Status = JobFiles.JobFileStatus.Included
+            objFiles.Save()
+        Next
+        Return objJob
+    End Function
+
+    ''' <summary>
+    ''' As the client: a station of its own with a connection to the engine at 127.0.0.1 on the port
+    ''' (asked for, not waited on), every message that comes back filed as a reply and handed on to
+    ''' the given action where there is one.
+    ''' </summary>
+    Friend Function ConnectToEngine(ByVal intStationID As Integer, ByVal intPort As Integer, ByVal colReplies As RemoteStation.MessageReplyCollection, _
+                                    Optional ByVal actOnMessage As Action(Of String) = Nothing) As RemoteStation
+        Dim objClient As New LocalStation(Net.IPAddress.Loopback, 0, intStationID, 131072, 262144, Nothing)
+        AddHandler objClient.ReceiveComplete,
+            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
+                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
+                Dim objReply As New RemoteStation.MessageReply
+                objReply.Message = strXML
+                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
+                objReply.RemoteStation = objFrom
+                objReply.DateReceived = Date.Now
+                objReply.TransmissionID = intTransmissionID
+                colReplies.Add(objReply)
+                If actOnMessage IsNot Nothing Then actOnMessage(strXML)
+            End Sub
+        Dim rmsEngine As RemoteStation = objClient.CreateRemoteStation("127.0.0.1", intPort, 131072, 262144)
+        rmsEngine.Connect()
+        Return rmsEngine
     End Function
 
 End Module

@@ -556,25 +556,11 @@ End Class
 Friend NotInheritable Class StationClient
     Implements IDisposable
 
-    Private ReadOnly m_objLocal As LocalStation
     Friend ReadOnly Station As RemoteStation
     Friend ReadOnly Replies As New RemoteStation.MessageReplyCollection
 
     Friend Sub New(ByVal intStationID As Integer, ByVal intPort As Integer)
-        m_objLocal = New LocalStation(IPAddress.Loopback, 0, intStationID, 131072, 262144, Nothing)
-        AddHandler m_objLocal.ReceiveComplete,
-            Sub(objFrom As RemoteStation, bytMessage As Byte(), lngSize As Long, intTransmissionID As Integer, lngTime As Long, dteInitiated As Date)
-                Dim strXML As String = SelreLin.Encoder.GetString(bytMessage)
-                Dim objReply As New RemoteStation.MessageReply
-                objReply.Message = strXML
-                objReply.MessageType = MessageTranslator.DetermineMessageType(strXML)
-                objReply.RemoteStation = objFrom
-                objReply.DateReceived = Date.Now
-                objReply.TransmissionID = intTransmissionID
-                Replies.Add(objReply)
-            End Sub
-        Station = m_objLocal.CreateRemoteStation("127.0.0.1", intPort, 131072, 262144)
-        Station.Connect()
+        Station = ConnectToEngine(intStationID, intPort, Replies)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
