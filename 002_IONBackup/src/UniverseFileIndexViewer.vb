@@ -130,40 +130,12 @@ Public Class UniverseFileIndexViewer
     ''' under "C:\" and "Data", "/home/a.txt" under "/" and "home". A repeated path is added once.
     ''' </summary>
     Private Sub AddFile(ByVal strSourcePath As String, ByVal strPath As String, ByVal intFileID As Integer, ByVal lngSize As Long, ByVal blnRestorable As Boolean)
-        Dim colParent As TreeNodeCollection = Nodes
-        Dim strKey As String
-        Dim aryParts() As String = strSourcePath.Split(New Char() {"\"c, "/"c}, StringSplitOptions.RemoveEmptyEntries)
-        ' Folder keys use the separator the path starts with.
-        Dim strSeparator As String = If(strSourcePath.StartsWith("/"), "/", "\")
+        Dim strFileName As String = ""
+        Dim colParent As TreeNodeCollection = GetFileParentNodes(Nodes, strSourcePath, AddressOf GetFolderNode, strFileName)
         Dim objNI As NodeInfo
         Dim nodFile As TreeNode
 
-        If aryParts.Length = 0 Then
-            Exit Sub
-        End If
-
-        ' The root keeps its separator so it reads as a drive.
-        If strSourcePath.StartsWith("/") Then
-            strKey = "/"
-            colParent = GetFolderNode(colParent, strKey, "/").Nodes
-        ElseIf strSourcePath.StartsWith("\\") Then
-            strKey = "\\" & aryParts(0)
-            colParent = GetFolderNode(colParent, strKey, strKey).Nodes
-            aryParts = aryParts.Skip(1).ToArray
-        ElseIf aryParts.Length > 1 Then
-            strKey = aryParts(0) & "\"
-            colParent = GetFolderNode(colParent, strKey, strKey).Nodes
-            aryParts = aryParts.Skip(1).ToArray
-        Else
-            strKey = ""
-        End If
-
-        For intPart As Integer = 0 To aryParts.Length - 2
-            strKey = strKey & aryParts(intPart) & strSeparator
-            colParent = GetFolderNode(colParent, strKey, aryParts(intPart)).Nodes
-        Next
-
-        If FindChild(colParent, strSourcePath) IsNot Nothing Then
+        If colParent Is Nothing Then
             Exit Sub
         End If
 
@@ -177,7 +149,7 @@ Public Class UniverseFileIndexViewer
         objNI.intFileID = intFileID
         objNI.lngSize = lngSize
 
-        nodFile = New TreeNode(aryParts(aryParts.Length - 1))
+        nodFile = New TreeNode(strFileName)
         nodFile.Name = strSourcePath
         nodFile.ImageKey = "File"
         nodFile.SelectedImageKey = "File"
@@ -188,6 +160,52 @@ Public Class UniverseFileIndexViewer
         SetCheckState(nodFile, objNI.enmCheckState)
         colParent.Add(nodFile)
     End Sub
+
+    ''' <summary>
+    ''' The nodes a file of this original path goes in, under its folders made as needed by
+    ''' fncGetFolderNode (nodes, key, text): "C:\Data\a.txt" goes under "C:\" and "Data",
+    ''' "/home/a.txt" under "/" and "home". Nothing for an empty path or one already there;
+    ''' strFileName is the file's own name.
+    ''' </summary>
+    Friend Shared Function GetFileParentNodes(ByVal colRoot As TreeNodeCollection, ByVal strSourcePath As String, ByVal fncGetFolderNode As Func(Of TreeNodeCollection, String, String, TreeNode), ByRef strFileName As String) As TreeNodeCollection
+        Dim colParent As TreeNodeCollection = colRoot
+        Dim strKey As String
+        Dim aryParts() As String = strSourcePath.Split(New Char() {"\"c, "/"c}, StringSplitOptions.RemoveEmptyEntries)
+        ' Folder keys use the separator the path starts with.
+        Dim strSeparator As String = If(strSourcePath.StartsWith("/"), "/", "\")
+
+        If aryParts.Length = 0 Then
+            Return Nothing
+        End If
+
+        ' The root keeps its separator so it reads as a drive.
+        If strSourcePath.StartsWith("/") Then
+            strKey = "/"
+            colParent = fncGetFolderNode(colParent, strKey, "/").Nodes
+        ElseIf strSourcePath.StartsWith("\\") Then
+            strKey = "\\" & aryParts(0)
+            colParent = fncGetFolderNode(colParent, strKey, strKey).Nodes
+            aryParts = aryParts.Skip(1).ToArray
+        ElseIf aryParts.Length > 1 Then
+            strKey = aryParts(0) & "\"
+            colParent = fncGetFolderNode(colParent, strKey, strKey).Nodes
+            aryParts = aryParts.Skip(1).ToArray
+        Else
+            strKey = ""
+        End If
+
+        For intPart As Integer = 0 To aryParts.Length - 2
+            strKey = strKey & aryParts(intPart) & strSeparator
+            colParent = fncGetFolderNode(colParent, strKey, aryParts(intPart)).Nodes
+        Next
+
+        If FindChild(colParent, strSourcePath) IsNot Nothing Then
+            Return Nothing
+        End If
+
+        strFileName = aryParts(aryParts.Length - 1)
+        Return colParent
+    End Function
 
     Private Function GetFolderNode(ByVal colParent As TreeNodeCollection, ByVal strKey As String, ByVal strText As String) As TreeNode
         Dim objNI As NodeInfo
@@ -237,14 +255,14 @@ Public Class UniverseFileIndexViewer
     ''' Names are compared with their case, as TreeNodeCollection's own key lookup would join
     ''' "a.txt" and "A.txt", which are two files on Linux.
     ''' </summary>
-    Private Shared Function FindChild(ByVal colNodes As TreeNodeCollection, ByVal strName As String) As TreeNode
+    Friend Shared Function FindChild(ByVal colNodes As TreeNodeCollection, ByVal strName As String) As TreeNode
         For Each nod As TreeNode In colNodes
             If String.Equals(nod.Name, strName, StringComparison.Ordinal) Then Return nod
         Next
         Return Nothing
     End Function
 
-    Private Shared Function CreateFileImage() As Bitmap
+    Friend Shared Function CreateFileImage() As Bitmap
         Dim bmp As New Bitmap(16, 16)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.FillRectangle(Brushes.White, 3, 1, 10, 14)
