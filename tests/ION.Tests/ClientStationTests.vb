@@ -223,13 +223,7 @@ Public Class ClientStationTests
         Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "no connection to the engine")
         BaseObj.MessageReplies = m_colReplies
 
-        m_frm = New frmWizardGUI
-        Dim hdlWindow As IntPtr = m_frm.Handle
-        GetType(frmWizardGUI).GetField("m_colMessageReplies", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, m_colReplies)
-        SetMember("m_rmsIONengine", m_rmsEngine)
-        SetMember("m_objEssentialSettings", New EssentialSettings)
-        SetMember("m_objGlobalSettings", New GlobalSettings)
-        SetMember("m_objGlobalSettingsThisMachine", New GlobalSettings)
+        m_frm = OpenWizardForm(m_rmsEngine, m_colReplies)
     End Sub
 
     ''' <summary>
@@ -261,15 +255,6 @@ Public Class ClientStationTests
     End Function
 
     ''' <summary>A member of the form, a field or (for WithEvents) the property over it.</summary>
-    Private Sub SetMember(ByVal strName As String, ByVal objValue As Object)
-        Dim objProperty As PropertyInfo = GetType(frmWizardGUI).GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
-        If objProperty IsNot Nothing Then
-            objProperty.SetValue(m_frm, objValue)
-        Else
-            GetType(frmWizardGUI).GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(m_frm, objValue)
-        End If
-    End Sub
-
     ''' <summary>Waits while the form's window messages are handled, as its own waits do.</summary>
     Private Shared Function WaitUntil(ByVal fncCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 30) As Boolean
         Dim dteEnd As Date = Date.Now.AddSeconds(intSeconds)

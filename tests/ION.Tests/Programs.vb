@@ -155,4 +155,28 @@ Friend Module Programs
         Return rmsEngine
     End Function
 
+    ''' <summary>
+    ''' The wizard as the client has it after start-up, connected to the engine and its replies
+    ''' filed where it waits for them. Its window exists but is not shown (showing it loads the client).
+    ''' </summary>
+    Friend Function OpenWizardForm(ByVal rmsEngine As RemoteStation, ByVal colReplies As RemoteStation.MessageReplyCollection) As ION_Backup.frmWizardGUI
+        Dim frm As New ION_Backup.frmWizardGUI
+        Dim hdlWindow As IntPtr = frm.Handle
+        GetType(ION_Backup.frmWizardGUI).GetField("m_colMessageReplies", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, colReplies)
+        SetFormMember(frm, "m_rmsIONengine", rmsEngine)
+        SetFormMember(frm, "m_objEssentialSettings", New EssentialSettings)
+        SetFormMember(frm, "m_objGlobalSettings", New GlobalSettings)
+        SetFormMember(frm, "m_objGlobalSettingsThisMachine", New GlobalSettings)
+        Return frm
+    End Function
+
+    Private Sub SetFormMember(ByVal frm As ION_Backup.frmWizardGUI, ByVal strName As String, ByVal objValue As Object)
+        Dim objProperty As Reflection.PropertyInfo = GetType(ION_Backup.frmWizardGUI).GetProperty(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If objProperty IsNot Nothing Then
+            objProperty.SetValue(frm, objValue)
+        Else
+            GetType(ION_Backup.frmWizardGUI).GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, objValue)
+        End If
+    End Sub
+
 End Module

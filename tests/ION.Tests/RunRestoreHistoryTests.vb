@@ -201,13 +201,7 @@ Public Class RunRestoreHistoryTests
         Assert.True(WaitUntil(Function() m_rmsEngine.Connected), "no connection to the engine")
         BaseObj.MessageReplies = m_colReplies
 
-        m_frm = New frmWizardGUI
-        Dim hdlWindow As IntPtr = m_frm.Handle
-        GetType(frmWizardGUI).GetField("m_colMessageReplies", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, m_colReplies)
-        SetMember("m_rmsIONengine", m_rmsEngine)
-        SetMember("m_objEssentialSettings", New EssentialSettings)
-        SetMember("m_objGlobalSettings", New GlobalSettings)
-        SetMember("m_objGlobalSettingsThisMachine", New GlobalSettings)
+        m_frm = OpenWizardForm(m_rmsEngine, m_colReplies)
         ' The small things the client sets up at start, and the Welcome page alone, as it opens on it.
         Run("InitializeTheLittleStuff")
         Run("ShowTabWelcome")
@@ -246,15 +240,6 @@ Public Class RunRestoreHistoryTests
         If objProperty IsNot Nothing Then Return objProperty.GetValue(m_frm)
         Return GetType(frmWizardGUI).GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m_frm)
     End Function
-
-    Private Sub SetMember(ByVal strName As String, ByVal objValue As Object)
-        Dim objProperty As PropertyInfo = GetType(frmWizardGUI).GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
-        If objProperty IsNot Nothing Then
-            objProperty.SetValue(m_frm, objValue)
-        Else
-            GetType(frmWizardGUI).GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(m_frm, objValue)
-        End If
-    End Sub
 
     Private Shared Function FindNode(ByVal colNodes As TreeNodeCollection, ByVal strText As String) As TreeNode
         For Each nod As TreeNode In colNodes
