@@ -184,17 +184,24 @@ Public Class ClientDialogTests
 
     ''' <summary>
     ''' No form of these tests is shown, and the progress window has no title: a titled window is
-    ''' a message box, noted and closed so its caller goes on.
+    ''' a message box, noted and closed so its caller goes on. Windows already there when the test
+    ''' starts (a progress window an earlier test closed, whose thread has not let it go) are not
+    ''' this test's.
     ''' </summary>
     Private Sub AnswerDialogs()
+        Dim lstEarlier As New List(Of String)(FindNamedWindows())
         Do Until m_blnDisposed
-            For Each strWindow As String In RunTool("xdotool", "search --onlyvisible --name "".""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+            For Each strWindow As String In FindNamedWindows().Except(lstEarlier)
                 m_strDialogShown = RunTool("xdotool", "getwindowname " & strWindow).Trim()
                 RunTool("xdotool", "key --window " & strWindow & " Return")
             Next
             Threading.Thread.Sleep(500)
         Loop
     End Sub
+
+    Private Shared Function FindNamedWindows() As String()
+        Return RunTool("xdotool", "search --onlyvisible --name "".""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
 
 #End Region
 
