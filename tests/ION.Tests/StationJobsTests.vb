@@ -151,6 +151,47 @@ Public Class StationJobsTests
         End With
     End Sub
 
+    ''' <summary>
+    ''' The database checked on A's restore page of the off-site backup is restored on its server from
+    ''' the copy of its backup file fetched from B, and A's client is told once it is; once B no longer
+    ''' holds that file, the database is skipped with the reason.
+    ''' </summary>
+    <Fact>
+    Public Sub ACheckedDatabaseIsRestoredFromTheCopyHeldByTheOtherStation()
+        With m_objStations
+            .A.Use()
+            Dim objBR As New BackupRecords
+            objBR.SetByID(.TransferRecordID)
+            Dim objDatabases As New TransferDatabaseRecordVersions
+            objDatabases.SetByBackupRecordID(.TransferRecordID, True)
+            Dim udiDatabases As New ION_Backup.UniverseDatabaseIndexViewer
+            udiDatabases.Load(objBR, objDatabases)
+            Dim objInfo As New DatabaseRestoreInfo
+            objInfo.SourceDatabaseName = "Sales"
+            objInfo.PathToBackupFile = DirectCast(udiDatabases.Nodes(.SqlServer).Nodes("Sales").Tag, ION_Backup.UniverseDatabaseIndexViewer.NodeInfo).strPathToBackupFile
+            objInfo.DestinationServer = .SqlServer
+            objInfo.DestinationDatabase = "Sales Offsite"
+            objInfo.UseNTAuthentication = True
+
+            Dim objRow As RestoreDatabases = .RestoreOffsiteDatabase(objInfo)
+            Assert.Equal(RestoreDatabases.RestoreDatabaseStatuses.SuccessfullyRestored, objRow.Status)
+            Assert.True(SqlServer.GetDatabasesFromSQLServer(.SqlServer, True, "", "").Contains("Sales Offsite"))
+            Assert.True(TwoStations.WaitUntil(Function() .A.WasTold(MessageTranslator.EventTypes.rsCompletedNotification, "<ID>" & objRow.RestoreID & "</ID>")), "the client was not told")
+
+            Dim strHeld As String = Directory.GetFiles(.B.Folder, .SqlServer & "-Sales.bak", SearchOption.AllDirectories)(0)
+            File.Move(strHeld, strHeld & ".gone")
+            Try
+                objInfo.DestinationDatabase = "Sales Gone"
+                objRow = .RestoreOffsiteDatabase(objInfo)
+                Assert.Equal(RestoreDatabases.RestoreDatabaseStatuses.Skipped, objRow.Status)
+                Assert.Contains("no longer holds the backup file", objRow.Message)
+                Assert.False(SqlServer.GetDatabasesFromSQLServer(.SqlServer, True, "", "").Contains("Sales Gone"))
+            Finally
+                File.Move(strHeld & ".gone", strHeld)
+            End Try
+        End With
+    End Sub
+
     <Fact>
     Public Sub AVersionSentOffSiteIsRestoredToTheChosenPath()
         With m_objStations
@@ -386,6 +427,27 @@ Public NotInheritable Class TwoStations
         Catch ex As IOException
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Asks A's engine, as its client does, to restore the database from B's copy of the transfer,
+    ''' and returns the row that restore records for it.
+    ''' </summary>
+    Friend Function RestoreOffsiteDatabase(ByVal objInfo As DatabaseRestoreInfo) As RestoreDatabases
+        Dim colDatabases As New DatabaseRestoreInfoCollection
+        colDatabases.Add(objInfo)
+        Dim objReply As RemoteStation.MessageReply = A.Request(MessageTranslator.CreateInitiateRestoreOfTransferRequest("", New MessageTranslator.RestoreFileInfo() {},
+            MessageTranslator.RestoreFileOptions.RestoreAll, "", colDatabases, TransferRecordID), MessageTranslator.EventTypes.rsInitiateRestoreReply)
+        Assert.Contains("<SUC>True</SUC>", objReply.Message)
+        A.Use()
+        Dim intRestoreID As Integer = CInt(New RestoreRecords().ExecuteQuery("SELECT MAX(re_id_pk) FROM restore_records").Tables(0).Rows(0)(0))
+        Dim objRow As New RestoreDatabases
+        Assert.True(WaitUntil(Function()
+                                  A.Use()
+                                  Return objRow.SetByRestoreRecordID(intRestoreID) = BaseObj.ReturnValue.Success
+                              End Function), "the database was not restored")
+        Assert.True(WaitUntil(Function() LastRestoreStatus() = RestoreRecords.RestoreRecordStatuses.Completed), "the restore did not complete")
+        Return objRow
     End Function
 
     Friend Function LastRestoreStatus() As RestoreRecords.RestoreRecordStatuses

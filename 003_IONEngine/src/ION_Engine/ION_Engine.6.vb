@@ -858,6 +858,14 @@ Partial Public Class ION_Engine
         stcRC = MessageTranslator.GetRemoteRestoreCompletion(strXML)
         rrRR = New RestoreRecords
 
+        ' A restore of a transfer with databases restores them now, then closes its record and tells
+        ' the client itself.
+        Dim objTRP As TransferRestoreProcess = Me.ProcessManager.RestoreTransferProcesses.GetByRestoreID(stcRC.intRestoreID)
+        If objTRP IsNot Nothing AndAlso objTRP.RestoresDatabases Then
+            objTRP.ProviderCompleted()
+            Exit Sub
+        End If
+
         'Get Restore record and flag complete
         '-----------------------------------------------------------------------
         If rrRR.SetByID(stcRC.intRestoreID) = BaseObj.ReturnValue.Success Then

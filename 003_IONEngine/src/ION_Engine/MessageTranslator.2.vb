@@ -737,7 +737,9 @@ Namespace ION_Engine
 
 			Dim attDatabase As XmlAttribute
 			Dim nodDatabase As XmlNode
-			For Each dbInfo As DatabaseRestoreInfo In colDatabaseRestoreInfo
+			' By position: the collection's own enumerator gives its keys, not its entries.
+			For i As Integer = 0 To colDatabaseRestoreInfo.Count - 1
+				Dim dbInfo As DatabaseRestoreInfo = colDatabaseRestoreInfo(i)
 				nodDatabase = xmlDoc.CreateElement(m_strNOD_DATABASE)
 
 				attDatabase = xmlDoc.CreateAttribute("DD")

@@ -30,8 +30,8 @@ Public Class TransferProcess
 
     ''' <summary>
     ''' One file to send: the path sent as its name, the file read, its version ID, whether it is a
-    ''' zip already; for a database's backup file its server, database and size, for Exchange's the
-    ''' server and storage group of each group it holds.
+    ''' zip already; for a database's backup file its server, database, size and its path below the
+    ''' operation folder, for Exchange's the server and storage group of each group it holds.
     ''' </summary>
     Private Structure TransferItem
         Friend strName As String
@@ -41,6 +41,7 @@ Public Class TransferProcess
         Friend strServerName As String
         Friend strDatabase As String
         Friend lngDatabaseSize As Long
+        Friend strDestinationPath As String
         Friend lstStorageGroups As List(Of KeyValuePair(Of String, String))
     End Structure
 
@@ -286,6 +287,7 @@ Public Class TransferProcess
             stcItem.strServerName = objIndex.ServerName
             stcItem.strDatabase = objIndex.Database
             stcItem.lngDatabaseSize = objIndex.DatabaseSize
+            stcItem.strDestinationPath = objIndex.DestinationPath
             lstItems.Add(stcItem)
             lngTotalBytes += GetFileSize(stcItem.strPath)
         Next
@@ -437,7 +439,9 @@ Public Class TransferProcess
     ''' A database's backup file sent is recorded as a version of its database (database_record_versions,
     ''' under this job's database_records row of its server and database, added when missing), an
     ''' Exchange backup file as a version of each storage group it holds (exchange_record_versions,
-    ''' likewise); with the status of its file version, the station as destination.
+    ''' likewise); with the status of its file version. A database version's destination is the
+    ''' file's path below the operation folder, as the backup's DatabaseIndex.xml gives it, by which
+    ''' a restore finds the file version again; an Exchange version's is the station.
     ''' </summary>
     Private Sub RecordDatabaseVersions(ByVal stcItem As TransferItem, ByVal enmStatus As TransferFileRecordVersions.FileRecordStatuses)
         Dim lngSize As Long = GetFileSize(stcItem.strPath)
@@ -461,7 +465,7 @@ Public Class TransferProcess
             objVersion.BackupDate = Date.Now
             objVersion.SourceSize = stcItem.lngDatabaseSize
             objVersion.DestinationSize = lngSize
-            objVersion.Destination = m_objBackupRecord.Destination
+            objVersion.Destination = stcItem.strDestinationPath
             objVersion.Message = ""
             objVersion.Status = enmStatus
             objVersion.Save()

@@ -15,6 +15,9 @@ Namespace ION_Engine
 ''' zipped transfer is then unzipped). A Transfer
 ''' restore ends when every requested file has arrived, when its restore record is closed (by the
 ''' completion or error notice the engine handles), on a stop, or when the station disconnects.
+''' The databases it restores have their backup files fetched the same way, by the file versions
+''' the transfer sent them as, into a folder of their own; once the station has sent all it holds,
+''' each is restored from its copy as a local restore restores it.
 ''' </summary>
 Public Class TransferRestoreProcess
 
@@ -46,6 +49,12 @@ Public Class TransferRestoreProcess
     ' chunks it brought have all been handed on.
     Private ReadOnly m_swSinceLastChunk As Stopwatch = Stopwatch.StartNew
     Private m_strPassword As String = ""
+    ' The databases to restore, each with the version ID of its backup file (0: none was sent), and
+    ' where each version's copy is written.
+    Private ReadOnly m_lstDatabases As New List(Of KeyValuePair(Of DatabaseRestoreInfo, Integer))
+    Private ReadOnly m_htDatabaseFiles As New Hashtable
+    Private ReadOnly m_strDatabaseFolder As String = Path.Combine(Path.GetTempPath(), "ION_Restore_" & Guid.NewGuid().ToString("N"))
+    Private m_blnProviderCompleted As Boolean = False
 
     ''' <summary>
     ''' The connection to the other station is made through objLocalStation, the engine's own. The
@@ -86,6 +95,20 @@ Public Class TransferRestoreProcess
             Return m_blnIsFinished
         End Get
     End Property
+
+    ''' <summary>
+    ''' A restore with databases closes its record and tells the client itself, once they are
+    ''' restored: the engine hands it the station's completion notice through ProviderCompleted.
+    ''' </summary>
+    Friend ReadOnly Property RestoresDatabases() As Boolean
+        Get
+            Return m_lstDatabases.Count > 0
+        End Get
+    End Property
+
+    Friend Sub ProviderCompleted()
+        m_blnProviderCompleted = True
+    End Sub
 #End Region
 
 #Region "Stop"
@@ -142,6 +165,7 @@ Public Class TransferRestoreProcess
         m_intJobID = objRecord.JobID
         m_strJobName = objRecord.JobName
         SetZipped(objRecord)
+        If stcRequest.colDatabaseRestoreInfo IsNot Nothing Then stcFiles = AddDatabases(objRecord, stcRequest.colDatabaseRestoreInfo, stcFiles)
 
         Try
             ConnectToProvider(objRecord)
@@ -178,6 +202,54 @@ Public Class TransferRestoreProcess
         End Try
         StartWriting()
     End Sub
+
+    ''' <summary>
+    ''' Each database with the file version its backup file was sent as; a version not requested
+    ''' already is added to the files asked for, its copy going to the databases' own folder.
+    ''' </summary>
+    Private Function AddDatabases(ByVal objRecord As BackupRecords, ByVal colDatabases As DatabaseRestoreInfoCollection, ByVal stcFiles As MessageTranslator.RestoreFileInfo()) As MessageTranslator.RestoreFileInfo()
+        Dim lstFiles As New List(Of MessageTranslator.RestoreFileInfo)(stcFiles)
+        For i As Integer = 0 To colDatabases.Count - 1
+            Dim objVersion As TransferFileRecordVersions = GetBackupFileVersion(objRecord, colDatabases.Item(i))
+            Dim intVersionID As Integer = If(objVersion Is Nothing, 0, objVersion.ID)
+            If intVersionID <> 0 AndAlso Not m_htDatabaseFiles.ContainsKey(intVersionID) Then
+                If m_htFiles.ContainsKey(intVersionID) Then
+                    m_htDatabaseFiles(intVersionID) = GetTargetPath(intVersionID, objVersion.SourcePath)
+                Else
+                    m_htDatabaseFiles(intVersionID) = Path.Combine(m_strDatabaseFolder, intVersionID.ToString & ".bak")
+                    Dim stcFile As New MessageTranslator.RestoreFileInfo
+                    stcFile.intVersionID = intVersionID
+                    stcFile.strSourcePath = objVersion.SourcePath
+                    lstFiles.Add(stcFile)
+                    m_intFilesExpected += 1
+                End If
+            End If
+            m_lstDatabases.Add(New KeyValuePair(Of DatabaseRestoreInfo, Integer)(colDatabases.Item(i), intVersionID))
+        Next
+        Return lstFiles.ToArray
+    End Function
+
+    ''' <summary>
+    ''' The file version the transfer sent a database's backup file as: the transfer's version of
+    ''' that database whose destination (the file's path below the backup's folder) ends the path the
+    ''' client was given names the file sent from that folder. Nothing when none was sent.
+    ''' </summary>
+    Private Shared Function GetBackupFileVersion(ByVal objRecord As BackupRecords, ByVal objInfo As DatabaseRestoreInfo) As TransferFileRecordVersions
+        Dim objDatabases As New TransferDatabaseRecordVersions
+        If objDatabases.SetByBackupRecordID(objRecord.ID, True) <> BaseObj.ReturnValue.Success Then Return Nothing
+        For i As Integer = 0 To objDatabases.Count - 1
+            objDatabases.CurrentRowPosition = i
+            If objDatabases.Database <> objInfo.SourceDatabaseName OrElse objDatabases.Destination = "" OrElse Not If(objInfo.PathToBackupFile, "").EndsWith(objDatabases.Destination) Then Continue For
+            Dim strSourcePath As String = objRecord.ParentBackupPath & objDatabases.Destination.TrimStart("\"c, "/"c)
+            Dim objVersions As New TransferFileRecordVersions
+            objVersions.SetByBackupRecordID(objRecord.ID)
+            For j As Integer = 0 To objVersions.Count - 1
+                objVersions.CurrentRowPosition = j
+                If objVersions.SourcePath = strSourcePath AndAlso objVersions.Status = TransferFileRecordVersions.FileRecordStatuses.BackedUp Then Return objVersions
+            Next
+        Next
+        Return Nothing
+    End Function
 
     Private Shared Function GetTransferRecord(ByVal intOperationID As Integer) As BackupRecords
         Dim objRecord As New BackupRecords
@@ -265,8 +337,10 @@ Public Class TransferRestoreProcess
                 ElseIf m_blnStopRequested Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByUser, "")
                     NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByUserNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreStoppedByUser)
-                ElseIf m_intFilesWritten >= m_intFilesExpected Then
+                ElseIf If(RestoresDatabases, m_blnProviderCompleted, m_intFilesWritten >= m_intFilesExpected) Then
+                    If RestoresDatabases Then RestoreFetchedDatabases()
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.Completed, "")
+                    If RestoresDatabases Then TellClient(MessageTranslator.CreateRestoreCompletedNotification(m_intRestoreID, Date.Now, 0, 0, 0, 0, 0, 0))
                     NotifyServer(MessageTranslator.CreateTransferRestoreCompletedNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreCompleted)
                 End If
             ElseIf strError <> "" OrElse (m_intFilesWritten = 0 AndAlso Not m_blnStopRequested) Then
@@ -290,7 +364,7 @@ Public Class TransferRestoreProcess
     ''' </summary>
     Private Function IsDone() As Boolean
         If m_blnStopRequested Then Return True
-        If m_intFilesWritten >= m_intFilesExpected Then Return True
+        If m_intFilesWritten >= m_intFilesExpected AndAlso (m_blnProviderCompleted OrElse Not RestoresDatabases) Then Return True
         ' The station's messages are handled each on its own, so its notice or its disconnect may
         ' come before its last chunks are handed on.
         If m_swSinceLastChunk.Elapsed.TotalSeconds < 2 Then Return False
@@ -307,6 +381,7 @@ Public Class TransferRestoreProcess
     ''' given; a version that was not requested goes under its bare name there.
     ''' </summary>
     Private Function GetTargetPath(ByVal intVersionID As Integer, ByVal strName As String) As String
+        If m_htDatabaseFiles.ContainsKey(intVersionID) Then Return CStr(m_htDatabaseFiles(intVersionID))
         Dim strSource As String = CStr(m_htFiles(intVersionID))
         If strSource Is Nothing Then
             If m_strRestoreLocation = "" Then Throw New Exception("A file that was not requested arrived [" & strName & "]")
@@ -335,7 +410,8 @@ Public Class TransferRestoreProcess
             fs.Write(bytData, 0, bytData.Length)
         End Using
         If intChunk >= intTotal Then
-            If m_blnZipped Then UnzipInPlace(strPath)
+            ' A database's backup file is sent as it is, not as a zip.
+            If m_blnZipped AndAlso Not m_htDatabaseFiles.ContainsValue(strPath) Then UnzipInPlace(strPath)
             m_intFilesWritten += 1
         End If
     End Sub
@@ -352,6 +428,40 @@ Public Class TransferRestoreProcess
         End Using
         File.Delete(strPath)
         File.Move(strPath & ".unzip", strPath)
+    End Sub
+
+    ''' <summary>
+    ''' Restores each database from the copy of its backup file, as BackupRestoreProcess restores a
+    ''' local backup's: one at a time until a stop, each recorded in restore_databases as restored, or
+    ''' as skipped with the reason it could not be. The copies in the databases' folder are then
+    ''' deleted.
+    ''' </summary>
+    Private Sub RestoreFetchedDatabases()
+        For Each kvpDatabase As KeyValuePair(Of DatabaseRestoreInfo, Integer) In m_lstDatabases
+            If m_blnStopRequested Then Exit For
+            Dim objInfo As DatabaseRestoreInfo = kvpDatabase.Key
+            Dim objRow As New RestoreDatabases
+            objRow.Add()
+            objRow.RestoreID = m_intRestoreID
+            objRow.StartDate = Date.Now
+            objRow.BackupFile = objInfo.PathToBackupFile
+            objRow.DestinationServer = objInfo.DestinationServer
+            objRow.DestinationDatabase = objInfo.DestinationDatabase
+            Try
+                If kvpDatabase.Value = 0 Then Throw New Exception("The transfer sent no backup file of this database")
+                Dim strBackupFile As String = CStr(m_htDatabaseFiles(kvpDatabase.Value))
+                If Not File.Exists(strBackupFile) Then Throw New Exception("The station that holds the transfer no longer holds the backup file of this database")
+                Dim objSQLServer As New SqlServer
+                objSQLServer.RestoreSQLServerDatabase(objInfo.DestinationServer, objInfo.DestinationDatabase, strBackupFile, objInfo.UseNTAuthentication, objInfo.UserName, objInfo.Password)
+                objRow.Status = RestoreDatabases.RestoreDatabaseStatuses.SuccessfullyRestored
+            Catch ex As Exception
+                objRow.Message = ex.Message
+                objRow.Status = RestoreDatabases.RestoreDatabaseStatuses.Skipped
+            End Try
+            objRow.EndDate = Date.Now
+            objRow.Save()
+        Next
+        If Directory.Exists(m_strDatabaseFolder) Then Directory.Delete(m_strDatabaseFolder, True)
     End Sub
 
     ''' <summary>
