@@ -144,7 +144,7 @@ Partial Public Class frmWizardGUI
 
         ' The engine is always reached over loopback, so it must run on this machine.
         Dim strEngineIP As String = "127.0.0.1"
-        modGlobals.g_objLogger.Log("Connecting to Engine. IP:" & strEngineIP & " Port:" & m_objGlobalSettingsThisMachine.ServerPort.ToString, Diagnostics.EventLogEntryType.Information)
+        modGlobals.g_objLogger.Log("Connecting to Engine. IP:" & strEngineIP & " Port:" & m_objGlobalSettingsThisMachine.ServicePort.ToString, Diagnostics.EventLogEntryType.Information)
         ConnectToIONService(strEngineIP, m_objGlobalSettingsThisMachine.ServicePort)
         ' One retry after a 1 second pause. If the second attempt also fails, the tray icon is
         ' removed and the process ends.
