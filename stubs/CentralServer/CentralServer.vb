@@ -100,8 +100,8 @@ Public Class CentralServerStation
                     Reply(objStation, MessageTranslator.CreateRegisterStationReply(False, 0, m_strREFUSED), intTransmissionID)
 
                 Case MessageTranslator.EventTypes.ValidateFunIDRequest
-                    Dim stcRequest As MessageTranslator.ValidateFunIDRequest = MessageTranslator.GetValidateFunIDRequest(strXML)
-                    Reply(objStation, MessageTranslator.CreateValidateFunIDReply(stcRequest.strFunID, False, m_strREFUSED), intTransmissionID)
+                    ' The refusal carries no customer ID, as the engine saves the one a reply carries.
+                    Reply(objStation, MessageTranslator.CreateValidateFunIDReply("", False, m_strREFUSED), intTransmissionID)
 
                 Case MessageTranslator.EventTypes.ServerAuthenticationRequest
                     Dim stcRequest As MessageTranslator.ServerAuthenticateRequest = MessageTranslator.GetServerAuthenticationRequest(strXML)

@@ -3,7 +3,8 @@
 ' executable. Outlook is a Windows program that can't be had here. This library does the same
 ' work from what the station has: it closes and starts a process named OUTLOOK, looks for the
 ' stores in the folders where Outlook keeps them under the user's profile, and for OUTLOOK.EXE
-' under the program folders. Where there is no Outlook it finds nothing: an empty list, an empty
+' under the program folders (where the framework names none, those of the ProgramFiles and
+' ProgramFiles(x86) environment variables). Where there is no Outlook it finds nothing: an empty list, an empty
 ' path. Only the members the programs call exist.
 Imports System.Collections
 Imports System.Diagnostics
@@ -42,12 +43,14 @@ Public Class Outlook
 
     ''' <summary>
     ''' The full path of OUTLOOK.EXE under the program folders, or "" when Outlook is not
-    ''' installed.
+    ''' installed. Where the framework gives no program folder (Mono on Linux), the folder is
+    ''' taken from the ProgramFiles or ProgramFiles(x86) environment variable, as Windows sets it.
     ''' </summary>
     Public Shared Function GetPathOfOutlookExecutable() As String
         Dim lstRoots As New ArrayList
         For Each enmFolder As Environment.SpecialFolder In New Environment.SpecialFolder() {Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86}
             Dim strRoot As String = Environment.GetFolderPath(enmFolder)
+            If strRoot = "" Then strRoot = Environment.GetEnvironmentVariable(If(enmFolder = Environment.SpecialFolder.ProgramFiles, "ProgramFiles", "ProgramFiles(x86)"))
             If strRoot <> "" AndAlso Not lstRoots.Contains(strRoot) Then lstRoots.Add(strRoot)
         Next
         For Each strRoot As String In lstRoots

@@ -77,6 +77,8 @@ Public Class ClientStationTests
         AnswerDialogs(Sub(frmDialog As Form) frmDialog.DialogResult = DialogResult.OK, Sub() Run("upbRegistrationStep1Next_Click", m_frm.upbRegistrationStep1Next, EventArgs.Empty))
         Assert.Equal(2, m_lstDialogs.Count)
         Assert.Contains(m_objServer.Received, Function(strXML) MessageTranslator.DetermineMessageType(strXML) = MessageTranslator.EventTypes.ValidateFunIDRequest)
+        ' The station keeps no customer ID, so the next start opens on step 1 again.
+        Assert.Equal("", New GlobalSettings().FunID)
         Assert.Same(m_frm.tabRegistrationStep1, m_frm.tbcRegistration.SelectedTab)
         Assert.False(m_frm.tbcRegistration.TabPages.Contains(m_frm.tabRegistrationStep2))
     End Sub

@@ -181,6 +181,33 @@ Public Class JobWizardTests
         Assert.False(m_frm.chkSimpleWhatSystemState.Checked)
     End Sub
 
+    ''' <summary>
+    ''' With OUTLOOK.EXE under the folder that ProgramFiles names (Mono gives no program folder),
+    ''' the Outlook box stays checked and lists the user's stores.
+    ''' </summary>
+    <Fact>
+    Public Sub TheOutlookBoxListsTheStoresWhenOutlookIsUnderProgramFiles()
+        MakeFolder(Path.Combine("Programs", "Microsoft Office", "Office12"), "OUTLOOK.EXE")
+        MakeFolder(Path.Combine("data", "Microsoft", "Outlook"), "Mail.pst", "Archive.pst")
+        Dim strPreviousPrograms As String = Environment.GetEnvironmentVariable("ProgramFiles")
+        Dim strPreviousData As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+        Environment.SetEnvironmentVariable("ProgramFiles", Path.Combine(m_strRoot, "Programs"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(m_strRoot, "data"))
+        Try
+            OpenForm()
+            Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+            m_frm.txtJobName.Text = "Mail"
+            Run("uscStartBackup_NextClicked")
+            Run("uscBackupType_NextClicked")
+            m_frm.chkSimpleOutlookBackup.Checked = True
+            Assert.True(WaitUntil(Function() m_frm.lvwSimpleOutlookFiles.Items.Count = 2), "the stores were not listed")
+            Assert.True(m_frm.chkSimpleOutlookBackup.Checked)
+        Finally
+            Environment.SetEnvironmentVariable("ProgramFiles", strPreviousPrograms)
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", strPreviousData)
+        End Try
+    End Sub
+
 #Region "Helpers"
 
     ''' <summary>
