@@ -1,14 +1,18 @@
 ' Stand-in for the Exchange backup helper of the engine: it read the storage groups of a
 ' Microsoft Exchange Server and backed them up through the Windows backup program ntbackup.exe.
-' Exchange can't be had here, so no server is ever found (GetStorageGroupData gives Nothing, which
-' the engine reports as "Could not connect to Exchange server"). The backup itself is done as on
-' Windows: a BKS selection file names the storage groups, ntbackup.exe is run on it and its log is
-' returned. Where ntbackup.exe is not on the PATH the log says that the operation did not
-' successfully complete, which the engine records as an error. Only the members the engine calls
-' exist.
+' Exchange can't be had here. Like the SQL-DMO stand-in, this library knows only the servers and
+' storage groups named in its own setting, the text file ExchangeBackerUpper.txt beside it, one
+' "server<TAB>storage group" a line. A server not listed there, or no file, is not found
+' (GetStorageGroupData gives Nothing, which the engine reports as "Could not connect to Exchange
+' server"). The backup itself is done as on Windows: a BKS selection file names the storage groups,
+' ntbackup.exe (stubs/ntbackup here) is run on it and its log is returned. Where ntbackup.exe is not
+' on the PATH the log says that the operation did not successfully complete, which the engine
+' records as an error. Only the members the engine calls exist.
+Imports System.Collections.Generic
 Imports System.Data
 Imports System.Diagnostics
 Imports System.IO
+Imports System.Reflection
 Imports System.Text
 
 Public Class ExchangeBackerUpper
@@ -17,10 +21,33 @@ Public Class ExchangeBackerUpper
 
     ''' <summary>
     ''' The storage groups of the named Exchange server (an ExchangeServer of the engine), or
-    ''' Nothing when the server cannot be reached. No Exchange server runs here, so always Nothing.
+    ''' Nothing when the server cannot be reached: when the setting file lists no group for it.
     ''' </summary>
     Public Shared Function GetStorageGroupData(ByVal strServer As String) As Object
-        Return Nothing
+        Dim strSetting As String = Path.Combine(Path.GetDirectoryName(GetType(ExchangeBackerUpper).Assembly.Location), "ExchangeBackerUpper.txt")
+        If Not File.Exists(strSetting) Then Return Nothing
+        Dim lstGroups As New List(Of String)
+        For Each strLine As String In File.ReadAllLines(strSetting)
+            Dim strFields As String() = strLine.Split(ControlChars.Tab)
+            If strFields.Length >= 2 AndAlso strFields(0).Trim.Equals(strServer, StringComparison.OrdinalIgnoreCase) AndAlso strFields(1).Trim <> "" Then
+                lstGroups.Add(strFields(1).Trim)
+            End If
+        Next
+        If lstGroups.Count = 0 Then Return Nothing
+
+        ' The engine's object model (SelreLin in ION_Engine) references this library, so it is
+        ' reached by name; its collection takes a group through a Friend method.
+        Dim typGroup As Type = Type.GetType("SelreLin.StorageGroup, ION_Engine", True)
+        Dim objServer As Object = Activator.CreateInstance(Type.GetType("SelreLin.ExchangeServer, ION_Engine", True))
+        objServer.ServerName = strServer
+        Dim objGroups As Object = objServer.StorageGroups
+        Dim mthAdd As MethodInfo = objGroups.GetType().GetMethod("Add", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, New Type() {typGroup}, Nothing)
+        For Each strGroup As String In lstGroups
+            Dim objGroup As Object = Activator.CreateInstance(typGroup, strGroup)
+            objGroup.ExchangeServerParent = objServer
+            mthAdd.Invoke(objGroups, New Object() {objGroup})
+        Next
+        Return objServer
     End Function
 
     ''' <summary>

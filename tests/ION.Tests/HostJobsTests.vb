@@ -8,7 +8,7 @@ Imports Xunit
 ''' The engine's jobs that need a Windows host: SQL Server databases, Exchange storage groups, System
 ''' State and Outlook files in a backup job, and restoring a database from such a backup. Each runs
 ''' through BackupProcess or BackupRestoreProcess on the stand-ins (SQL-DMO with its SQLDMO.txt,
-''' the Exchange helper, Outlook; no ntbackup here), in its own engine working folder; and the
+''' the Exchange helper, Outlook, ntbackup), in its own engine working folder; and the
 ''' client's questions about the host, asked of a running engine.
 ''' </summary>
 Public Class HostJobsTests
@@ -144,24 +144,17 @@ Public Class HostJobsTests
     End Sub
 
     ''' <summary>
-    ''' System State and Exchange are backed up by Windows' ntbackup, found on the PATH; here a small script
-    ''' stands in for it, writing the .bkf it is given and a log where ntbackup keeps its logs.
+    ''' System State and Exchange are backed up by Windows' ntbackup, found on the PATH; here its stand-in
+    ''' (stubs/ntbackup, beside the engine) writes the .bkf it is given and a log where ntbackup keeps its logs.
     ''' </summary>
     <Fact>
     Public Sub ASystemStateAndExchangeBackupRunNtbackupIntoTheOperationFolderAndReadItsLog()
         Dim objJob As BackupJob = MakeJob()
         AddFile(objJob, "System State")
         AddExchangeServer(objJob)
-        Dim strBin As String = Path.Combine(m_objWorkingFolder.Folder, "bin")
-        Directory.CreateDirectory(strBin)
-        File.WriteAllText(Path.Combine(strBin, "ntbackup.exe"), "#!/bin/sh" & vbLf &
-            "for a; do [ ""$p"" = /F ] && f=$(echo ""$a"" | tr '\\' /); p=$a; done" & vbLf &
-            "echo ""$*"" > ""$f""" & vbLf &
-            "d=""$XDG_DATA_HOME/Microsoft/Windows NT/NTbackup/Data""; mkdir -p ""$d""; echo ""Backup completed."" > ""$d/backup01.log""" & vbLf)
-        Programs.RunTool("chmod", "+x """ & Path.Combine(strBin, "ntbackup.exe") & """")
         Dim strPreviousPath As String = Environment.GetEnvironmentVariable("PATH")
         Dim strPreviousData As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
-        Environment.SetEnvironmentVariable("PATH", strBin & Path.PathSeparator & strPreviousPath)
+        Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(GetType(BackupJob).Assembly.Location) & Path.PathSeparator & strPreviousPath)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(m_objWorkingFolder.Folder, "data"))
         Dim strOperation As String
         Try
@@ -174,10 +167,10 @@ Public Class HostJobsTests
         Dim objIndex As New BackupFilesIndex(Path.Combine(strOperation, "FileIndex.xml"), False)
         Assert.Equal("System State", objIndex.SourcePath)
         Assert.Equal(BackupFilesIndex.FileIndexStatuses.BackedUp, objIndex.Status)
-        Assert.Contains("backup systemstate /F", File.ReadAllText(Path.Combine(strOperation, "System State", "System State.bkf")))
+        Assert.Contains("System State of " & Environment.MachineName, File.ReadAllText(Path.Combine(strOperation, "System State", "System State.bkf")))
         Dim objExchangeIndex As New BackupExchangeIndex(Path.Combine(strOperation, "ExchangeIndex.xml"), False)
         Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.Success, objExchangeIndex.Status)
-        Assert.Contains("backup @", File.ReadAllText(Path.Combine(strOperation, "Exchange", "Exchange.bkf")))
+        Assert.Contains("JET MAIL01\Microsoft Information Store\First Storage Group\", File.ReadAllText(Path.Combine(strOperation, "Exchange", "Exchange.bkf")))
     End Sub
 
     <Fact>
@@ -243,10 +236,19 @@ Public Class HostJobsTests
             Assert.Equal({"Sales"}, stcDatabases.arlDBs.Cast(Of String)().ToArray())
 
             Assert.True(MessageTranslator.GetOutlookStorePathsReply(objEngine.Ask(MessageTranslator.CreateOutlookStorePathsRequest(), MessageTranslator.EventTypes.xoOutlookStorePathsReply)).blnSuccess)
-            ' No Exchange server runs here: the answer says so.
+            ' No Exchange server in the stand-in's setting: the answer says so. Then this machine is listed with two groups.
             Dim stcExchange As MessageTranslator.xoExchangeStorageGroupsReply = MessageTranslator.GetExchangeStorageGroupsReply(objEngine.Ask(MessageTranslator.CreateExchangeStorageGroupsRequest(), MessageTranslator.EventTypes.xoExchangeStorageGroupsReply))
             Assert.False(stcExchange.blnSuccess)
             Assert.Equal("Could not connect to Exchange server", stcExchange.strMsg)
+            Dim strExchangeSetting As String = Path.Combine(Path.GetDirectoryName(GetType(ExchangeBackerUpper).Assembly.Location), "ExchangeBackerUpper.txt")
+            File.WriteAllText(strExchangeSetting, Environment.MachineName & vbTab & "First Storage Group" & Environment.NewLine & Environment.MachineName & vbTab & "Second Storage Group" & Environment.NewLine)
+            Try
+                stcExchange = MessageTranslator.GetExchangeStorageGroupsReply(objEngine.Ask(MessageTranslator.CreateExchangeStorageGroupsRequest(), MessageTranslator.EventTypes.xoExchangeStorageGroupsReply))
+            Finally
+                File.Delete(strExchangeSetting)
+            End Try
+            Assert.True(stcExchange.blnSuccess)
+            Assert.Equal({"First Storage Group", "Second Storage Group"}, stcExchange.arlPaths.Cast(Of String)().ToArray())
         End Using
     End Sub
 
