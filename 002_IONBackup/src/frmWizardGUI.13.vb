@@ -723,8 +723,80 @@ Partial Public Class frmWizardGUI
 
     End Sub
 
+    ''' <summary>
+    ''' The Confirm page's summary of the job the wizard is about to save, one plain line a choice,
+    ''' read from the wizard's own controls. The password is never shown.
+    ''' </summary>
     Private Sub RefreshLinksInRichTextBoxes()
+        Dim lstLines As New List(Of String)
+        lstLines.Add(Label9.Text & ": " & txtJobName.Text)
+
+        If m_enmCurrentSimpleViewJobType = Job.JobTypes.Transfer AndAlso cboBackupType.Text = "Transfer of Local Backup" Then
+            lstLines.Add("What: " & cboBackupParentJob.Text)
+        Else
+            For Each nod As TreeNode In utvWhat.CheckedNodes
+                Dim objNI As UniverseTreeView.NodeInfo = DirectCast(nod.Tag, UniverseTreeView.NodeInfo)
+                If objNI.enmType <> UniverseTreeView.NodeTypes.Shortcut Then lstLines.Add("What: " & objNI.strPath)
+            Next
+        End If
+        If chkSQLServer.Checked Then lstLines.Add("What: " & tabWhatSQLServer.Text & " " & cboSQLChooseInstance.Text & " - " & GetCheckedItemsText(lvwSQLDatabases))
+        If chkExchange.Checked Then lstLines.Add("What: " & tabWhatExchange.Text & " " & txtExchangeServerName.Text & " - " & GetCheckedItemsText(lvwExchangeStorageGroups))
+        If chkSimpleOutlookBackup.Checked Then lstLines.Add("What: " & tabWhatOutlook.Text & " - " & GetCheckedItemsText(lvwSimpleOutlookFiles))
+
+        If m_enmCurrentSimpleViewJobType = Job.JobTypes.Transfer Then
+            lstLines.Add(Label103.Text & " " & lblJobCurrentSelectedRemoteStation.Text)
+        Else
+            lstLines.Add(Label6.Text & ": " & txtJobDestination.Text)
+        End If
+
+        Dim strType As String = Label18.Text & ": " & cboBackupType.Text
+        If cboBackupType.Text = "Differential" Or cboBackupType.Text = "Incremental" Then strType &= " " & lblOf.Text & " " & cboBackupParentJob.Text
+        lstLines.Add(strType)
+
+        Dim strOutput As String = Label31.Text & ": " & cboOutputType.Text
+        If cboOutputType.Text = m_strBACKUP_OUTPUT_ZIP Then
+            strOutput &= ", " & lblOutputCompression.Text & ": " & cboOutputCompression.Text & ", " & lblOutputEncryption.Text & ": " & cboOutputEncryption.Text
+        End If
+        lstLines.Add(strOutput)
+
+        Dim strSchedule As String = GetCheckedOptionText(tabJobSchedule)
+        If optScheduleHourly.Checked Then strSchedule &= " " & nudScheduleHours.Value & " " & lblScheduleHourly.Text
+        If optScheduleWeekly.Checked Then strSchedule &= " " & cboScheduleWeekDay.Text
+        If optScheduleMonthly.Checked Then strSchedule &= " " & cboScheduleMonthDay.Text
+        For Each chk As CheckBox In New CheckBox() {chkSunday, chkMonday, chkTuesday, chkWednesday, chkThursday, chkFriday, chkSaturday}
+            If optScheduleDaily.Checked AndAlso chk.Checked Then strSchedule &= " " & chk.Text
+        Next
+        lstLines.Add("Schedule: " & strSchedule & ", " & Label19.Text & " " & DetermineScheduleNextRunMessage(Nothing))
+
+        ' Verification and purging are chosen for local backups only.
+        If m_enmCurrentSimpleViewJobType = Job.JobTypes.Backup Then
+            lstLines.Add(lblExtraVerification.Text & " " & cboExtraVerification.Text)
+            Dim strPurge As String = GetCheckedOptionText(tabJobPurge).Trim
+            If optSimplePurgeDays.Checked Then strPurge &= " " & nudSimplePurgeDays.Value & " " & lblSimplePurgeDays.Text
+            If optSimplePurgeCount.Checked Then strPurge &= " " & nudSimplePurgeCount.Value & " " & Label41.Text
+            lstLines.Add(strPurge)
+        End If
+        lstLines.Add(tabJobPowerOptions.Text.Trim(""""c) & ": " & GetCheckedOptionText(tabJobPowerOptions))
+
+        rtbSimpleConfirmMessage.Lines = lstLines.ToArray
     End Sub
+
+    ''' <summary>The text of the option checked on a page, or "" when none is.</summary>
+    Private Function GetCheckedOptionText(ByVal tabPage As TabPage) As String
+        For Each ctl As Control In tabPage.Controls
+            If TypeOf ctl Is RadioButton AndAlso DirectCast(ctl, RadioButton).Checked Then Return ctl.Text
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>The texts of a list's checked items, comma separated.</summary>
+    Private Function GetCheckedItemsText(ByVal lvw As ListView) As String
+        Dim lstNames As New List(Of String)
+        For Each lvi As ListViewItem In lvw.CheckedItems
+            lstNames.Add(lvi.Text)
+        Next
+        Return String.Join(", ", lstNames.ToArray)
+    End Function
 
     Private Sub StartTransfer(ByVal objParameters As Object)
 

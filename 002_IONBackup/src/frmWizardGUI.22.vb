@@ -733,7 +733,7 @@ Partial Public Class frmWizardGUI
         optRestoreNoOverwrite.Checked = False
         optRestoreOnlyNewer.Checked = False
 
-        RefreshLinksInRichTextBoxes()
+        rtbSimpleConfirmMessage.Clear()
 
         Application.DoEvents()
     End Sub

@@ -99,6 +99,59 @@ Public Class JobWizardTests
     End Sub
 
     ''' <summary>
+    ''' The Confirm page lists the job's own choices, never its password; going back to change the
+    ''' schedule and returning changes the list.
+    ''' </summary>
+    <Fact>
+    Public Sub TheConfirmPageSummarisesTheJobAndFollowsAChangedSchedule()
+        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        Dim strBackups As String = MakeFolder("backups")
+        OpenForm()
+        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+        m_frm.txtJobName.Text = "Docs"
+        Run("uscStartBackup_NextClicked")
+        Run("uscBackupType_NextClicked")
+        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
+        ' The folder's size is counted on a thread that waits for the form to show it.
+        Assert.True(WaitUntil(Function() m_frm.txtWhatFileCount.Text = "1"))
+        Run("uscWhatBackup_NextClicked")
+        m_frm.txtJobDestination.Text = strBackups
+        Run("uscWhereBackup_NextClicked")
+        m_frm.cboOutputType.Text = "Zip"
+        m_frm.cboOutputEncryption.Text = "AES 256 bit"
+        m_frm.txtOutputPassword.Text = "secret"
+        Run("uscOutput_NextClicked")
+        Run("uscSchedule_NextClicked")
+        Run("uscPurge_NextClicked")
+        Run("uscPowerOptions_NextClicked")
+        Run("uscExtraSettings_NextClicked")
+        Run("tabConfirmation_Enter", m_frm.tabJobConfirm, EventArgs.Empty)
+
+        Assert.Equal(New String() {"Backup Name: Docs", "What: " & strFolder, "Backup Destination: " & strBackups, "Type: Full", _
+                                   "Output files as: Zip, Compression: Normal, Encryption: AES 256 bit", _
+                                   "Schedule: When I say so (no schedule), Next Run: N/A", "Verification: Off", _
+                                   "Keep backups until I delete them manually", "When it's Over: Don't do anything"}, m_frm.rtbSimpleConfirmMessage.Lines)
+        Assert.DoesNotContain("secret", m_frm.rtbSimpleConfirmMessage.Text)
+
+        Run("upbSimpleConfirmBack_Click", m_frm.upbJobConfirmBack, EventArgs.Empty)
+        Run("uscExtraSettings_BackClicked")
+        Run("uscPowerOptions_BackClicked")
+        Run("uscPurge_BackClicked")
+        Assert.Same(m_frm.tabJobSchedule, m_frm.tbcIO.SelectedTab)
+        ' A start time hours away, so the next run does not move while the test runs.
+        m_frm.dtpScheduleTime.Value = Date.Now.AddHours(12)
+        m_frm.optScheduleWeekly.Checked = True
+        m_frm.cboScheduleWeekDay.Text = "Friday"
+        Run("uscSchedule_NextClicked")
+        Run("uscPurge_NextClicked")
+        Run("uscPowerOptions_NextClicked")
+        Run("uscExtraSettings_NextClicked")
+        Run("tabConfirmation_Enter", m_frm.tabJobConfirm, EventArgs.Empty)
+
+        Assert.Equal("Schedule: Once a week on Friday, Next Run: " & m_frm.txtScheduleNextRun.Text, m_frm.rtbSimpleConfirmMessage.Lines(5))
+    End Sub
+
+    ''' <summary>
     ''' An off-site backup: no station chosen is refused; choosing one in My Stations makes it the
     ''' destination that Save stores.
     ''' </summary>
