@@ -65,26 +65,10 @@ Public Class JobWizardTests
     ''' </summary>
     <Fact>
     Public Sub ALocalBackupJobIsBuiltPageByPageAndSaved()
-        Dim strFolder As String = MakeFolder("docs", "a.txt")
-        Dim strBackups As String = MakeFolder("backups")
-        OpenForm()
-
-        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
-        m_frm.txtJobName.Text = "Docs"
-        Run("uscStartBackup_NextClicked")
-        Assert.Same(m_frm.tabJobBackupType, m_frm.tbcIO.SelectedTab)
-        Run("uscBackupType_NextClicked")
-        Assert.Same(m_frm.tabJobWhat, m_frm.tbcIO.SelectedTab)
-        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
-        Run("uscWhatBackup_NextClicked")
-        m_frm.txtJobDestination.Text = strBackups
-        Run("uscWhereBackup_NextClicked")
-        Assert.Same(m_frm.tabJobOutput, m_frm.tbcIO.SelectedTab)
+        Dim strFolder As String = WalkLocalJobToOutputPage("Docs")
+        Dim strBackups As String = m_frm.txtJobDestination.Text
         Run("uscOutput_NextClicked")
-        Run("uscSchedule_NextClicked")
-        Run("uscPurge_NextClicked")
-        Run("uscPowerOptions_NextClicked")
-        Run("uscExtraSettings_NextClicked")
+        NextFromScheduleToConfirm()
         Assert.Same(m_frm.tabJobConfirm, m_frm.tbcIO.SelectedTab)
         Run("upbJobSave_Click", m_frm.upbJobSave, EventArgs.Empty)
 
@@ -104,27 +88,13 @@ Public Class JobWizardTests
     ''' </summary>
     <Fact>
     Public Sub TheConfirmPageSummarisesTheJobAndFollowsAChangedSchedule()
-        Dim strFolder As String = MakeFolder("docs", "a.txt")
-        Dim strBackups As String = MakeFolder("backups")
-        OpenForm()
-        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
-        m_frm.txtJobName.Text = "Docs"
-        Run("uscStartBackup_NextClicked")
-        Run("uscBackupType_NextClicked")
-        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
-        ' The folder's size is counted on a thread that waits for the form to show it.
-        Assert.True(WaitUntil(Function() m_frm.txtWhatFileCount.Text = "1"))
-        Run("uscWhatBackup_NextClicked")
-        m_frm.txtJobDestination.Text = strBackups
-        Run("uscWhereBackup_NextClicked")
+        Dim strFolder As String = WalkLocalJobToOutputPage("Docs")
+        Dim strBackups As String = m_frm.txtJobDestination.Text
         m_frm.cboOutputType.Text = "Zip"
         m_frm.cboOutputEncryption.Text = "AES 256 bit"
         m_frm.txtOutputPassword.Text = "secret"
         Run("uscOutput_NextClicked")
-        Run("uscSchedule_NextClicked")
-        Run("uscPurge_NextClicked")
-        Run("uscPowerOptions_NextClicked")
-        Run("uscExtraSettings_NextClicked")
+        NextFromScheduleToConfirm()
         Run("tabConfirmation_Enter", m_frm.tabJobConfirm, EventArgs.Empty)
 
         Assert.Equal(New String() {"Backup Name: Docs", "What: " & strFolder, "Backup Destination: " & strBackups, "Type: Full", _
@@ -142,10 +112,7 @@ Public Class JobWizardTests
         m_frm.dtpScheduleTime.Value = Date.Now.AddHours(12)
         m_frm.optScheduleWeekly.Checked = True
         m_frm.cboScheduleWeekDay.Text = "Friday"
-        Run("uscSchedule_NextClicked")
-        Run("uscPurge_NextClicked")
-        Run("uscPowerOptions_NextClicked")
-        Run("uscExtraSettings_NextClicked")
+        NextFromScheduleToConfirm()
         Run("tabConfirmation_Enter", m_frm.tabJobConfirm, EventArgs.Empty)
 
         Assert.Equal("Schedule: Once a week on Friday, Next Run: " & m_frm.txtScheduleNextRun.Text, m_frm.rtbSimpleConfirmMessage.Lines(5))
@@ -276,6 +243,38 @@ Public Class JobWizardTests
         m_frm = OpenWizardForm(m_rmsEngine, m_colReplies)
         ' The wizard's lists as the form's start fills them.
         Run("InitializeTheLittleStuff")
+    End Sub
+
+    ''' <summary>
+    ''' The form opened and a local backup named as given walked from its button to the Output page:
+    ''' a new folder of one file checked on the What page (returned), a new destination folder given
+    ''' on the Where page.
+    ''' </summary>
+    Private Function WalkLocalJobToOutputPage(ByVal strName As String) As String
+        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        OpenForm()
+        Run("upbBackupTypeLocal_Click", m_frm.upbBackupTypeLocal, EventArgs.Empty)
+        m_frm.txtJobName.Text = strName
+        Run("uscStartBackup_NextClicked")
+        Assert.Same(m_frm.tabJobBackupType, m_frm.tbcIO.SelectedTab)
+        Run("uscBackupType_NextClicked")
+        Assert.Same(m_frm.tabJobWhat, m_frm.tbcIO.SelectedTab)
+        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
+        ' The folder's size is counted on a thread that waits for the form to show it.
+        Assert.True(WaitUntil(Function() m_frm.txtWhatFileCount.Text = "1"))
+        Run("uscWhatBackup_NextClicked")
+        m_frm.txtJobDestination.Text = MakeFolder("backups")
+        Run("uscWhereBackup_NextClicked")
+        Assert.Same(m_frm.tabJobOutput, m_frm.tbcIO.SelectedTab)
+        Return strFolder
+    End Function
+
+    ''' <summary>Next on the schedule, purge, power and extra settings pages of a local backup.</summary>
+    Private Sub NextFromScheduleToConfirm()
+        Run("uscSchedule_NextClicked")
+        Run("uscPurge_NextClicked")
+        Run("uscPowerOptions_NextClicked")
+        Run("uscExtraSettings_NextClicked")
     End Sub
 
     Private Function Run(ByVal strMethod As String, ByVal ParamArray aryArgs() As Object) As Object
