@@ -763,9 +763,11 @@ Partial Public Class frmWizardGUI
         If optScheduleHourly.Checked Then strSchedule &= " " & nudScheduleHours.Value & " " & lblScheduleHourly.Text
         If optScheduleWeekly.Checked Then strSchedule &= " " & cboScheduleWeekDay.Text
         If optScheduleMonthly.Checked Then strSchedule &= " " & cboScheduleMonthDay.Text
-        For Each chk As CheckBox In New CheckBox() {chkSunday, chkMonday, chkTuesday, chkWednesday, chkThursday, chkFriday, chkSaturday}
-            If optScheduleDaily.Checked AndAlso chk.Checked Then strSchedule &= " " & chk.Text
-        Next
+        If optScheduleDaily.Checked Then
+            For Each chk As CheckBox In New CheckBox() {chkSunday, chkMonday, chkTuesday, chkWednesday, chkThursday, chkFriday, chkSaturday}
+                If chk.Checked Then strSchedule &= " " & chk.Text
+            Next
+        End If
         lstLines.Add("Schedule: " & strSchedule & ", " & Label19.Text & " " & DetermineScheduleNextRunMessage(Nothing))
 
         ' Verification and purging are chosen for local backups only.

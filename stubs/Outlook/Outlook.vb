@@ -4,8 +4,8 @@
 ' work from what the station has: it closes and starts a process named OUTLOOK, looks for the
 ' stores in the folders where Outlook keeps them under the user's profile, and for OUTLOOK.EXE
 ' under the program folders (where the framework names none, those of the ProgramFiles and
-' ProgramFiles(x86) environment variables). Where there is no Outlook it finds nothing: an empty list, an empty
-' path. Only the members the programs call exist.
+' ProgramFiles(x86) environment variables). Where there is no Outlook it finds nothing: an empty
+' list, an empty path. Only the members the programs call exist.
 Imports System.Collections
 Imports System.Diagnostics
 Imports System.IO

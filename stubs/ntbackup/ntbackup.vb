@@ -86,11 +86,12 @@ Public Module NtBackup
         Next
         Dim strFolder As String = Path.GetDirectoryName(strFile)
         If strFolder <> "" Then Directory.CreateDirectory(strFolder)
-        File.WriteAllText(strFile, sbBackup.ToString)
+        Dim strBackup As String = sbBackup.ToString
+        File.WriteAllText(strFile, strBackup)
 
         sbLog.AppendLine("Backup of " & String.Join(", ", lstSelected) & " to """ & strFile & """.")
         If strVerify = "YES" Then
-            If File.ReadAllText(strFile) <> sbBackup.ToString Then
+            If File.ReadAllText(strFile) <> strBackup Then
                 sbLog.AppendLine("Verify found the backup file different from what was written.")
                 Return False
             End If

@@ -66,7 +66,7 @@ Public Class JobWizardTests
     <Fact>
     Public Sub ALocalBackupJobIsBuiltPageByPageAndSaved()
         Dim strFolder As String = WalkLocalJobToOutputPage("Docs")
-        Dim strBackups As String = m_frm.txtJobDestination.Text
+        Dim strBackups As String = Path.Combine(m_strRoot, "backups")
         Run("uscOutput_NextClicked")
         NextFromScheduleToConfirm()
         Assert.Same(m_frm.tabJobConfirm, m_frm.tbcIO.SelectedTab)
@@ -89,7 +89,7 @@ Public Class JobWizardTests
     <Fact>
     Public Sub TheConfirmPageSummarisesTheJobAndFollowsAChangedSchedule()
         Dim strFolder As String = WalkLocalJobToOutputPage("Docs")
-        Dim strBackups As String = m_frm.txtJobDestination.Text
+        Dim strBackups As String = Path.Combine(m_strRoot, "backups")
         m_frm.cboOutputType.Text = "Zip"
         m_frm.cboOutputEncryption.Text = "AES 256 bit"
         m_frm.txtOutputPassword.Text = "secret"
