@@ -153,8 +153,8 @@ Public Class StationJobsTests
 
     ''' <summary>
     ''' The database checked on A's restore page of the off-site backup is restored on its server from
-    ''' the copy of its backup file fetched from B, and A's client is told once it is; once B no longer
-    ''' holds that file, the database is skipped with the reason.
+    ''' the copy of its backup file fetched from B, and A's client is told that the restore started and
+    ''' once it is restored; once B no longer holds that file, the database is skipped with the reason.
     ''' </summary>
     <Fact>
     Public Sub ACheckedDatabaseIsRestoredFromTheCopyHeldByTheOtherStation()
@@ -177,6 +177,7 @@ Public Class StationJobsTests
             Assert.Equal(RestoreDatabases.RestoreDatabaseStatuses.SuccessfullyRestored, objRow.Status)
             Assert.True(SqlServer.GetDatabasesFromSQLServer(.SqlServer, True, "", "").Contains("Sales Offsite"))
             Assert.True(TwoStations.WaitUntil(Function() .A.WasTold(MessageTranslator.EventTypes.rsCompletedNotification, "<ID>" & objRow.RestoreID & "</ID>")), "the client was not told")
+            Assert.True(.A.WasTold(MessageTranslator.EventTypes.rsStartedNotification, "<ID>" & objRow.RestoreID & "</ID>"), "the client was not told the restore started")
 
             Dim strHeld As String = Directory.GetFiles(.B.Folder, .SqlServer & "-Sales.bak", SearchOption.AllDirectories)(0)
             File.Move(strHeld, strHeld & ".gone")

@@ -399,9 +399,10 @@ Partial Public Class ION_Engine
 
     Private Sub HandleRestoreOfTransferInitiationRequest(ByVal strXML As String, ByVal objRM As RemoteStation, ByVal intTransmissionID As Integer)
         Dim strReply As String
+        Dim objRestore As TransferRestoreProcess = Nothing
         Try
             Dim stcRequest As MessageTranslator.rsRestoreOfTransferInitiationRequest = MessageTranslator.GetInitiateRestoreOfTransferRequest(strXML)
-            Dim objRestore As New TransferRestoreProcess(IONClient, TalroTixServer, LocalStation)
+            objRestore = New TransferRestoreProcess(IONClient, TalroTixServer, LocalStation)
             ProcessManager.RestoreTransferProcesses.Add(objRestore)
 
             objRestore.StartRestoreOfTransfer(stcRequest)
@@ -409,8 +410,10 @@ Partial Public Class ION_Engine
         Catch ex As Exception
             g_objLogger.Log(ex, "Restore of transfer initiation request")
             strReply = MessageTranslator.CreateInitiateRestoreReply(False, ex.Message)
+            objRestore = Nothing
         End Try
         objRM.SendMessage(strReply, intTransmissionID, DateTime.Now)
+        If objRestore IsNot Nothing Then objRestore.TellClientStarted()
     End Sub
 
     Private Sub HandleRestoreStopRequest(ByVal strXML As String)

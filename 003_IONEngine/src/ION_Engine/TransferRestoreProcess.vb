@@ -333,9 +333,11 @@ Public Class TransferRestoreProcess
             If m_enmRestoreType = TransferRestoreTypes.Transfer Then
                 If strError <> "" Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByError, strError)
+                    TellClient(MessageTranslator.CreateRestoreStoppedByErrorNotification(m_intRestoreID, strError, 0, 0, 0, 0, 0, 0))
                     NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByErrorNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now, strError), MessageTranslator.EventTypes.TransferRestoreStoppedByError)
                 ElseIf m_blnStopRequested Then
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByUser, "")
+                    TellClient(MessageTranslator.CreateRestoreStoppedByUserNotification(m_intRestoreID, 0, 0, 0, 0, 0, 0))
                     NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByUserNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreStoppedByUser)
                 ElseIf If(RestoresDatabases, m_blnProviderCompleted, m_intFilesWritten >= m_intFilesExpected) Then
                     If RestoresDatabases Then RestoreFetchedDatabases()
@@ -476,6 +478,15 @@ Public Class TransferRestoreProcess
         Catch ex As Exception
             g_objLogger.Log(ex, "Error sending restore notice to main server")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Tells the client that this restore of a transfer has started, as a local restore does, so
+    ''' that its Run Now page follows the restore. Sent once the client has the reply to its request.
+    ''' </summary>
+    Friend Sub TellClientStarted()
+        TellClient(MessageTranslator.CreateRestoreStartedNotification(m_intRestoreID, m_objRestoreRecord.StartDate, m_objRestoreRecord.Destination,
+                                                                      m_objRestoreRecord.BackupRecordID, MessageTranslator.OutputFileTypes.SameAsOriginal))
     End Sub
 
     Private Sub TellClient(ByVal strMessage As String)
