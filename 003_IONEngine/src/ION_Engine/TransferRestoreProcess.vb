@@ -237,15 +237,15 @@ Public Class TransferRestoreProcess
     Private Shared Function GetBackupFileVersion(ByVal objRecord As BackupRecords, ByVal objInfo As DatabaseRestoreInfo) As TransferFileRecordVersions
         Dim objDatabases As New TransferDatabaseRecordVersions
         If objDatabases.SetByBackupRecordID(objRecord.ID, True) <> BaseObj.ReturnValue.Success Then Return Nothing
+        Dim objVersions As New TransferFileRecordVersions
+        If objVersions.SetByBackupRecordIDAndStatus(objRecord.ID, TransferFileRecordVersions.FileRecordStatuses.BackedUp) <> BaseObj.ReturnValue.Success Then Return Nothing
         For i As Integer = 0 To objDatabases.Count - 1
             objDatabases.CurrentRowPosition = i
             If objDatabases.Database <> objInfo.SourceDatabaseName OrElse objDatabases.Destination = "" OrElse Not If(objInfo.PathToBackupFile, "").EndsWith(objDatabases.Destination) Then Continue For
             Dim strSourcePath As String = objRecord.ParentBackupPath & objDatabases.Destination.TrimStart("\"c, "/"c)
-            Dim objVersions As New TransferFileRecordVersions
-            objVersions.SetByBackupRecordID(objRecord.ID)
             For j As Integer = 0 To objVersions.Count - 1
                 objVersions.CurrentRowPosition = j
-                If objVersions.SourcePath = strSourcePath AndAlso objVersions.Status = TransferFileRecordVersions.FileRecordStatuses.BackedUp Then Return objVersions
+                If objVersions.SourcePath = strSourcePath Then Return objVersions
             Next
         Next
         Return Nothing
