@@ -209,9 +209,13 @@ Public Class TransferRestoreProcess
     ''' </summary>
     Private Function AddDatabases(ByVal objRecord As BackupRecords, ByVal colDatabases As DatabaseRestoreInfoCollection, ByVal stcFiles As MessageTranslator.RestoreFileInfo()) As MessageTranslator.RestoreFileInfo()
         Dim lstFiles As New List(Of MessageTranslator.RestoreFileInfo)(stcFiles)
+        ' The transfer's database versions and its backed-up file versions, read once for all databases.
+        Dim objDatabases As New TransferDatabaseRecordVersions
+        Dim objVersion As New TransferFileRecordVersions
+        Dim blnSent As Boolean = objDatabases.SetByBackupRecordID(objRecord.ID, True) = BaseObj.ReturnValue.Success AndAlso
+            objVersion.SetByBackupRecordIDAndStatus(objRecord.ID, TransferFileRecordVersions.FileRecordStatuses.BackedUp) = BaseObj.ReturnValue.Success
         For i As Integer = 0 To colDatabases.Count - 1
-            Dim objVersion As TransferFileRecordVersions = GetBackupFileVersion(objRecord, colDatabases.Item(i))
-            Dim intVersionID As Integer = If(objVersion Is Nothing, 0, objVersion.ID)
+            Dim intVersionID As Integer = If(blnSent AndAlso FindBackupFileVersion(objRecord, objDatabases, objVersion, colDatabases.Item(i)), objVersion.ID, 0)
             If intVersionID <> 0 AndAlso Not m_htDatabaseFiles.ContainsKey(intVersionID) Then
                 If m_htFiles.ContainsKey(intVersionID) Then
                     m_htDatabaseFiles(intVersionID) = GetTargetPath(intVersionID, objVersion.SourcePath)
@@ -230,25 +234,22 @@ Public Class TransferRestoreProcess
     End Function
 
     ''' <summary>
-    ''' The file version the transfer sent a database's backup file as: the transfer's version of
-    ''' that database whose destination (the file's path below the backup's folder) ends the path the
-    ''' client was given names the file sent from that folder. Nothing when none was sent.
+    ''' Moves objVersions (the transfer's backed-up file versions) to the one the transfer sent a
+    ''' database's backup file as: among objDatabases, the transfer's versions of that database, the one
+    ''' whose destination (the file's path below the backup's folder) ends the path the client was given
+    ''' names the file sent from that folder. False when none was sent.
     ''' </summary>
-    Private Shared Function GetBackupFileVersion(ByVal objRecord As BackupRecords, ByVal objInfo As DatabaseRestoreInfo) As TransferFileRecordVersions
-        Dim objDatabases As New TransferDatabaseRecordVersions
-        If objDatabases.SetByBackupRecordID(objRecord.ID, True) <> BaseObj.ReturnValue.Success Then Return Nothing
-        Dim objVersions As New TransferFileRecordVersions
-        If objVersions.SetByBackupRecordIDAndStatus(objRecord.ID, TransferFileRecordVersions.FileRecordStatuses.BackedUp) <> BaseObj.ReturnValue.Success Then Return Nothing
+    Private Shared Function FindBackupFileVersion(ByVal objRecord As BackupRecords, ByVal objDatabases As TransferDatabaseRecordVersions, ByVal objVersions As TransferFileRecordVersions, ByVal objInfo As DatabaseRestoreInfo) As Boolean
         For i As Integer = 0 To objDatabases.Count - 1
             objDatabases.CurrentRowPosition = i
             If objDatabases.Database <> objInfo.SourceDatabaseName OrElse objDatabases.Destination = "" OrElse Not If(objInfo.PathToBackupFile, "").EndsWith(objDatabases.Destination) Then Continue For
             Dim strSourcePath As String = objRecord.ParentBackupPath & objDatabases.Destination.TrimStart("\"c, "/"c)
             For j As Integer = 0 To objVersions.Count - 1
                 objVersions.CurrentRowPosition = j
-                If objVersions.SourcePath = strSourcePath Then Return objVersions
+                If objVersions.SourcePath = strSourcePath Then Return True
             Next
         Next
-        Return Nothing
+        Return False
     End Function
 
     Private Shared Function GetTransferRecord(ByVal intOperationID As Integer) As BackupRecords
