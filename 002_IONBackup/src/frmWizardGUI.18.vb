@@ -541,6 +541,7 @@ Partial Public Class frmWizardGUI
                 objStats.Errors = objMess.intTotalErrors
                 objStats.FilesVerified = objMess.intFilesVerified
                 objStats.FilesVerifyFailures = objMess.intFileVerificationFailures
+                objStats.DatabasesProcessed = objMess.intDatabasesProcessed
                 ' A processed-file notification means the current file is done, so its progress is
                 ' set to 100.
                 objStats.FileProgress = 100

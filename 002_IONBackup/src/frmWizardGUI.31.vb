@@ -120,10 +120,12 @@ Partial Public Class frmWizardGUI
 
     ''' <summary>
     ''' Tells the engine this restore is the one on screen, sends the request and waits for the
-    ''' engine to take it. Then the Run Now tab shows the restore.
+    ''' engine to take it. Then the Run Now tab shows the restore. The tab is reset before the
+    ''' request goes, so that what the engine tells of the restore after its reply stays on it.
     ''' </summary>
     Private Sub SendRestoreRequest(ByVal strRequest As String, ByVal intBackupRecordID As Integer)
         SendCurrentDisplayJobMessageToIONengine(intBackupRecordID.ToString)
+        ResetExecutionControls()
 
         Dim strReply As String = SendMessageToIONengineAndWaitForReply(strRequest, MessageTranslator.EventTypes.rsInitiateRestoreReply)
         If strReply = "" Then
@@ -138,7 +140,6 @@ Partial Public Class frmWizardGUI
         End If
 
         g_objLogger.Log("Restore of operation " & intBackupRecordID.ToString & " started", EventLogEntryType.Information)
-        ResetExecutionControls()
         ShowTab(tabRunNow, True)
     End Sub
 

@@ -51,8 +51,9 @@ Partial Public Class frmWizardGUI
             SetTextIfChanged(txtExecuteNowFilesVerified, .FilesVerified.ToString("###,##0"))
             SetTextIfChanged(txtExecuteNowFilesVerifiedFailed, .FilesVerifyFailures.ToString("###,##0"))
             SetTextIfChanged(txtExecuteNowDatabasesProcessed, .DatabasesProcessed.ToString("###,##0"))
-            ' Processed and skipped files are counted apart, so both leave the files to do.
-            SetTextIfChanged(txtRunNowFilesLeftToProcess, Math.Max(0, .TotalNumberOfFiles - .FilesProcessed - .FilesSkipped).ToString("###,##0"))
+            ' Processed and skipped files are counted apart, and the total counts the databases too,
+            ' so all three leave the files to do.
+            SetTextIfChanged(txtRunNowFilesLeftToProcess, Math.Max(0, .TotalNumberOfFiles - .FilesProcessed - .FilesSkipped - .DatabasesProcessed).ToString("###,##0"))
             SetTextIfChanged(txtRunNowAmountLeftToProcess, Formatter.GetSizeFromByteCount(Math.Max(0, .TotalFileSize - .AmountProcessed)))
             SetTextIfChanged(txtRunNowTransferRate, Formatter.GetSizeFromByteCount(.TransferRate) & "/s")
             SetTextIfChanged(txtExecuteNowCompressionRatio, .CompressionRatio.ToString("0.00"))

@@ -67,7 +67,8 @@ Public Class RunRestoreHistoryTests
 
     ''' <summary>
     ''' The timer paints the running job from its stats; Pause sends the request, the engine's
-    ''' answer makes Start the resume button, and Start resumes it.
+    ''' answer makes Start the resume button, and Start resumes it. A processed-file notice brings
+    ''' the databases processed.
     ''' </summary>
     <Fact>
     Public Sub TheRunNowTabShowsTheRunningJobAndPausesAndResumesIt()
@@ -99,6 +100,12 @@ Public Class RunRestoreHistoryTests
         Tick()
         Assert.False(m_frm.upbRunNowStart.Enabled)
         Assert.True(m_frm.upbRunNowPause.Enabled)
+
+        ' The databases processed are counted and leave fewer files to do.
+        Run("HandleFileProcessed", MessageTranslator.CreateJobFileProcessedNotification("Docs", 5, 1, 0, 2048, 4096, 2, 10, 100, 100, 0, 0, 0, False, 0D, 2, 0))
+        Tick()
+        Assert.Equal("2", m_frm.txtExecuteNowDatabasesProcessed.Text)
+        Assert.Equal("2", m_frm.txtRunNowFilesLeftToProcess.Text)
     End Sub
 
     ''' <summary>

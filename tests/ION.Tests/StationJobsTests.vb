@@ -135,10 +135,9 @@ Public Class StationJobsTests
     Public Sub FilesAreRestoredFromTheCopyHeldByTheOtherStation()
         With m_objStations
             Dim strTarget As String = Path.Combine(.A.Folder, "restored-offsite")
-            Dim objVersion As TransferFileRecordVersions = .VersionOf("a.txt")
-            Dim stcFile As New MessageTranslator.RestoreFileInfo
-            stcFile.intVersionID = objVersion.ID
-            stcFile.strSourcePath = objVersion.SourcePath
+            Dim stcFile As MessageTranslator.RestoreFileInfo = .FileToRestore("a.txt")
+            ' The transfer sent and recorded the file under its original path.
+            Assert.Equal(Path.Combine(.SourceFolder, "a.txt"), stcFile.strSourcePath)
             Dim objReply As RemoteStation.MessageReply = .A.Request(MessageTranslator.CreateInitiateRestoreOfTransferRequest("", New MessageTranslator.RestoreFileInfo() {stcFile},
                 MessageTranslator.RestoreFileOptions.RestoreAll, strTarget, New DatabaseRestoreInfoCollection, .TransferRecordID), MessageTranslator.EventTypes.rsInitiateRestoreReply)
             Assert.Contains("<SUC>True</SUC>", objReply.Message)
@@ -152,9 +151,36 @@ Public Class StationJobsTests
     End Sub
 
     ''' <summary>
+    ''' Restored to where they came from with "Do not overwrite": a file that is still there stays as
+    ''' it is, a missing one is brought back from B's copy.
+    ''' </summary>
+    <Fact>
+    Public Sub FilesAreRestoredToTheirOriginalPathsKeepingThoseThatExist()
+        With m_objStations
+            Dim strKept As String = Path.Combine(.SourceFolder, "a.txt")
+            Dim strMissing As String = Path.Combine(.SourceFolder, "sub", "b.txt")
+            Dim stcFiles As MessageTranslator.RestoreFileInfo() = {.FileToRestore("a.txt"), .FileToRestore("b.txt")}
+            File.WriteAllText(strKept, "changed")
+            File.Delete(strMissing)
+            Try
+                Dim objReply As RemoteStation.MessageReply = .A.Request(MessageTranslator.CreateInitiateRestoreOfTransferRequest("", stcFiles,
+                    MessageTranslator.RestoreFileOptions.RestoreDoNotOverwrite, "", New DatabaseRestoreInfoCollection, .TransferRecordID), MessageTranslator.EventTypes.rsInitiateRestoreReply)
+                Assert.Contains("<SUC>True</SUC>", objReply.Message)
+                Assert.True(TwoStations.WaitUntil(Function() TwoStations.Holds(strMissing, "second file")), "the missing file was not restored")
+                Assert.True(TwoStations.WaitUntil(Function() .LastRestoreStatus() = RestoreRecords.RestoreRecordStatuses.Completed), "the restore did not complete")
+                Assert.Equal("changed", File.ReadAllText(strKept))
+            Finally
+                File.WriteAllText(strKept, "first file")
+                File.WriteAllText(strMissing, "second file")
+            End Try
+        End With
+    End Sub
+
+    ''' <summary>
     ''' The database checked on A's restore page of the off-site backup is restored on its server from
     ''' the copy of its backup file fetched from B, and A's client is told that the restore started and
-    ''' once it is restored; once B no longer holds that file, the database is skipped with the reason.
+    ''' once it is restored; once B no longer holds that file, the database is skipped with the reason,
+    ''' though the file is also checked and a copy of it stands at its original path.
     ''' </summary>
     <Fact>
     Public Sub ACheckedDatabaseIsRestoredFromTheCopyHeldByTheOtherStation()
@@ -183,7 +209,7 @@ Public Class StationJobsTests
             File.Move(strHeld, strHeld & ".gone")
             Try
                 objInfo.DestinationDatabase = "Sales Gone"
-                objRow = .RestoreOffsiteDatabase(objInfo)
+                objRow = .RestoreOffsiteDatabase(objInfo, .FileToRestore(.SqlServer & "-Sales.bak"))
                 Assert.Equal(RestoreDatabases.RestoreDatabaseStatuses.Skipped, objRow.Status)
                 Assert.Contains("no longer holds the backup file", objRow.Message)
                 Assert.False(SqlServer.GetDatabasesFromSQLServer(.SqlServer, True, "", "").Contains("Sales Gone"))
@@ -421,6 +447,15 @@ Public NotInheritable Class TwoStations
         Throw New FileNotFoundException(strName)
     End Function
 
+    ''' <summary>The version of a source file as the restore wizard asks for it.</summary>
+    Friend Function FileToRestore(ByVal strName As String) As MessageTranslator.RestoreFileInfo
+        Dim objVersion As TransferFileRecordVersions = VersionOf(strName)
+        Dim stcFile As New MessageTranslator.RestoreFileInfo
+        stcFile.intVersionID = objVersion.ID
+        stcFile.strSourcePath = objVersion.SourcePath
+        Return stcFile
+    End Function
+
     ''' <summary>True once the file holds the text (it may be written in steps).</summary>
     Friend Shared Function Holds(ByVal strPath As String, ByVal strText As String) As Boolean
         Try
@@ -432,12 +467,12 @@ Public NotInheritable Class TwoStations
 
     ''' <summary>
     ''' Asks A's engine, as its client does, to restore the database from B's copy of the transfer,
-    ''' and returns the row that restore records for it.
+    ''' with the files given to their original paths, and returns the row that restore records for it.
     ''' </summary>
-    Friend Function RestoreOffsiteDatabase(ByVal objInfo As DatabaseRestoreInfo) As RestoreDatabases
+    Friend Function RestoreOffsiteDatabase(ByVal objInfo As DatabaseRestoreInfo, ByVal ParamArray stcFiles As MessageTranslator.RestoreFileInfo()) As RestoreDatabases
         Dim colDatabases As New DatabaseRestoreInfoCollection
         colDatabases.Add(objInfo)
-        Dim objReply As RemoteStation.MessageReply = A.Request(MessageTranslator.CreateInitiateRestoreOfTransferRequest("", New MessageTranslator.RestoreFileInfo() {},
+        Dim objReply As RemoteStation.MessageReply = A.Request(MessageTranslator.CreateInitiateRestoreOfTransferRequest("", stcFiles,
             MessageTranslator.RestoreFileOptions.RestoreAll, "", colDatabases, TransferRecordID), MessageTranslator.EventTypes.rsInitiateRestoreReply)
         Assert.Contains("<SUC>True</SUC>", objReply.Message)
         A.Use()

@@ -30,8 +30,9 @@ Public Class TransferProcess
 
     ''' <summary>
     ''' One file to send: the path sent as its name, the file read, its version ID, whether it is a
-    ''' zip already; for a database's backup file its server, database, size and its path below the
-    ''' operation folder, for Exchange's the server and storage group of each group it holds.
+    ''' zip already; for a backup's file its original write time; for a database's backup file its
+    ''' server, database, size and its path below the operation folder, for Exchange's the server
+    ''' and storage group of each group it holds.
     ''' </summary>
     Private Structure TransferItem
         Friend strName As String
@@ -43,6 +44,7 @@ Public Class TransferProcess
         Friend lngDatabaseSize As Long
         Friend strDestinationPath As String
         Friend lstStorageGroups As List(Of KeyValuePair(Of String, String))
+        Friend dteLastModified As Date
     End Structure
 
     Friend Sub New(ByVal rmsION As RemoteStation, ByVal rmsTalroTix As RemoteStation, ByVal intJobID As Integer)
@@ -222,7 +224,7 @@ Public Class TransferProcess
 
     ''' <summary>
     ''' The files to send. For a backup job, the backed-up files of the owning job's latest
-    ''' successful run, named by their path there (without the .zip of a zipped backup), with
+    ''' successful run, each read from its copy there and named by its original path, with
     ''' its operation folder as parent path, then the backup files of its databases and Exchange
     ''' storage groups. For files, the job's own files gathered through its
     ''' exclude rules. Each is numbered here; its version row gives the ID it is sent with.
@@ -244,10 +246,9 @@ Public Class TransferProcess
                 If objIndex.Status <> BackupFilesIndex.FileIndexStatuses.BackedUp Then Continue For
                 Dim stcItem As New TransferItem
                 stcItem.strPath = Formatter.AppendDirectorySeparatorIfNecessary(objIndex.BackupPath) & objIndex.DestinationPath.TrimStart("\"c, "/"c)
-                ' The receiving station names a zipped file after the path sent plus ".zip", so
-                ' the name goes without it.
-                stcItem.strName = stcItem.strPath
-                If blnZipped AndAlso stcItem.strName.ToLower.EndsWith(".zip") Then stcItem.strName = stcItem.strName.Substring(0, stcItem.strName.Length - 4)
+                ' Sent and recorded under its original path and write time, which a restore puts it back to.
+                stcItem.strName = objIndex.SourcePath
+                stcItem.dteLastModified = objIndex.LastModifedDate
                 stcItem.intVersionID = objIndex.ID
                 stcItem.blnZipped = blnZipped
                 lstItems.Add(stcItem)
@@ -425,7 +426,7 @@ Public Class TransferProcess
         objVersion.BackupID = m_objBackupRecord.ID
         objVersion.SourcePath = stcItem.strName
         objVersion.BackupDate = Date.Now
-        objVersion.LastModified = File.GetLastWriteTime(stcItem.strPath)
+        objVersion.LastModified = If(stcItem.dteLastModified = Date.MinValue, File.GetLastWriteTime(stcItem.strPath), stcItem.dteLastModified)
         objVersion.SourceFileSize = GetFileSize(stcItem.strPath)
         objVersion.DestinationFileSize = objVersion.SourceFileSize
         objVersion.Message = ""

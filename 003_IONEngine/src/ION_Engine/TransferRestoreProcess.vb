@@ -53,6 +53,8 @@ Public Class TransferRestoreProcess
     ' where each version's copy is written.
     Private ReadOnly m_lstDatabases As New List(Of KeyValuePair(Of DatabaseRestoreInfo, Integer))
     Private ReadOnly m_htDatabaseFiles As New Hashtable
+    ' The files whose last chunk has been written in this restore.
+    Private ReadOnly m_lstArrived As New List(Of String)
     Private ReadOnly m_strDatabaseFolder As String = Path.Combine(Path.GetTempPath(), "ION_Restore_" & Guid.NewGuid().ToString("N"))
     Private m_blnProviderCompleted As Boolean = False
 
@@ -139,6 +141,7 @@ Public Class TransferRestoreProcess
     ''' <summary>
     ''' Asks the station that received the transfer (backup record intOperationID) for the chosen
     ''' files and restores them to their own paths, or below strRestoreLocation when it is given.
+    ''' A file whose target exists is not asked for when the overwrite option keeps it.
     ''' Returns once the request is sent; the files arrive in the background.
     ''' </summary>
     Friend Sub StartRestoreOfTransfer(ByVal stcRequest As MessageTranslator.rsRestoreOfTransferInitiationRequest)
@@ -148,6 +151,7 @@ Public Class TransferRestoreProcess
         For Each stcFile As MessageTranslator.RestoreFileInfo In stcFiles
             m_htFiles(stcFile.intVersionID) = stcFile.strSourcePath
         Next
+        stcFiles = Array.FindAll(stcFiles, Function(stcFile) Not KeepsExistingFile(stcFile.intVersionID, CType(stcRequest.intRestoreFileOption, MessageTranslator.RestoreFileOptions)))
         m_intFilesExpected = m_htFiles.Count
 
         Dim objRecord As BackupRecords = GetTransferRecord(stcRequest.intOperationID)
@@ -250,6 +254,28 @@ Public Class TransferRestoreProcess
             Next
         Next
         Return False
+    End Function
+
+    ''' <summary>
+    ''' True, and the file is no longer asked for, when its target exists and the overwrite option
+    ''' keeps it, as BackupRestoreProcess keeps it: always for Do Not Overwrite, and for Only If Newer
+    ''' when it is not older than the version restored (the write time recorded with the version).
+    ''' </summary>
+    Private Function KeepsExistingFile(ByVal intVersionID As Integer, ByVal enmOption As MessageTranslator.RestoreFileOptions) As Boolean
+        Dim strTarget As String = GetTargetPath(intVersionID, "")
+        Dim blnKeep As Boolean = False
+        If File.Exists(strTarget) Then
+            If enmOption = MessageTranslator.RestoreFileOptions.RestoreDoNotOverwrite Then
+                blnKeep = True
+            ElseIf enmOption = MessageTranslator.RestoreFileOptions.RestoreOnlyIfNewerThanSource Then
+                Dim objVersion As New TransferFileRecordVersions
+                blnKeep = objVersion.SetByID(intVersionID) = BaseObj.ReturnValue.Success AndAlso DateDiff(DateInterval.Second, File.GetLastWriteTime(strTarget), objVersion.LastModified) <= 0
+            End If
+        End If
+        If Not blnKeep Then Return False
+        g_objLogger.Log("File not restored because it exists and the overwrite option keeps it [" & strTarget & "]", EventLogEntryType.Information)
+        m_htFiles.Remove(intVersionID)
+        Return True
     End Function
 
     Private Shared Function GetTransferRecord(ByVal intOperationID As Integer) As BackupRecords
@@ -415,6 +441,7 @@ Public Class TransferRestoreProcess
         If intChunk >= intTotal Then
             ' A database's backup file is sent as it is, not as a zip.
             If m_blnZipped AndAlso Not m_htDatabaseFiles.ContainsValue(strPath) Then UnzipInPlace(strPath)
+            m_lstArrived.Add(strPath)
             m_intFilesWritten += 1
         End If
     End Sub
@@ -434,10 +461,10 @@ Public Class TransferRestoreProcess
     End Sub
 
     ''' <summary>
-    ''' Restores each database from the copy of its backup file, as BackupRestoreProcess restores a
-    ''' local backup's: one at a time until a stop, each recorded in restore_databases as restored, or
-    ''' as skipped with the reason it could not be. The copies in the databases' folder are then
-    ''' deleted.
+    ''' Restores each database from the copy of its backup file that arrived in this restore, as
+    ''' BackupRestoreProcess restores a local backup's: one at a time until a stop, each recorded in
+    ''' restore_databases as restored, or as skipped with the reason it could not be. The copies in the
+    ''' databases' folder are then deleted.
     ''' </summary>
     Private Sub RestoreFetchedDatabases()
         For Each kvpDatabase As KeyValuePair(Of DatabaseRestoreInfo, Integer) In m_lstDatabases
@@ -453,7 +480,7 @@ Public Class TransferRestoreProcess
             Try
                 If kvpDatabase.Value = 0 Then Throw New Exception("The transfer sent no backup file of this database")
                 Dim strBackupFile As String = CStr(m_htDatabaseFiles(kvpDatabase.Value))
-                If Not File.Exists(strBackupFile) Then Throw New Exception("The station that holds the transfer no longer holds the backup file of this database")
+                If Not m_lstArrived.Contains(strBackupFile) Then Throw New Exception("The station that holds the transfer no longer holds the backup file of this database")
                 Dim objSQLServer As New SqlServer
                 objSQLServer.RestoreSQLServerDatabase(objInfo.DestinationServer, objInfo.DestinationDatabase, strBackupFile, objInfo.UseNTAuthentication, objInfo.UserName, objInfo.Password)
                 objRow.Status = RestoreDatabases.RestoreDatabaseStatuses.SuccessfullyRestored
