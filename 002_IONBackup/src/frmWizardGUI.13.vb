@@ -768,7 +768,10 @@ Partial Public Class frmWizardGUI
                 If chk.Checked Then strSchedule &= " " & chk.Text
             Next
         End If
-        lstLines.Add("Schedule: " & strSchedule & ", " & Label19.Text & " " & DetermineScheduleNextRunMessage(Nothing))
+        ' The next run as the Schedule page shows it. The page is entered again when a click (on Save)
+        ' brings the focus to it, and working the next run out anew could wait there for the engine,
+        ' whose wait handles the click's release before the button is pressed, losing the click.
+        lstLines.Add("Schedule: " & strSchedule & ", " & Label19.Text & " " & txtScheduleNextRun.Text)
 
         ' Verification and purging are chosen for local backups only.
         If m_enmCurrentSimpleViewJobType = Job.JobTypes.Backup Then

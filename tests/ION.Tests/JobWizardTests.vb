@@ -119,21 +119,21 @@ Public Class JobWizardTests
     End Sub
 
     ''' <summary>
-    ''' An off-site backup: no station chosen is refused; choosing one in My Stations makes it the
-    ''' destination that Save stores.
+    ''' An off-site backup of a local backup job: no station chosen is refused; choosing one in My
+    ''' Stations makes it the destination that one click on Save stores, with the local job as parent.
     ''' </summary>
     <Fact>
     Public Sub ATransferJobGoesToTheStoredStationChosen()
-        Dim strFolder As String = MakeFolder("docs", "a.txt")
+        Dim objLocalJob As BackupJob = BackupProcessTests.MakeJob(MakeFolder("docs", "a.txt"), MakeFolder("backups"), "")
         AddStoredStation()
         OpenForm()
 
         Run("upbBackupTypeOffsite_Click", m_frm.upbBackupTypeOffsite, EventArgs.Empty)
         m_frm.txtJobName.Text = "Offsite"
         Run("uscStartBackup_NextClicked")
+        m_frm.cboBackupType.Text = "Transfer of Local Backup"
+        m_frm.cboBackupParentJob.Text = objLocalJob.Name
         Run("uscBackupType_NextClicked")
-        m_frm.utvWhat.ToggleTreeNodeState(m_frm.utvWhat.FindNodeByPath(strFolder))
-        Run("uscWhatBackup_NextClicked")
         Assert.Same(m_frm.tabJobWhereTransfer, m_frm.tbcIO.SelectedTab)
         Assert.False(CBool(Run("IsSimpleWhereTransferTabValid", False)))
 
@@ -144,14 +144,23 @@ Public Class JobWizardTests
         Assert.Equal("Offsite Box", m_frm.lblJobCurrentSelectedRemoteStation.Text)
         Run("uscWhereTransfer_NextClicked")
         Run("uscOutput_NextClicked")
+        Assert.True(m_frm.optScheduleAfterBackup.Checked)
         Run("uscSchedule_NextClicked")
         Run("uscPowerOptions_NextClicked")
         Run("uscExtraSettings_NextClicked")
-        Run("upbJobSave_Click", m_frm.upbJobSave, EventArgs.Empty)
+        ' Save is clicked as its user clicks it, on the form shown (without the start that its Load
+        ' makes, which the test has made).
+        RemoveHandler m_frm.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), m_frm, GetType(frmWizardGUI).GetMethod("frmWizardGUI_Load", BindingFlags.NonPublic Or BindingFlags.Instance)), EventHandler)
+        m_frm.Show()
+        WaitUntil(Function() False, 1)
+        Dim ptSave As Drawing.Point = m_frm.upbJobSave.PointToScreen(New Drawing.Point(m_frm.upbJobSave.Width \ 2, m_frm.upbJobSave.Height \ 2))
+        RunTool("xdotool", "mousemove " & ptSave.X & " " & ptSave.Y & " click 1")
+        Assert.True(WaitUntil(Function() m_frm.tbcIO.SelectedTab Is m_frm.tabJobDone, 10), "one click on Save did not save the job")
 
         Dim objJob As New Job
         Assert.Equal(BaseObj.ReturnValue.Success, objJob.SetByName("Offsite"))
         Assert.Equal(Job.JobTypes.Transfer, objJob.Type)
+        Assert.Equal(objLocalJob.ID, objJob.ParentJobID)
         Assert.Equal(m_intSTATION_ID, objJob.DestinationStationID)
     End Sub
 
