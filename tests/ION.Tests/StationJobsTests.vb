@@ -144,6 +144,8 @@ Public Class StationJobsTests
 
             .A.Use()
             Assert.True(TwoStations.WaitUntil(Function() .LastRestoreStatus() = RestoreRecords.RestoreRecordStatuses.Completed), "the restore did not complete")
+            Dim intRestoreID As Integer = CInt(New RestoreRecords().ExecuteQuery("SELECT MAX(re_id_pk) FROM restore_records").Tables(0).Rows(0)(0))
+            Assert.True(TwoStations.WaitUntil(Function() .A.WasTold(MessageTranslator.EventTypes.rsCompletedNotification, "<ID>" & intRestoreID & "</ID>")), "the client was not told")
             ' The zip B holds is unzipped on arrival: the file's own bytes, below the chosen folder.
             Dim strRestored As String = Path.Combine(strTarget, stcFile.strSourcePath.TrimStart("/"c, "\"c))
             Assert.True(TwoStations.WaitUntil(Function() TwoStations.Holds(strRestored, "first file")), "the file was not restored")

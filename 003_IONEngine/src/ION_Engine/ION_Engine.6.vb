@@ -858,10 +858,10 @@ Partial Public Class ION_Engine
         stcRC = MessageTranslator.GetRemoteRestoreCompletion(strXML)
         rrRR = New RestoreRecords
 
-        ' A restore of a transfer with databases restores them now, then closes its record and tells
-        ' the client itself.
+        ' A restore of a transfer that is still running ends itself: once its files have arrived it
+        ' restores its databases, closes its record and tells the client.
         Dim objTRP As TransferRestoreProcess = Me.ProcessManager.RestoreTransferProcesses.GetByRestoreID(stcRC.intRestoreID)
-        If objTRP IsNot Nothing AndAlso objTRP.RestoresDatabases Then
+        If objTRP IsNot Nothing Then
             objTRP.ProviderCompleted()
             Exit Sub
         End If

@@ -13,8 +13,10 @@ Namespace ION_Engine
 ''' on through AddRemoteFileChunkMessage / AddRemoteSingleFileChunkMessage; this process writes
 ''' them, each chunk being a one-entry zip of the file's next bytes, numbered from 1 (a file of a
 ''' zipped transfer is then unzipped). A Transfer
-''' restore ends when every requested file has arrived, when its restore record is closed (by the
-''' completion or error notice the engine handles), on a stop, or when the station disconnects.
+''' restore ends once the station's completion notice (which the engine hands on through
+''' ProviderCompleted) has come and every requested file has arrived, when its restore record is
+''' closed (by the error notice the engine handles), on a stop, or when the station disconnects;
+''' after the completion notice it closes its record and tells the client itself.
 ''' The databases it restores have their backup files fetched the same way, by the file versions
 ''' the transfer sent them as, into a folder of their own; once the station has sent all it holds,
 ''' each is restored from its copy as a local restore restores it.
@@ -99,8 +101,7 @@ Public Class TransferRestoreProcess
     End Property
 
     ''' <summary>
-    ''' A restore with databases closes its record and tells the client itself, once they are
-    ''' restored: the engine hands it the station's completion notice through ProviderCompleted.
+    ''' A restore with databases restores them once the station's completion notice has come.
     ''' </summary>
     Friend ReadOnly Property RestoresDatabases() As Boolean
         Get
@@ -366,10 +367,10 @@ Public Class TransferRestoreProcess
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.StoppedByUser, "")
                     TellClient(MessageTranslator.CreateRestoreStoppedByUserNotification(m_intRestoreID, 0, 0, 0, 0, 0, 0))
                     NotifyServer(MessageTranslator.CreateTransferRestoreStoppedByUserNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreStoppedByUser)
-                ElseIf If(RestoresDatabases, m_blnProviderCompleted, m_intFilesWritten >= m_intFilesExpected) Then
+                ElseIf m_blnProviderCompleted Then
                     If RestoresDatabases Then RestoreFetchedDatabases()
                     CloseRestoreRecord(RestoreRecords.RestoreRecordStatuses.Completed, "")
-                    If RestoresDatabases Then TellClient(MessageTranslator.CreateRestoreCompletedNotification(m_intRestoreID, Date.Now, 0, 0, 0, 0, 0, 0))
+                    TellClient(MessageTranslator.CreateRestoreCompletedNotification(m_intRestoreID, Date.Now, 0, 0, 0, 0, 0, 0))
                     NotifyServer(MessageTranslator.CreateTransferRestoreCompletedNotification(m_intJobID, m_strJobName, m_intRestoreID, Date.Now), MessageTranslator.EventTypes.TransferRestoreCompleted)
                 End If
             ElseIf strError <> "" OrElse (m_intFilesWritten = 0 AndAlso Not m_blnStopRequested) Then
@@ -388,12 +389,13 @@ Public Class TransferRestoreProcess
     End Sub
 
     ''' <summary>
-    ''' Done when every file has arrived, on a stop, or, once no chunk has come for two seconds,
-    ''' when the station has disconnected or the engine has closed the restore record.
+    ''' Done when every file has arrived (for a Transfer restore, and the station's completion notice),
+    ''' on a stop, or, once no chunk has come for two seconds, when the station has disconnected or the
+    ''' engine has closed the restore record.
     ''' </summary>
     Private Function IsDone() As Boolean
         If m_blnStopRequested Then Return True
-        If m_intFilesWritten >= m_intFilesExpected AndAlso (m_blnProviderCompleted OrElse Not RestoresDatabases) Then Return True
+        If m_intFilesWritten >= m_intFilesExpected AndAlso (m_blnProviderCompleted OrElse m_enmRestoreType = TransferRestoreTypes.Version) Then Return True
         ' The station's messages are handled each on its own, so its notice or its disconnect may
         ' come before its last chunks are handed on.
         If m_swSinceLastChunk.Elapsed.TotalSeconds < 2 Then Return False
