@@ -239,9 +239,10 @@ Public Class TransferProcess
             strParentBackupPath = Formatter.AppendDirectorySeparatorIfNecessary(recSource.Destination)
             blnZipped = (recSource.OutputType = MessageTranslator.OutputFileTypes.Zip)
             Dim strIndexPath As String = GetFileIndexPath(strParentBackupPath)
-            If Not File.Exists(strIndexPath) Then Throw New Exception("Cannot transfer because the file index of the backup cannot be found [" & strIndexPath & "]")
-            Dim objIndex As New BackupFilesIndex(strIndexPath, False)
-            For i As Integer = 0 To objIndex.Count - 1
+            ' A backup of databases or Exchange alone has no file index.
+            If Not File.Exists(strIndexPath) AndAlso Not File.Exists(GetDatabaseIndexPath(strParentBackupPath)) AndAlso Not File.Exists(GetExchangeIndexPath(strParentBackupPath)) Then Throw New Exception("Cannot transfer because the file index of the backup cannot be found [" & strIndexPath & "]")
+            Dim objIndex As BackupFilesIndex = If(File.Exists(strIndexPath), New BackupFilesIndex(strIndexPath, False), Nothing)
+            For i As Integer = 0 To If(objIndex Is Nothing, 0, objIndex.Count) - 1
                 objIndex.CurrentRowPosition = i
                 If objIndex.Status <> BackupFilesIndex.FileIndexStatuses.BackedUp Then Continue For
                 Dim stcItem As New TransferItem
