@@ -26,6 +26,50 @@ Public Class TransferProcessTests
         File.WriteAllBytes(Path.Combine(strSource, "big.bin"), bytBig)
         File.WriteAllText(Path.Combine(strSource, "small.txt"), "a small file")
 
+        Dim intChunks As Integer = 0
+        Dim htFiles As Dictionary(Of String, MemoryStream) = RunTransfer(Function(intPort) MakeTransferJob(strSource, intPort, 0),
+            Sub(stcRequest)
+                Assert.Equal(2, stcRequest.intFileCount)
+                Assert.Equal(bytBig.Length + 12L, stcRequest.lngFileSize)
+            End Sub, intChunks)
+
+        Assert.Equal(4, intChunks)
+        Assert.Equal(bytBig, htFiles(Path.Combine(strSource, "big.bin")).ToArray())
+        Assert.Equal("a small file", Text.Encoding.UTF8.GetString(htFiles(Path.Combine(strSource, "small.txt")).ToArray()))
+    End Sub
+
+    ''' <summary>
+    ''' A backup of a database alone has no file index: its transfer sends the database's backup file.
+    ''' </summary>
+    <Fact>
+    Public Sub ABackupOfADatabaseAloneIsSentWithItsBackupFile()
+        Dim strServer As String = "IONTEST-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim objBackup As BackupJob = MakeBackupJob("Databases", Path.Combine(m_objWorkingFolder.Folder, "backups"), "[Job Name]", Job.ProcessTypes.Overwrite,
+                                                   MessageTranslator.OutputFileTypes.Zip, Date.Now, Job.BackupTypes.Full, 0)
+        HostJobsTests.AddSqlServer(objBackup, strServer, "Sales")
+        Try
+            Dim objSettings As New GlobalSettings
+            objSettings.AllowSQLServer = True
+            objSettings.Save()
+            Dim strOperation As String = BackupProcessTests.RunBackup(objBackup, GlobalSettings.LicenseStates.Licensed)
+            Assert.False(File.Exists(Path.Combine(strOperation, "FileIndex.xml")))
+
+            Dim htFiles As Dictionary(Of String, MemoryStream) = RunTransfer(Function(intPort) MakeTransferJob("", intPort, objBackup.ID),
+                Sub(stcRequest) Assert.Equal(1, stcRequest.intFileCount), 0)
+
+            Assert.Contains("Database=Sales", Text.Encoding.UTF8.GetString(Assert.Single(htFiles.Values).ToArray()))
+        Finally
+            HostJobsTests.RemoveSqlServer(strServer)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the transfer job that fncMakeJob makes for the port of a station the test plays: the
+    ''' request is checked by subRequest and accepted, each file is gathered (and its chunks counted)
+    ''' until the completion; the run must then end Completed. Returns the files by the name sent.
+    ''' </summary>
+    Private Shared Function RunTransfer(ByVal fncMakeJob As Func(Of Integer, Job), ByVal subRequest As Action(Of MessageTranslator.TransferInitiationRequest),
+                                        ByRef intChunks As Integer) As Dictionary(Of String, MemoryStream)
         Dim colMessages As New BlockingCollection(Of String)
         Dim objReceiver As New LocalStation(IPAddress.Loopback, 0, 2, 65536, 65536, Nothing)
         AddHandler objReceiver.ReceiveComplete,
@@ -39,12 +83,11 @@ Public Class TransferProcessTests
         objSettings.CanSend = True
         objSettings.Save()
         Try
-            Dim objJob As Job = MakeTransferJob(strSource, CType(objReceiver.LocalEndpoint, IPEndPoint).Port)
+            Dim objJob As Job = fncMakeJob(CType(objReceiver.LocalEndpoint, IPEndPoint).Port)
             Dim objProcess As New TransferProcess(Nothing, Nothing, objJob.ID)
             objProcess.StartJobAsync(objSender)
 
             Dim htFiles As New Dictionary(Of String, MemoryStream)
-            Dim intChunks As Integer = 0
             Dim blnCompleted As Boolean = False
             Dim strMessage As String = Nothing
             Do Until blnCompleted
@@ -52,8 +95,7 @@ Public Class TransferProcessTests
                 Select Case MessageTranslator.DetermineMessageType(strMessage)
                     Case MessageTranslator.EventTypes.TransferInitiationRequest
                         Dim stcRequest As MessageTranslator.TransferInitiationRequest = MessageTranslator.GetTransferInitiationRequest(strMessage)
-                        Assert.Equal(2, stcRequest.intFileCount)
-                        Assert.Equal(bytBig.Length + 12L, stcRequest.lngFileSize)
+                        subRequest(stcRequest)
                         ' The engine hands the receiving station's acceptance on to the process.
                         Dim stcReply As MessageTranslator.TransferInitiationReply
                         stcReply.blnAccepted = True
@@ -77,9 +119,6 @@ Public Class TransferProcessTests
                 End Select
             Loop
 
-            Assert.Equal(4, intChunks)
-            Assert.Equal(bytBig, htFiles(Path.Combine(strSource, "big.bin")).ToArray())
-            Assert.Equal("a small file", Text.Encoding.UTF8.GetString(htFiles(Path.Combine(strSource, "small.txt")).ToArray()))
             Dim dteEnd As Date = Date.Now.AddSeconds(20)
             Do Until objProcess.IsFinished OrElse Date.Now > dteEnd
                 Threading.Thread.Sleep(50)
@@ -88,14 +127,18 @@ Public Class TransferProcessTests
             Dim objRecord As New BackupRecords
             objRecord.SetByID(objProcess.BackupRecord.ID)
             Assert.Equal(BackupRecords.JobRunStatuses.Completed, objRecord.Status)
-            Assert.Equal(2, objRecord.FilesProcessed)
+            Assert.Equal(htFiles.Count, objRecord.FilesProcessed)
+            Return htFiles
         Finally
             objReceiver.StopListening()
         End Try
-    End Sub
+    End Function
 
-    ''' <summary>A transfer of a folder's files to a station at 127.0.0.1 on the given port.</summary>
-    Private Shared Function MakeTransferJob(ByVal strSource As String, ByVal intPort As Integer) As Job
+    ''' <summary>
+    ''' A transfer to a station at 127.0.0.1 on the given port: of a folder's files, or, given a backup
+    ''' job, of that job's latest backup.
+    ''' </summary>
+    Private Shared Function MakeTransferJob(ByVal strSource As String, ByVal intPort As Integer, ByVal intParentJobID As Integer) As Job
         Dim objStation As New StoredStations
         objStation.Add()
         objStation.ID = 2
@@ -112,7 +155,8 @@ Public Class TransferProcessTests
             .Name = strName
             .Description = ""
             .Type = Job.JobTypes.Transfer
-            .TransferType = MessageTranslator.TransferTypes.File
+            .TransferType = If(intParentJobID = 0, MessageTranslator.TransferTypes.File, MessageTranslator.TransferTypes.BackupJob)
+            .ParentJobID = intParentJobID
             .Status = Job.JobStatuses.Active
             .DestinationStationID = objStation.ID
             .OffSiteConnectType = Job.OffSiteConnectTypes.ExternalIPOnly
@@ -131,6 +175,7 @@ Public Class TransferProcessTests
             .LastRan = Date.Now
         End With
         objJob.Save()
+        If intParentJobID <> 0 Then Return objJob
 
         Dim objFiles As New JobFiles
         objFiles.Add()
