@@ -120,6 +120,7 @@ Public Class frmUpdater
                         If colServices.Status = ServiceControllerStatus.Running Then
                             m_objEventLog.WriteEntry("Attempting to stop ION service...", EventLogEntryType.Information)
                             colServices.Stop()
+                            colServices.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMilliseconds(15000))
 
                             m_objEventLog.WriteEntry("ION service stopped", EventLogEntryType.Information)
                         End If
@@ -136,6 +137,8 @@ Public Class frmUpdater
                     End If
                 Catch ex As Exception
                     m_objEventLog.WriteEntry(ex.ToString, EventLogEntryType.Error)
+                    MessageBox.Show("Updater could not continue because ION engine could not be stopped.", "Updater", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    End
                 End Try
 
                 'HOW ABOUT THE CLIENT INTERFACE
@@ -169,7 +172,7 @@ Public Class frmUpdater
                     If strUpdateFile = "" Then
                         strUpdateFile = strFile
                     Else
-                        If DateDiff(DateInterval.Minute, File.GetLastWriteTime(strUpdateFile), File.GetLastWriteTime(strFile)) > 0 Then
+                        If File.GetLastWriteTime(strFile) > File.GetLastWriteTime(strUpdateFile) Then
                             strUpdateFile = strFile
                         End If
                     End If
