@@ -7,7 +7,7 @@ Module modGlobals
 
     Friend Function GetCurrentDirectory() As String
 
-        Dim objReg As RegistryKey
+        Dim objReg As RegistryKey = Nothing
         Dim objWorkingDir As Object
         Dim strPath As String
 
@@ -21,6 +21,8 @@ Module modGlobals
             End If
         Catch ex As Exception
             strPath = ""
+        Finally
+            If objReg IsNot Nothing Then objReg.Close()
         End Try
 
         If strPath = "" Then
