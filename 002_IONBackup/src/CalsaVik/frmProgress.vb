@@ -10,6 +10,7 @@ Public Class frmProgress
         'Constructor
         'Initialize components
         InitializeComponent()
+        Me.pbrProgress.Maximum = m_intTimeout
     End Sub
 
     Friend Sub New(ByVal strLabelMessage As String)
@@ -48,7 +49,9 @@ Public Class frmProgress
             m_intTimeout = value
             ' Setting the bar's Maximum here keeps one bar step per second of Timeout, so a
             ' Timeout of 30 fills the bar in about 30 seconds.
-            Me.pbrProgress.Maximum = m_intTimeout
+            If m_intTimeout >= 0 Then
+                Me.pbrProgress.Maximum = m_intTimeout
+            End If
         End Set
     End Property
     Friend ReadOnly Property CancelClicked() As Boolean
