@@ -22,6 +22,8 @@ Public Class SystemFileIcon
         ByVal cbFileInfo As Integer, _
         ByVal uFlags As Integer) As IntPtr
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ' A structure used to store file information
     Private Structure SHFILEINFO
         Public hIcon As IntPtr ' : icon handle
@@ -48,15 +50,16 @@ Public Class SystemFileIcon
                 If File.Exists(strIconIniPath) Then
                     ' Deleted first because an earlier call leaves it read-only, which would stop
                     ' the writer from overwriting it.
+                    File.SetAttributes(strIconIniPath, FileAttributes.Normal)
                     File.Delete(strIconIniPath)
                 End If
-
-                Dim objWriter As System.IO.StreamWriter
-                objWriter = New System.IO.StreamWriter(strIconIniPath, False)
 
                 ' Throws if a file of that name is already in the folder, so the call then returns
                 ' False.
                 File.Copy(strIconPath, strFolderPath & System.IO.Path.GetFileName(strIconPath))
+
+                Dim objWriter As System.IO.StreamWriter
+                objWriter = New System.IO.StreamWriter(strIconIniPath, False)
 
                 objWriter.WriteLine("[.ShellClassInfo]")
                 objWriter.WriteLine("ConfirmFileOp = 1")
@@ -70,6 +73,8 @@ Public Class SystemFileIcon
 
                 ' Set the correct file attributes
                 File.SetAttributes(strIconIniPath, FileAttributes.Hidden Or FileAttributes.ReadOnly)
+                Dim objFolder As New DirectoryInfo(strFolderPath)
+                objFolder.Attributes = objFolder.Attributes Or FileAttributes.ReadOnly
 
                 Return True
 
@@ -100,7 +105,8 @@ Public Class SystemFileIcon
                 If fi.hIcon.ToInt64 = 0 Then
                     ico = Nothing
                 Else
-                    ico = Drawing.Icon.FromHandle(fi.hIcon)
+                    ico = DirectCast(Drawing.Icon.FromHandle(fi.hIcon).Clone(), Drawing.Icon)
+                    DestroyIcon(fi.hIcon)
                 End If
             Else
                 Dim _fileExt As String = Path.GetExtension(strFilePath)
@@ -138,6 +144,7 @@ Public Class SystemFileIcon
      SHGFI_ICON Or _
      SHGFI_SMALLICON Or _
      SHGFI_USEFILEATTRIBUTES)
-        GetSmallIconByExtension = Drawing.Icon.FromHandle(fi.hIcon)
+        GetSmallIconByExtension = DirectCast(Drawing.Icon.FromHandle(fi.hIcon).Clone(), Drawing.Icon)
+        DestroyIcon(fi.hIcon)
     End Function
 End Class
