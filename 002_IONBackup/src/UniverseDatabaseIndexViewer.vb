@@ -392,12 +392,12 @@ Public Class UniverseDatabaseIndexViewer
 
                 If objNI.enmCheckState = CheckBoxStates.Checked Then
                     If m_arlDatabases.Contains(nodParent.Name & "\" & nodSubNode.Name) Then
-                        SizeOfSelectedItems += objNI.lngSize
                         If colNodes.Contains(nodParent.Name & "\" & nodSubNode.Name) = False Then
+                            SizeOfSelectedItems += objNI.lngSize
                             colNodes.Add(nodSubNode, nodParent.Name & "\" & nodSubNode.Name)
                         Else
-                            ' A repeated key is logged and not added, so its size is still added
-                            ' to the total but it is not counted twice.
+                            ' A repeated key is logged and not added, so neither its size nor its
+                            ' count is added to the total twice.
                             g_objLogger.Log("Dup entry requested in RetrieveCheckedChildNodes. [" & objNI.strDatabase & "]", Logger.EventCategory.Restore, Logger.EventID.DuplicateItemRequested, EventLogEntryType.Error)
                         End If
                     End If
@@ -491,14 +491,16 @@ Public Class UniverseDatabaseIndexViewer
         nodNewNode = AddDatabase(nodServer, strDatabase, False, strLocation, lngSize, dteDateTime)
 
         ' A backed-up database makes sure the server is Checked, and the toggle pushes that state
-        ' down to all of its databases. Any other status turns the whole server red and unchecks
-        ' it, and it stays red for the rest of the load. Each toggle rescans the whole tree.
+        ' down to all of its databases that are not red. Any other status turns the database and
+        ' its whole server red and unchecks the server, and both stay red for the rest of the
+        ' load. Each toggle rescans the whole tree.
         If enmStatus = TransferFileRecordVersions.FileRecordStatuses.BackedUp Then
             objNI = DirectCast(nodServer.Tag, NodeInfo)
             If objNI.enmCheckState <> CheckBoxStates.Checked Then
                 ToggleTreeNodeState(nodServer)
             End If
         Else
+            nodNewNode.ForeColor = Color.Red
             nodServer.ForeColor = Color.Red
             objNI = DirectCast(nodServer.Tag, NodeInfo)
             If objNI.enmCheckState = CheckBoxStates.Checked Then
@@ -534,6 +536,7 @@ Public Class UniverseDatabaseIndexViewer
                 ToggleTreeNodeState(nodServer)
             End If
         Else
+            nodNewNode.ForeColor = Color.Red
             nodServer.ForeColor = Color.Red
             objNI = DirectCast(nodServer.Tag, NodeInfo)
             If objNI.enmCheckState = CheckBoxStates.Checked Then
@@ -752,7 +755,11 @@ Public Class UniverseDatabaseIndexViewer
 
 
     Friend Sub Rebuild(ByVal blnShowAdditionalTopLevelNodes As Boolean)
-        Nodes.Clear()
+        If Me.InvokeRequired = True Then
+            Me.Invoke(New NoParameterDelegate(AddressOf Nodes.Clear))
+        Else
+            Nodes.Clear()
+        End If
     End Sub
 
     Friend Sub BeginRebuild()
