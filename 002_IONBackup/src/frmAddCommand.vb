@@ -198,8 +198,10 @@ Public Class frmAddCommand
             ' value is used as milliseconds, and -1 waits with no limit.
             objProcess = Process.Start(objStartInfo)
 
-            ' Wait for it to exit
-            objProcess.WaitForExit(Convert.ToInt32(Me.nudTimeout.Value))
+            Using objProcess
+                ' Wait for it to exit
+                objProcess.WaitForExit(Convert.ToInt32(Me.nudTimeout.Value))
+            End Using
 
         Catch ex As Exception
             g_objLogger.Log(ex, "")
