@@ -28,7 +28,7 @@ Public Class frmAddEmail
             ElseIf txtEmail.Text.Trim() = "" Then
                 MessageBox.Show("We can't email someone without an email address, can we?", "Alert", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtEmail.Focus()
-            ElseIf Regex.Match(txtEmail.Text, "\b[A-Za-z0-9._]+@[A-Za-z0-9.-]+\.[a-zA-Z]{2,4}\b").Success = False Then
+            ElseIf Regex.Match(txtEmail.Text, "^[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[a-zA-Z]{2,}$").Success = False Then
                 MessageBox.Show("The email address you provided is not in the proper format, please make sure it follows the standard email format (e.g. someone@example.com)", "Alert", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtEmail.Focus()
             Else
