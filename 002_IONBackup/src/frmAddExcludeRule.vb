@@ -165,8 +165,10 @@ Public Class frmAddExcludeRule
 
                 hFilterTest = New frmTestExcludeRule
                 hFilterTest.ShowDialog(Me, enmRule, txtValue.Text, frmFolderBrowserDialog.SelectedPath)
+                hFilterTest.Dispose()
 
             End If
+            frmFolderBrowserDialog.Dispose()
 
         Catch objException
             g_objLogger.Log(objException, "")
