@@ -55,7 +55,7 @@ Friend Class frmEditFiles
                 End If
             Next
         Finally
-            objProgress.Hide()
+            objProgress.Close()
             objProgress = Nothing
         End Try
         ' ShowDialog throws on a form that is already visible, so it must be hidden before
@@ -127,9 +127,9 @@ Friend Class frmEditFiles
                                     End If
                                     Application.DoEvents()
                                 End If
-                            Else
-                                blnFilesNotFound = True
                             End If
+                        Else
+                            blnFilesNotFound = True
                         End If
                     End If
                 Next
