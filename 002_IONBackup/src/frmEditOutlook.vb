@@ -117,6 +117,7 @@ Public Class frmEditOutlook
             ' the engine, waiting up to the same timeout the progress form uses.
             If (m_rmsIONengine.StationID = objLocalGlobals.StationID) Then
 
+                objProgress.Dispose()
                 objProgress = New frmProgress("Retrieving Outlook files...", intTimeout)
                 objProgress.Show(Me)
                 arl = Outlook.GetOutlookFilePaths(False)
