@@ -254,8 +254,8 @@ Public Class frmEditOutput
 
     Private Sub chkShowPassword_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkShowPassword.CheckedChanged
         Try
-            ' Checked masks the text with '#'; unchecked shows it in clear.
-            If chkShowPassword.Checked Then
+            ' Unchecked masks the text with '#'; checked shows it in clear.
+            If Not chkShowPassword.Checked Then
                 txtPassword.PasswordChar = "#"
             Else
                 'Use no special character, so we see the password
