@@ -225,7 +225,7 @@ Public Class frmEditTransferDestination
                 Application.DoEvents()
             End If
             For Each itmListItem In lvwMyStations.Items
-                ' Every item needs a Tag. Any exception in this handler is caught and ignored,
+                ' Every item needs a Tag. Any exception in this handler is caught and reported,
                 ' which also skips the column resizing at the end.
                 If itmListItem.Tag.ToString = m_objJob.DestinationStationID.ToString Then
                     itmListItem.Selected = True
@@ -258,7 +258,8 @@ Public Class frmEditTransferDestination
             lvwDataCenters.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
             lvwMyStations.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
         Catch ex As Exception
-
+            g_objLogger.Log(ex, "")
+            m_objWizard.DisplayAndHandleException(ex, True)
         End Try
     End Sub
     ''' <summary>
