@@ -83,9 +83,9 @@ Partial Public Class frmFullView
                                     utv.ToggleTreeNodeState(nodSelectedNode)
                                     Application.DoEvents()
                                 End If
-                            Else
-                                blnMissingFiles = True
                             End If
+                        Else
+                            blnMissingFiles = True
                         End If
                     End If
                 Next
@@ -117,7 +117,7 @@ Partial Public Class frmFullView
 
     Private Sub btnEditFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditFiles.Click
 
-        Dim frmEdit As frmEditFiles
+        Dim frmEdit As frmEditFiles = Nothing
         Dim enumSelectedNodes As IEnumerator = Nothing
         Dim tvnSelectedNode As TreeNode
         Dim tvnCurrentNode As TreeNode
@@ -183,6 +183,10 @@ Partial Public Class frmFullView
         Catch ex As Exception
             g_objLogger.Log(ex, "")
             m_objWizard.DisplayAndHandleException(ex, True)
+        Finally
+            If frmEdit IsNot Nothing Then
+                frmEdit.Dispose()
+            End If
         End Try
 
     End Sub
