@@ -965,8 +965,11 @@ Partial Public Class frmJobViewer
 			' Any existing report at this path is replaced.
 			If File.Exists(strTextFilePath) Then File.Delete(strTextFilePath)
 			objStreamWriter = File.CreateText(strTextFilePath)
-			objStreamWriter.Write(strContent)
-			objStreamWriter.Close()
+			Try
+				objStreamWriter.Write(strContent)
+			Finally
+				objStreamWriter.Close()
+			End Try
 
 			' Notepad is launched only when the file exists after the write and opening was
 			' requested.
@@ -1079,8 +1082,11 @@ Partial Public Class frmJobViewer
 			RaiseEvent TextFileWritingToFile()
 			If File.Exists(strTextFilePath) Then File.Delete(strTextFilePath)
 			objStreamWriter = File.CreateText(strTextFilePath)
-			objStreamWriter.Write(strContent)
-			objStreamWriter.Close()
+			Try
+				objStreamWriter.Write(strContent)
+			Finally
+				objStreamWriter.Close()
+			End Try
 
 			If File.Exists(strTextFilePath) Then
 				If blnOpenAfterCreate Then
