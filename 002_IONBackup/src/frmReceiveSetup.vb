@@ -248,7 +248,7 @@ Public Class frmReceiveSetup
             End If
 
             'Be sure we have folders
-            If (Me.cboSettingsFirstFolder.Text = "" Or Me.cboSettingsSecondFolder.Text = "" Or Me.cboSettingsThirdFolder.Text = "") And _
+            If (Me.cboSettingsFirstFolder.Text = "" Or Me.cboSettingsSecondFolder.Text = "" Or Me.cboSettingsThirdFolder.Text = "") Or _
                Me.cboSettingsDateFormat.Text.Trim = "" Then
                 MessageBox.Show("You must choose choose a naming convention for each folder.", "Save Settings", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.cboSettingsFirstFolder.Focus()
@@ -259,7 +259,7 @@ Public Class frmReceiveSetup
             If Me.cboSettingsFourthFolder.Visible Then
                 ' The fourth combo is visible only for DataCenter licenses (see PopulateSettings),
                 ' so here it is added to the same check.
-                If (Me.cboSettingsFirstFolder.Text = "" Or Me.cboSettingsSecondFolder.Text = "" Or Me.cboSettingsThirdFolder.Text = "" Or Me.cboSettingsFourthFolder.Text = "") And _
+                If (Me.cboSettingsFirstFolder.Text = "" Or Me.cboSettingsSecondFolder.Text = "" Or Me.cboSettingsThirdFolder.Text = "" Or Me.cboSettingsFourthFolder.Text = "") Or _
                    Me.cboSettingsDateFormat.Text.Trim = "" Then
                     MessageBox.Show("You must choose choose a naming convention for each folder.", "Save Settings", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Me.cboSettingsFirstFolder.Focus()
@@ -717,7 +717,7 @@ Public Class frmReceiveSetup
         Dim lngCurrentReceivePathSpaceUsed As Long = UniverseDatabaseIndexViewer.GetSizeOfFolder(objGS.ReceivePath, False, Nothing)
 
         'Calculate new allocated reminaing
-        Dim lngNewAllocatedSpace As Long = objGS.AllocatedSpace * 1024 * 1024L - lngCurrentReceivePathSpaceUsed
+        Dim lngNewAllocatedSpace As Long = objGS.AllocatedSpace * 1024L * 1024L - lngCurrentReceivePathSpaceUsed
 
         'Use this space to avoid overflow if more than 2000 meg
         If lngNewAllocatedSpace <> 0 Then lngNewAllocatedSpace = lngNewAllocatedSpace \ 1024 \ 1024
