@@ -29,6 +29,10 @@ Public Class frmRemoteAccessRequest
     End Sub
 
     Private WithEvents m_tmrTimeout As New System.Windows.Forms.Timer
+    Private Sub frmRemoteAccessRequest_TimeoutFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        m_tmrTimeout.Stop()
+        m_tmrTimeout.Dispose()
+    End Sub
     Private Sub m_tmrTimeout_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_tmrTimeout.Tick
         Try
             ' The counter starts at 0, so with a 30-second timeout the label counts 30 down to 1
