@@ -147,6 +147,7 @@ Friend Class frmRestoreProgress
                 'didn't get reply, and no exception thrown, this shouldn't happen
 
                 MessageBox.Show("Error encountered when initiating restore.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                upbRestore.Enabled = True
             End If
 
 
@@ -154,6 +155,7 @@ Friend Class frmRestoreProgress
             ' Errors from sending or waiting are handled here and not rethrown, so the Catch in
             ' upbRestore_Click does not see them.
             g_objLogger.Log("Restore request could not be processed.", EventLogEntryType.Error)
+            upbRestore.Enabled = True
             MessageBox.Show("Restore request could not be processed. [" & objExcept.Message & "]", "Argh!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
     End Sub
