@@ -78,7 +78,7 @@ Partial Public Class frmWizardGUI
 
     Private Sub upbBackupTypeLocal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles upbBackupTypeLocal.Click
         Try
-            upbWelcomeCreateBackup.Enabled = False
+            upbBackupTypeLocal.Enabled = False
 
             ' The job type is set first. The Next and Save handlers branch on it later, and
             ' anything other than Backup or Transfer matches no branch there.
@@ -115,7 +115,7 @@ Partial Public Class frmWizardGUI
             g_objLogger.Log(ex, "")
             DisplayAndHandleException(ex, True)
         Finally
-            upbWelcomeCreateBackup.Enabled = True
+            upbBackupTypeLocal.Enabled = True
         End Try
     End Sub
 
@@ -245,9 +245,10 @@ Partial Public Class frmWizardGUI
 #Region "Welcome"
 
     Private Sub upbSimpleWelcomeRunJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles upbWelcomeRunJob.Click
+        Dim frmSelectJob As ION_Backup.frmSelectJob = Nothing
         Try
             upbWelcomeRunJob.Enabled = False
-            Dim frmSelectJob As New frmSelectJob(m_rmsIONengine)
+            frmSelectJob = New ION_Backup.frmSelectJob(m_rmsIONengine)
 
             Dim drSelectJobResult As DialogResult = frmSelectJob.ShowDialog(Me, ION_Backup.frmSelectJob.ShowTypes.All)
 
@@ -314,6 +315,7 @@ Partial Public Class frmWizardGUI
             DisplayAndHandleException(ex, True)
         Finally
             upbWelcomeRunJob.Enabled = True
+            If frmSelectJob IsNot Nothing Then frmSelectJob.Dispose()
         End Try
     End Sub
 
