@@ -647,7 +647,7 @@ Partial Public Class frmWizardGUI
                 ' For example, a Timeout of 30 gives up after 121 passes, roughly 30 s plus the
                 ' time spent refreshing. After that the interface opens even though the engine is
                 ' not running.
-                If intTimeCheck > objFrmProgress.Timeout * 4 Then
+                If intTimeCheck > intTimeout * 4 Then
 
                     ' Once the timeout has passed stop waiting for the engine to start and display the interface.
 
