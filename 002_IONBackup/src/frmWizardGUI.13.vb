@@ -595,7 +595,7 @@ Partial Public Class frmWizardGUI
 
         ' The constructor does not check that the service exists. Reading ServiceName for a
         ' service that is not installed throws, so the Catch is how "not installed" is returned.
-        Dim objServiceController As New ServiceController("ION Engine")
+        Using objServiceController As New ServiceController("ION Engine")
         Try
             Select Case objServiceController.ServiceName
                 Case "" : Return False
@@ -604,6 +604,7 @@ Partial Public Class frmWizardGUI
         Catch ex As Exception
             Return False
         End Try
+        End Using
 
     End Function
 
@@ -614,7 +615,9 @@ Partial Public Class frmWizardGUI
         ' would then fail. ServiceStartMode values match the registry codes: 2 Automatic, 3
         ' Manual, 4 Disabled.
         ptrRegKey = Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Services\ION Engine", False)
-        Return CType(CInt(ptrRegKey.GetValue("Start", 0)), ServiceStartMode)
+        Using ptrRegKey
+            Return CType(CInt(ptrRegKey.GetValue("Start", 0)), ServiceStartMode)
+        End Using
     End Function
 
     Private Sub SetServiceStartupType(ByVal enm As ServiceStartMode)
@@ -622,13 +625,15 @@ Partial Public Class frmWizardGUI
 
         ' Opened writable under HKLM, which needs administrative rights.
         ptrRegKey = Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Services\ION Engine", True)
-        ptrRegKey.SetValue("Start", CInt(enm))
+        Using ptrRegKey
+            ptrRegKey.SetValue("Start", CInt(enm))
+        End Using
     End Sub
 
     Private Function GetServiceAccountName() As String
 
         Try
-            Dim rgkServiceKey As RegistryKey = _
+            Using rgkServiceKey As RegistryKey = _
                 Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Services\ION Engine", False)
 
             Dim strServiceAccountName As String = ""
@@ -636,6 +641,7 @@ Partial Public Class frmWizardGUI
             ' absent.
             strServiceAccountName = rgkServiceKey.GetValue("ObjectName", "").ToString
             Return strServiceAccountName
+            End Using
         Catch exc As Exception
             modGlobals.g_objLogger.Log(exc, "")
             ' On failure a display text is returned instead of an account name, so callers must
@@ -680,10 +686,9 @@ Partial Public Class frmWizardGUI
                 psiStart.WorkingDirectory = strInstallUtilPath
 
                 Dim prcServiceInstall As Process = System.Diagnostics.Process.Start(psiStart)
-                ' Waits at most 10 seconds. Success is decided by reading the service state again,
-                ' not by InstallUtil's exit code, so a run that takes longer than the wait is
-                ' judged before it finishes.
-                prcServiceInstall.WaitForExit(10000)
+                ' Waits for InstallUtil to finish. Success is decided by reading the service state
+                ' again, not by InstallUtil's exit code.
+                prcServiceInstall.WaitForExit()
 
                 ' The choice of message uses the state read before InstallUtil ran, and the
                 ' outcome uses the state read after it.
