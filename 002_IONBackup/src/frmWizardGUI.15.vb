@@ -56,9 +56,8 @@ Partial Public Class frmWizardGUI
 
                 Dim strRequest As String = ""
 
-                ' The subject comes from the combo box text, while the recipients come from the
-                ' saved settings.
-                strRequest = MessageTranslator.CreateTestEmailNotificationRequest(structAddresses, cboEmailNotificationSubject.Text)
+                ' The subject and the recipients both come from the saved settings.
+                strRequest = MessageTranslator.CreateTestEmailNotificationRequest(structAddresses, m_objGlobalSettings.EmailNotificationSubject)
 
                 IONengine.SendMessage(strRequest)
 
