@@ -66,9 +66,9 @@ Partial Public Class frmWizardGUI
             Dim objMess As MessageTranslator.rsRestoreInitialDataPostedNotification
             objMess = MessageTranslator.GetRestoreInitialDatePostedNotification(strXML)
 
-            ' With the "###,###" format a zero count displays as an empty string, and 1234567
+            ' With the "###,##0" format a zero count displays as "0", and 1234567
             ' displays as "1,234,567".
-            txtRunNowTotalFiles.Text = objMess.intTotalFiles.ToString("###,###")
+            txtRunNowTotalFiles.Text = objMess.intTotalFiles.ToString("###,##0")
             txtRunNowTotalFileSize.Text = Formatter.GetSizeFromByteCount(objMess.lngTotalBytes)
             Application.DoEvents()
         Catch ex As Exception
@@ -285,7 +285,7 @@ Partial Public Class frmWizardGUI
                 For Each strTemp As String In objMess.arlStorageGroups
                     strStorageGroups &= "{" & strTemp & "} "
                 Next
-                m_colJobProcessingStats(objMess.JobName).StateMessage = "Server = " & objMess.strServer & " Storage Groups = " & strStorageGroups
+                m_colJobProcessingStats(objMess.JobName).StateMessage &= " Server = " & objMess.strServer & " Storage Groups = " & strStorageGroups
             End If
             Application.DoEvents()
         Catch ex As Exception
@@ -533,8 +533,8 @@ Partial Public Class frmWizardGUI
             Dim objStats As frmWizardGUI.JobProcessingStats
 
             objMess = MessageTranslator.GetJobFileProcessedNotification(strXML)
-            objStats = m_colJobProcessingStats(objMess.JobName)
-            If m_colJobProcessingStats.Contains(objStats.JobName) Then
+            If m_colJobProcessingStats.Contains(objMess.JobName) Then
+                objStats = m_colJobProcessingStats(objMess.JobName)
                 objStats.AmountProcessed = objMess.lngBytesProcessed
                 objStats.FilesProcessed = objMess.intTotalFilesProcessed
                 objStats.FilesSkipped = objMess.intTotalFilesSkipped
