@@ -129,10 +129,10 @@ Partial Public Class frmWizardGUI
     Private Sub LocalStation_SendProgress(ByVal objRemoteStation As RemoteStation, ByVal intBytesSentThisTime As Integer, ByVal lngBytesSentCumulative As Long, ByVal lngBytesTotalExpected As Long) Handles m_locLocalStation.SendProgress
         Try
             ' Maximum must be set before Value, or a Value above the old Maximum throws. Totals
-            ' must fit in an Integer; a larger Long throws in CInt, and the exception is only
-            ' logged.
-            tspbSendProgress.Maximum = CInt(lngBytesTotalExpected)
-            tspbSendProgress.Value = CInt(lngBytesSentCumulative)
+            ' beyond the Integer range are scaled down so both values fit.
+            Dim lngScale As Long = (lngBytesTotalExpected \ Integer.MaxValue) + 1
+            tspbSendProgress.Maximum = CInt(lngBytesTotalExpected \ lngScale)
+            tspbSendProgress.Value = CInt(lngBytesSentCumulative \ lngScale)
         Catch ex As Exception
             g_objLogger.Log(ex, Logger.EventCategory.Communication)
         End Try
@@ -150,8 +150,9 @@ Partial Public Class frmWizardGUI
 
     Private Sub LocalStation_ReceiveInitiated(ByVal objRemoteStation As RemoteStation, ByVal lngExpectedBytes As Long, ByVal intTransmissionID As Integer) Handles m_locLocalStation.ReceiveInitiated
         Try
-            ' Expected bytes must fit in an Integer, or CInt throws and the bar is not set.
-            tspbReceiveProgress.Maximum = CInt(lngExpectedBytes)
+            ' Expected bytes beyond the Integer range are scaled down so the bar can be set.
+            Dim lngScale As Long = (lngExpectedBytes \ Integer.MaxValue) + 1
+            tspbReceiveProgress.Maximum = CInt(lngExpectedBytes \ lngScale)
             tspbReceiveProgress.Value = 0
             Windows.Forms.Application.DoEvents()
         Catch ex As Exception
@@ -161,8 +162,9 @@ Partial Public Class frmWizardGUI
 
     Private Sub LocalStation_ReceiveProgress(ByVal objRemoteStation As RemoteStation, ByVal intBytesReceivedThisTime As Integer, ByVal lngCumulativeReceived As Long, ByVal lngBytesTotal As Long) Handles m_locLocalStation.ReceiveProgress
         Try
-            tspbReceiveProgress.Maximum = CInt(lngBytesTotal)
-            tspbReceiveProgress.Value = CInt(lngCumulativeReceived)
+            Dim lngScale As Long = (lngBytesTotal \ Integer.MaxValue) + 1
+            tspbReceiveProgress.Maximum = CInt(lngBytesTotal \ lngScale)
+            tspbReceiveProgress.Value = CInt(lngCumulativeReceived \ lngScale)
             Windows.Forms.Application.DoEvents()
         Catch ex As Exception
             g_objLogger.Log(ex, Logger.EventCategory.Communication)
@@ -351,11 +353,11 @@ Partial Public Class frmWizardGUI
 
         TruncateFilePath = strPath
         ' Example: a 30-character path with a maximum of 20 gives half = 10, keeps the first 7
-        ' characters and the last 11 (from index 19), and returns 7 + 3 + 11 = 21 characters. A
+        ' characters and the last 10 (from index 20), and returns 7 + 3 + 10 = 20 characters. A
         ' maximum below 6 gives a negative Substring length and throws.
         Dim intTakeFromFrontAndEnd As Integer = (intMaxLength \ 2)
         Dim strFirst As String = strPath.Substring(0, (intTakeFromFrontAndEnd - 3))
-        Dim strLast As String = strPath.Substring(strPath.Length - intTakeFromFrontAndEnd - 1)
+        Dim strLast As String = strPath.Substring(strPath.Length - intTakeFromFrontAndEnd)
         TruncateFilePath = strFirst & "..." & strLast
     End Function
 
@@ -380,7 +382,8 @@ Partial Public Class frmWizardGUI
                 ' Any value type whose name contains "int" (Int16, Int32, Int64, UInt32 and so on)
                 ' is treated as numeric, and its value is inserted without quotes.
                 If dgv.Columns(strFilterColumn).ValueType.ToString.ToLower.Contains("int") Then
-                    If Not IsNumeric(strFilterValue.Trim) Then
+                    Dim decFilterValue As Decimal
+                    If Not Decimal.TryParse(strFilterValue.Trim, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, decFilterValue) Then
                         MessageBox.Show("Value entered must be numeric", "Filter", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
@@ -411,9 +414,10 @@ Partial Public Class frmWizardGUI
             .WorkingDirectory = Environment.SystemDirectory
             .WindowStyle = ProcessWindowStyle.Normal
         End With
-        Dim prs As Process = Process.Start(si)
-        ' This waits at most 100 ms and does not block until Explorer exits.
-        prs.WaitForExit(100)
+        Using prs As Process = Process.Start(si)
+            ' This waits at most 100 ms and does not block until Explorer exits.
+            prs.WaitForExit(100)
+        End Using
     End Sub
 
     Private Sub PopulateFilterValueComboWithValues(ByVal dgv As DataGridView, ByVal strColumnName As String, ByVal cboFilterValue As ComboBox)
