@@ -441,7 +441,7 @@ Partial Public Class frmWizardGUI
             dteNowDate = Now
             objTimeDiff = dteNowDate.Subtract(dteStartDate)
 
-            If objTimeDiff.Seconds > m_objEssentialSettings.CommTimeout Then
+            If objTimeDiff.TotalSeconds > m_objEssentialSettings.CommTimeout Then
                 Application.DoEvents()
                 Exit While
             End If
@@ -474,7 +474,7 @@ Partial Public Class frmWizardGUI
             Application.DoEvents()
             objTimeDiff = Now.Subtract(dteStartDate)
 
-            If objTimeDiff.Seconds > m_objEssentialSettings.CommTimeout Then
+            If objTimeDiff.TotalSeconds > m_objEssentialSettings.CommTimeout Then
                 Application.DoEvents()
                 Exit While
             End If
@@ -505,7 +505,7 @@ Partial Public Class frmWizardGUI
             Application.DoEvents()
             objTimeDiff = Now.Subtract(dteStartDate)
 
-            If objTimeDiff.Seconds > m_objEssentialSettings.CommTimeout Then
+            If objTimeDiff.TotalSeconds > m_objEssentialSettings.CommTimeout Then
                 Application.DoEvents()
                 Exit While
             End If
