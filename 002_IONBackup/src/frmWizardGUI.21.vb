@@ -133,6 +133,7 @@ Partial Public Class frmWizardGUI
 
         'get array of files
         Dim afiParts() As FileInfo = dirSource.GetFiles("*" & strFileName & ".part*")
+        Array.Sort(Of FileInfo)(afiParts, AddressOf ComparePartNumbers)
 
         'open target file
         Dim fsWriter As FileStream
@@ -143,27 +144,44 @@ Partial Public Class frmWizardGUI
         Else : fsWriter = New FileStream(dirSource.FullName & strFileName, FileMode.Create, FileAccess.Write)
         End If
 
-        For intCounter As Integer = 0 To afiParts.Length - 1
+        Try
+            For intCounter As Integer = 0 To afiParts.Length - 1
 
-            'open the chuck of the file
-            Dim fsIn As New FileStream(afiParts(intCounter).FullName, FileMode.Open, FileAccess.Read)
+                'open the chuck of the file
+                Dim fsIn As New FileStream(afiParts(intCounter).FullName, FileMode.Open, FileAccess.Read)
 
-            'read the file
-            Dim abBuffer(CInt(fsIn.Length - 1)) As Byte
-            fsIn.Read(abBuffer, 0, CInt(fsIn.Length))
+                Try
+                    'read the file
+                    Dim abBuffer(CInt(fsIn.Length - 1)) As Byte
+                    fsIn.Read(abBuffer, 0, CInt(fsIn.Length))
 
-            'write the file
-            fsWriter.Write(abBuffer, 0, CInt(fsIn.Length))
+                    'write the file
+                    fsWriter.Write(abBuffer, 0, CInt(fsIn.Length))
+                Finally
+                    'close the input file
+                    fsIn.Close()
+                End Try
 
-            'close the input file
-            fsIn.Close()
-
-        Next intCounter
-
-        'close the output file
-        fsWriter.Close()
+            Next intCounter
+        Finally
+            'close the output file
+            fsWriter.Close()
+        End Try
 
     End Sub
+    Private Shared Function ComparePartNumbers(ByVal fiA As FileInfo, ByVal fiB As FileInfo) As Integer
+
+        Return GetPartNumber(fiA.Name).CompareTo(GetPartNumber(fiB.Name))
+
+    End Function
+    Private Shared Function GetPartNumber(ByVal strName As String) As Integer
+
+        Dim intNumber As Integer = 0
+        Dim intIndex As Integer = strName.LastIndexOf(".part", StringComparison.OrdinalIgnoreCase)
+        If intIndex >= 0 Then Integer.TryParse(strName.Substring(intIndex + 5), intNumber)
+        Return intNumber
+
+    End Function
     Private Sub ToggleRunNowButtons(ByVal blnStartEnabled As Boolean, ByVal blnAllowPause As Boolean, ByVal blnAllowClose As Boolean, ByVal blnAllowViewSummary As Boolean)
 
         upbRunNowStart.Enabled = blnStartEnabled
@@ -180,7 +198,7 @@ Partial Public Class frmWizardGUI
         upbRunNowClose.Enabled = blnAllowClose
 
         ' The summary is available only when a run can be started, not while one is running.
-        upbRunNowSummary.Enabled = upbRunNowStart.Enabled
+        upbRunNowSummary.Enabled = upbRunNowStart.Enabled AndAlso blnAllowViewSummary
 
     End Sub
     Friend Shared Sub PopulateCommandsListView(ByVal objCommands As JobCommands, ByVal lvw As ListView)
@@ -281,9 +299,9 @@ Partial Public Class frmWizardGUI
                                     End If
                                     Application.DoEvents()
                                 End If
-                            Else
-                                blnMissingFile = True
                             End If
+                        Else
+                            blnMissingFile = True
                         End If
                     End If
                 Next intCounter
