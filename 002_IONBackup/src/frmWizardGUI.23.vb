@@ -451,7 +451,7 @@ Partial Public Class frmWizardGUI
     Private Sub IncrementValueInTextBox(ByVal txt As TextBox, ByVal lngValue As Int64)
 
         If txt.Text = "" Then
-            txt.Text = "1"
+            txt.Text = CStr(lngValue)
         Else
             txt.Text = CStr(CLng(txt.Text) + lngValue)
         End If
