@@ -69,6 +69,7 @@ Partial Public Class frmWizardGUI
                         ' The bar counts one step per selected row.
                         objProgress.pbrProgress.Maximum = dgvJobHistory.SelectedRows.Count
                         objRR = New ReceiveRecords()
+                        strMsgProceedWarning = ""
                         For intCount = 0 To dgvJobHistory.SelectedRows.Count - 1
                             If objRR.SetByID(CType(dgvJobHistory.SelectedRows(intCount).Cells("ID").Value, Integer)) = ReturnValue.Success Then
                                 'Delete incoming transfer record
@@ -109,7 +110,11 @@ Partial Public Class frmWizardGUI
                         DoEventsAndChill(200)
                         objProgress.Close()
                         DoEventsAndChill(200)
-                        MessageBox.Show(strMsgDone, "Bang!", 0, MessageBoxIcon.Information)
+                        If strMsgProceedWarning = "" Then
+                            MessageBox.Show(strMsgDone, "Bang!", 0, MessageBoxIcon.Information)
+                        Else
+                            MessageBox.Show(strMsgProceedWarning, "Uh oh", 0, MessageBoxIcon.Warning)
+                        End If
                     Else
                         'This registered IONserver is not the local computer
                         objProgress = New frmProgress("Deleting incoming transfers...", dgvJobHistory.SelectedRows.Count * m_objEssentialSettings.DbTimeout)
@@ -230,6 +235,7 @@ Partial Public Class frmWizardGUI
                         DoEventsAndChill(100)
                         objProgress.pbrProgress.Maximum = dgvJobHistory.SelectedRows.Count
                         objBackupRecords = New BackupRecords(m_rmsIONengine)
+                        strMsgProceedWarning = ""
                         For intCount = 0 To dgvJobHistory.SelectedRows.Count - 1
                             'Delete BR/JL assoc w/ folders since it exists locally
                             Dim intSelectedJobOpID As Integer = CType(dgvJobHistory.SelectedRows(intCount).Cells("ID").Value, Integer)
@@ -283,7 +289,11 @@ Partial Public Class frmWizardGUI
                         objProgress.Close()
                         DoEventsAndChill(200)
                         Application.DoEvents()
-                        MessageBox.Show(strMsgDone, "It's Gone", 0, MessageBoxIcon.Information)
+                        If strMsgProceedWarning = "" Then
+                            MessageBox.Show(strMsgDone, "It's Gone", 0, MessageBoxIcon.Information)
+                        Else
+                            MessageBox.Show(strMsgProceedWarning, "Uh oh", 0, MessageBoxIcon.Warning)
+                        End If
                     Else
                         'This registered IONserver is not the local computer
                         objProgress = New frmProgress("Deleting jobs...", dgvJobHistory.SelectedRows.Count * m_objEssentialSettings.DbTimeout)
@@ -356,6 +366,7 @@ Partial Public Class frmWizardGUI
                     ' Restore history is deleted only locally; there is no remote branch here.
                     objProgress.pbrProgress.Maximum = dgvJobHistory.SelectedRows.Count
                     objRestoreRecords = New RestoreRecords(m_rmsIONengine)
+                    strMsgProceedWarning = ""
                     For intCount = 0 To dgvJobHistory.SelectedRows.Count - 1
                         Dim intSelectedJobOpID As Integer = CType(dgvJobHistory.SelectedRows(intCount).Cells("ID").Value, Integer)
                         If objRestoreRecords.SetByID(intSelectedJobOpID) = ReturnValue.Success Then
@@ -374,7 +385,11 @@ Partial Public Class frmWizardGUI
                     objProgress.Close()
                     DoEventsAndChill(200)
                     Application.DoEvents()
-                    MessageBox.Show(strMsgDone, "It's Gone", 0, MessageBoxIcon.Information)
+                    If strMsgProceedWarning = "" Then
+                        MessageBox.Show(strMsgDone, "It's Gone", 0, MessageBoxIcon.Information)
+                    Else
+                        MessageBox.Show(strMsgProceedWarning, "Uh oh", 0, MessageBoxIcon.Warning)
+                    End If
 
                     PopulateHistoryWithRestoreRecords()
                 End If
@@ -429,12 +444,12 @@ Partial Public Class frmWizardGUI
                     intMinutes = 0
                 End If
 
-                ' Mod on a Double keeps fractions, and assigning to an Integer rounds rather than
-                ' truncates.
-                intSeconds = dblSeconds Mod 60
+                ' Mod on a Double keeps fractions, so the result is truncated before it is assigned
+                ' to an Integer.
+                intSeconds = Fix(dblSeconds Mod 60)
             Else
                 intMinutes = Fix(dblSeconds / 60)
-                intSeconds = dblSeconds Mod 60
+                intSeconds = Fix(dblSeconds Mod 60)
             End If
         Else
             intSeconds = dblSeconds
