@@ -549,7 +549,7 @@ Partial Public Class frmWizardGUI
                     If Not lvwTransfersDataCenters.Created Then Application.DoEvents()
 
                     For Each lviLoop As ListViewItem In lvwTransfersDataCenters.Items
-                        If lviLoop.Tag.ToString = lvwTransfersDataCenters.Tag.ToString Then
+                        If lviLoop.Tag.ToString = lvwTransferMyStations.Tag.ToString Then
                             lviLoop.Selected = True
                             Exit Sub
                         End If
