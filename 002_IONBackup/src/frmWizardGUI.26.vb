@@ -193,9 +193,9 @@ Partial Public Class frmWizardGUI
 	Private Sub chkOutputShowPassword_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkOutputShowPassword.CheckedChanged
 		Try
 			If chkOutputShowPassword.Checked Then
-				txtOutputPassword.PasswordChar = "#"c
-			Else
 				txtOutputPassword.PasswordChar = Chr(0)
+			Else
+				txtOutputPassword.PasswordChar = "#"c
 			End If
 		Catch ex As Exception
 			g_objLogger.Log(ex, "")
