@@ -350,7 +350,7 @@ Partial Public Class frmWizardGUI
     Friend Const m_strCONVENTION_STATION_NAME_JOBNAME_DATE As String = m_strCONVENTION_STATION_NAME_JOBNAME & " - MM_dd_yy"
     Friend Const m_strCONVENTION_STATION_NAME_JOBNAME_LONGDATE As String = m_strCONVENTION_STATION_NAME_JOBNAME & " - MMM_dd_yyyy"
     Friend Const m_strCONVENTION_STATION_NAME_JOBNAME_DATE_TIME As String = m_strCONVENTION_STATION_NAME_JOBNAME & " - MM_dd_yy @ hh_mm_ss tt"
-    Friend Const m_strCONVENTION_STATION_NAME_JOBNAME_LONGDATE_TIME As String = m_strCONVENTION_JOBNAME_LONGDATE_TIME
+    Friend Const m_strCONVENTION_STATION_NAME_JOBNAME_LONGDATE_TIME As String = m_strCONVENTION_STATION_NAME_JOBNAME & " - MMM_dd_yyyy @ hh_mm_ss tt"
 
     ''' <summary>
     ''' The operation-ID family has no 24-hour variant, and neither does the station-name family.
