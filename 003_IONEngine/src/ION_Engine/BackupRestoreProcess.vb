@@ -16,6 +16,7 @@ Public Class BackupRestoreProcess
     ''' it.
     ''' </summary>
     Private m_exZip As Exception
+    Private m_exFileMover As Exception                                                  '*** Last error reported by the file mover Exception event.
     Private m_strJobName As String = ""                                                 '*** Name of this restore.
     Private m_arlRestoreChunkQueue As New ArrayList                                     '*** For multiple copies of same procedure per process run
     Private m_objRestoreRecord As RestoreRecords                                        '*** Database record of information about the Restore.
@@ -204,6 +205,7 @@ Public Class BackupRestoreProcess
                               Optional ByVal colDatabaseRestoreInfo As DatabaseRestoreInfoCollection = Nothing)
         Dim objBackupRecord As BackupRecords
         Dim objFileIndex As BackupFilesIndex
+        Dim blnStoppedByError As Boolean = False
         RestoreOp = New RestoreRecords
         m_enmRestoreMode = RestoreModes.Full
 
@@ -252,7 +254,7 @@ Public Class BackupRestoreProcess
             m_lngTotalBytesToProcess = GetTotalSizeOfFilesToBeRestored(arlFilesToBeRestored)
             m_intTotalFilesToProcess = arlFilesToBeRestored.Count
             '  Update the UniversePoint server of event.
-            SendBackupRestoreInitiatedToUniversePointServer(objBackupRecord.JobID, m_strJobName, RestoreOp.ID, objBackupRecord.Count, m_lngTotalBytesToProcess)
+            SendBackupRestoreInitiatedToUniversePointServer(objBackupRecord.JobID, m_strJobName, RestoreOp.ID, m_intTotalFilesToProcess, m_lngTotalBytesToProcess)
             RaiseEvent InitialDataPosted(arlFilesToBeRestored.Count, m_lngTotalBytesToProcess)
             ' check that the alternate location exists
             If enmRestoreLocation = MessageTranslator.RestoreLocationOptions.Alternate Then
@@ -409,13 +411,15 @@ Public Class BackupRestoreProcess
 
         Catch exRestore As Exception
             ' update restore event, stopped by error
+            blnStoppedByError = True
             RaiseEvent RestoreStoppedByError(RestoreOp, exRestore)
         Finally
-            ' Exactly one of these two outcome events is raised here on every path out of the Try.
+            ' One of these two outcome events is raised here, except that completion is not raised
+            ' after an error was reported.
             Try
                 If StopRequested Then
                     RaiseEvent RestoreStoppedByUser(RestoreOp)
-                Else
+                ElseIf Not blnStoppedByError Then
                     ' update restore event, restore completed
                     RaiseEvent RestoreCompleted(RestoreOp)
                 End If
@@ -507,10 +511,13 @@ Public Class BackupRestoreProcess
             ' Copy is asynchronous and is polled every 25 ms. On a stop request the copy is
             ' cancelled, and the loop leaves after a fixed 525 ms pause without waiting for IsBusy
             ' to clear.
+            Dim blnCancelled As Boolean = False
+            m_exFileMover = Nothing
             m_objFileMover.Copy()
             While m_objFileMover.IsBusy
                 Threading.Thread.Sleep(25)
                 If StopRequested Then
+                    blnCancelled = True
                     m_objFileMover.Cancel()
                     Threading.Thread.Sleep(525)
                     Exit While
@@ -521,6 +528,9 @@ Public Class BackupRestoreProcess
             m_objFileMover.SourcePath = ""
             m_objFileMover.DestinationPath = ""
             objStopWatch.Stop()
+            ' A cancelled or failed copy is not recorded as restored. The file mover's Exception
+            ' handler has already recorded a failure as skipped.
+            If blnCancelled OrElse Not m_exFileMover Is Nothing Then Exit Sub
             ' add extra tries to set last write time
             Try
                 File.SetLastWriteTime(strDestination, dteModification)
@@ -611,7 +621,7 @@ Public Class BackupRestoreProcess
 
     Private Sub DecompressFile(ByVal strSource As String, ByVal strDestination As String, ByVal strPassword As String)
 
-        Dim strCurrentDir As String
+        Dim strCurrentDir As String = ""
 
         RaiseEvent StateChanged("Decompressing File")
         Dim dteStartTime As DateTime = DateTime.Now
@@ -693,6 +703,9 @@ Public Class BackupRestoreProcess
             End If
 
         Catch exX As Exception
+            If strCurrentDir <> "" Then
+                Directory.SetCurrentDirectory(strCurrentDir)
+            End If
             Dim exNew As New Exception("Compressor Error!" & vbCr & "Current File = [" & strSource & "]" & vbCr & exX.ToString)
             g_objLogger.Log(exNew, Logger.EventCategory.Backup, Logger.EventID.CompressorException, "")
             RaiseEvent FileSkipped(strSource, JobProcess.GetFileSize(strSource), strDestination, dteStartTime, DateTime.Now, exNew.Message, RestoreOp.ID, True)
@@ -1016,10 +1029,11 @@ Public Class BackupRestoreProcess
     Private Sub m_objFileMover_Exception(ByVal sender As Object, ByVal e As ExceptionArgs) Handles m_objFileMover.Exception
 
         g_objLogger.Log(e.Exception, "")
+        m_exFileMover = e.Exception
         Dim lngTotalBytes As Long = JobProcess.GetFileSize(m_objFileMover.SourcePath)
 
         RaiseEvent FileSkipped(m_objFileMover.SourcePath, lngTotalBytes, m_objFileMover.DestinationPath, Now, Now, _
-                               e.Exception.Message, RestoreOp.ID, True)
+                               e.Exception.Message, If(RestoreOp Is Nothing, 0, RestoreOp.ID), True)
     End Sub
 
     Private Sub m_objFileMover_StatusUpdate(ByVal lngTotalBytes As Long, ByVal lngBytesProcessed As Long) Handles m_objFileMover.StatusUpdate
