@@ -360,7 +360,7 @@ Namespace ION_Engine
 
             If CurrentRow.RowState = DataRowState.Added Then CreateDate = Now
 
-            MyBase.Save()
+            Return MyBase.Save()
         End Function
 
         ''' <summary>
