@@ -139,7 +139,7 @@ Public Class EssentialSettings
     End Sub
 
     Friend Shared Function GetDBcommandTimeout() As Integer
-        Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\TalroTix\ION", False)
+        Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\TalroTix\ION\Settings", False)
         If regKey IsNot Nothing Then
             ' A missing value returns 30, but a missing key returns 0, so callers can see either
             ' one.
@@ -191,6 +191,7 @@ Public Class EssentialSettings
             strMessage = "Error retrieving values from registry. This is usually a permissions issue (Values now set to default) - " & ex.Message
             g_objLogger.Log(strMessage, EventLogEntryType.Error)
             ' set default values here
+            ServicePort = 9090
             CommTimeout = 7 '7 seconds
             DbTimeout = 30 'Accept the default SQL command timeout (30 seconds)
             ClientPort = 21564
