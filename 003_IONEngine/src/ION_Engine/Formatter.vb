@@ -89,7 +89,7 @@ Public Class Formatter
                 End If
                 'Now lets create the new desktop.ini
                 '-----------------------------------
-                Dim sw As New StreamWriter(strIniPath, False)
+                Using sw As New StreamWriter(strIniPath, False)
                 'MUST copy the icon into the folder!
                 '-----------------------------------
                 File.Copy(strIconPath, strFolderPath & Path.GetFileName(strIconPath), True)
@@ -106,6 +106,7 @@ Public Class Formatter
                 ' The writer is closed before its attributes are changed, so the file is flushed
                 ' and released first.
                 sw.Close()
+                End Using
                 'As per Microsoft Windows policy, we need to mark the desktop.ini as Hidden AND System
                 '--------------------------------------------------------------------------------------
                 File.SetAttributes(strIniPath, FileAttributes.Hidden Or FileAttributes.System)
