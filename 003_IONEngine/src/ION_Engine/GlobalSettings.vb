@@ -325,10 +325,10 @@ Namespace ION_Engine
             End Get
             Set(ByVal Value As Integer)
                 ' The comparison reads the current port first. On a row whose port column is still
-                ' DBNull, this setter raises before anything is written. The flag is only ever set
+                ' DBNull, any written value counts as a change. The flag is only ever set
                 ' here and never cleared, so changing the port and then back again still reports
                 ' it as updated.
-                If Value <> Me.ServicePort Then
+                If IsDBNull(Me.DataTable.Rows(0).Item(m_strFLD_CLIENT_PORT)) OrElse Value <> Me.ServicePort Then
                     m_blnServicePortUpdated = True
                 End If
                 Me.DataTable.Rows(0).Item(m_strFLD_CLIENT_PORT) = Value
