@@ -229,8 +229,8 @@ Partial Public Class ION_Engine
         If strLatestVersion = "" Then
             strLatestVersion = My.Application.Info.Version.ToString
         Else
-            Dim vrs As New Version(My.Application.Info.Version.ToString)
-            If vrs.CompareTo(My.Application.Info.Version) <> 0 Then
+            Dim vrs As New Version(strLatestVersion)
+            If vrs.CompareTo(My.Application.Info.Version) < 0 Then
                 strLatestVersion = My.Application.Info.Version.ToString
             End If
         End If
