@@ -189,17 +189,18 @@ Partial Public Class ION_Engine
         If objAllSubDirectories IsNot Nothing Then
             For intFolderPos As Integer = 0 To objAllSubDirectories.Length - 1
                 Try
+                    Dim enmFolderAttributes As System.IO.FileAttributes = objAllSubDirectories(intFolderPos).Attributes
+                    Dim dteFolderLastWrite As Date = objAllSubDirectories(intFolderPos).LastWriteTime
                     ReDim Preserve objTmpBuilder(intCtr)
                     objTmpBuilder(intCtr).blnIsFile = False
-                    objTmpBuilder(intCtr).blnIsHidden = (objAllSubDirectories(intFolderPos).Attributes And System.IO.FileAttributes.Hidden) <> 0
-                    objTmpBuilder(intCtr).blnIsSystem = (objAllSubDirectories(intFolderPos).Attributes And System.IO.FileAttributes.System) <> 0
+                    objTmpBuilder(intCtr).blnIsHidden = (enmFolderAttributes And System.IO.FileAttributes.Hidden) <> 0
+                    objTmpBuilder(intCtr).blnIsSystem = (enmFolderAttributes And System.IO.FileAttributes.System) <> 0
                     objTmpBuilder(intCtr).strPath = objAllSubDirectories(intFolderPos).FullName
-                    objTmpBuilder(intCtr).dteLastWrite = objAllSubDirectories(intFolderPos).LastWriteTime
+                    objTmpBuilder(intCtr).dteLastWrite = dteFolderLastWrite
+                    intCtr += 1
 
                 Catch ex As Exception
                     g_objLogger.Log("Will not add tree node with the path of [" & objAllSubDirectories(intFolderPos).FullName & "] because of the following error [" & ex.Message & "]", EventLogEntryType.Error)
-                Finally
-                    intCtr += 1
                 End Try
             Next
 
