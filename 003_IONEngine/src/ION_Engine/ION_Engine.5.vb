@@ -72,7 +72,7 @@ Namespace ION_Engine
                         dteNextRun = Now()
                     End If
 
-                    If Now.DayOfWeek = dteNextRun.DayOfWeek Then
+                    If Now.Date = dteNextRun.Date Then
                         strNextRun = "Today @ " & dteNextRun.ToShortTimeString()
                     Else
                         strNextRun = dteNextRun.ToLongDateString() & " @ " & dteNextRun.ToShortTimeString()
@@ -126,12 +126,12 @@ Namespace ION_Engine
                         intDaysInMonth = DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)
                         dteNextRun = DateTime.ParseExact(DateTime.Now.Month & "/" & intDaysInMonth & "/" & DateTime.Now.Year, "M/d/yyyy", CultureInfo.GetCultureInfoByIetfLanguageTag("en-US"))
                     Else
-                        dteNextRun = DateTime.ParseExact(DateTime.Now.Month & "/" & objJob.ScheduleInterval & "/" & DateTime.Now.Year, "M/d/yyyy", CultureInfo.GetCultureInfoByIetfLanguageTag("en-US"))
+                        dteNextRun = DateTime.ParseExact(DateTime.Now.Month & "/" & Math.Min(objJob.ScheduleInterval, DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)) & "/" & DateTime.Now.Year, "M/d/yyyy", CultureInfo.GetCultureInfoByIetfLanguageTag("en-US"))
                     End If
                     dteNextRun = dteNextRun.ToShortDateString() & " " & objJob.ScheduleTime.ToShortTimeString
                     intLastDayInMonth = DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)
 
-                    While ((dteNextRun.Day = objJob.ScheduleInterval Or (objJob.ScheduleInterval = 31 And dteNextRun.Day = intLastDayInMonth)) And DateDiff(DateInterval.Minute, DateTime.Now, dteNextRun) > 0) = False
+                    While ((dteNextRun.Day = objJob.ScheduleInterval Or (objJob.ScheduleInterval = 31 And dteNextRun.Day = DateTime.DaysInMonth(dteNextRun.Year, dteNextRun.Month))) And DateDiff(DateInterval.Minute, DateTime.Now, dteNextRun) > 0) = False
                         dteNextRun = dteNextRun.AddDays(1)
                     End While
 
@@ -247,14 +247,21 @@ Namespace ION_Engine
                         If objThisGlobalSettings.EmailJobNotificationType <> .EmailJobNotificationType Or objThisGlobalSettings.EmailAutoNotificationType <> .EmailAutoNotificationType Or objThisGlobalSettings.EmailNotificationAddresses <> .EmailNotificationAddresses Or objThisGlobalSettings.EmailNotificationTime <> .EmailNotificationTime Or objThisGlobalSettings.EmailNotificationSubject <> .EmailNotificationSubject Then
                             'reconstruct email info
                             Dim strEAs As String() = Split(.EmailNotificationAddresses, ";")
-                            Dim arrEAs(strEAs.Length) As MessageTranslator.EmailAddressInfo
+                            Dim arrEAs(strEAs.Length - 1) As MessageTranslator.EmailAddressInfo
                             Dim intIndex As Integer = 0
                             For Each strEA As String In strEAs
+                                If strEA.Trim = "" Then Continue For
                                 Dim strEAInfo As String() = Split(strEA, "|")
-                                arrEAs(intIndex).Name = strEAInfo(0)
-                                arrEAs(intIndex).Email = strEAInfo(1)
+                                If strEAInfo.Length < 2 Then
+                                    arrEAs(intIndex).Name = ""
+                                    arrEAs(intIndex).Email = strEAInfo(0)
+                                Else
+                                    arrEAs(intIndex).Name = strEAInfo(0)
+                                    arrEAs(intIndex).Email = strEAInfo(1)
+                                End If
                                 intIndex += 1
                             Next
+                            ReDim Preserve arrEAs(intIndex - 1)
 
                             SendEmailNotificationSettingsUpdatedToUniversePoint(.EmailJobNotificationType, arrEAs, .EmailNotificationSubject, .EmailNotificationTime, .EmailAutoNotificationType, .EmailInactivityNotificationValue)
                         End If
@@ -264,7 +271,7 @@ Namespace ION_Engine
                 End Try
             Catch Ex As Exception
                 g_objLogger.Log(Ex, "Error executing update query from remote station")
-                objRM.SendMessage(CreateUpdateReply(False, Ex.Message, 0), intTransmissionID, DateTime.Now)
+                objRM.SendMessage(CreateUpdateGlobalSettingsReply(False, Ex.Message, 0), intTransmissionID, DateTime.Now)
             End Try
 
         End Sub
