@@ -541,11 +541,12 @@ Partial Public Class ION_Engine
                     '----------------------------------------------------------------------------------
                     objDriveInfo = New DriveInfo(Directory.GetDirectoryRoot(objReceivingStationSettings.ReceivePath))
 
-                    ' The usable space is the smaller of the allocated space and the drive's free
-                    ' space. For example, an allocation of 500 MB is 524,288,000 bytes; with 2 GB
-                    ' free on the drive, the limit is the 500 MB.
-                    If objDriveInfo.AvailableFreeSpace > lngPublishedSize Then
-                        lngFreeSpace = lngPublishedSize
+                    ' The usable space is the smaller of the allocated space not yet used by the
+                    ' receive folder and the drive's free space. For example, an allocation of
+                    ' 500 MB is 524,288,000 bytes; with an empty receive folder and 2 GB free on
+                    ' the drive, the limit is the 500 MB.
+                    If objDriveInfo.AvailableFreeSpace > lngPublishedSize - lngFolderContentsSize Then
+                        lngFreeSpace = lngPublishedSize - lngFolderContentsSize
                     Else
                         lngFreeSpace = objDriveInfo.AvailableFreeSpace
                     End If
