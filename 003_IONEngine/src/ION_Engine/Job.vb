@@ -830,7 +830,7 @@ Public Class Job
     End Sub
 
     Friend Function GetMostRecentSuccessfulBackupRecord() As BackupRecords
-        GetMostRecentSuccessfulBackupRecord = New BackupRecords
+        GetMostRecentSuccessfulBackupRecord = New BackupRecords(IONengine)
         GetMostRecentSuccessfulBackupRecord.SetToMostRecentSuccessfulRun(ID)
     End Function
 
@@ -894,6 +894,8 @@ Public Class Job
         If Me.ID <> intID Or intID = 0 Then        ' This Or statement was added to fix a bug that we ran into; To properly configure a brand new
             Dim dsData As DataSet = ExecuteQuery(strSQL)            '   remote station object, first you must call MyRemoteStation.Configuration.SetToFirstRecord()
             DataTable = dsData.Tables(0)                            '   That seems to cause all other remote station objects to point to the object that
+        Else
+            Return ReturnValue.Success
         End If                                                      '   was just configured, even if they are other objects set to other records.  
         If DataTable.Rows.Count > 0 Then
             CurrentRow = DataTable.Rows(0)
