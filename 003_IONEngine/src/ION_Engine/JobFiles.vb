@@ -197,6 +197,8 @@ Namespace ION_Engine
             Dim strResult As String
 
             If strFullOrPartialPath.Contains("'") Then strFullOrPartialPath = strFullOrPartialPath.Replace("'", "''")
+            ' Brackets and hashes are wrapped in brackets so LIKE matches them literally.
+            strFullOrPartialPath = strFullOrPartialPath.Replace("[", "[[]").Replace("#", "[#]")
 
             strSQL = "SELECT COUNT(" & m_strFLD_ID & ") FROM " & m_strTABLE_NAME
             ' Asterisks on both sides make this a contains-match wherever * is the LIKE wildcard,
