@@ -322,6 +322,11 @@ Public Class LocalStation
             ' so it ends the accept loop without raising ErrorEvent.
             If TypeOf ex Is ObjectDisposedException Then Exit Sub
             InvokeErrorEvent(ex)
+            Try
+                If Me.Server.IsBound Then BeginAcceptTcpClient(New AsyncCallback(AddressOf ListenCallback), Nothing)
+            Catch ex1 As Exception
+                g_objLogger.Log(ex1, "")
+            End Try
         End Try
 
     End Sub
@@ -381,7 +386,7 @@ Public Class LocalStation
             Next
         Catch ex As Exception
             g_objLogger.Log(ex, "Disconnecting from all stations before LocalStation disconnect")
-            m_colRemoteStations = Nothing
+            m_colRemoteStations = New RemoteStationCollection
         End Try
     End Sub
 
@@ -404,7 +409,7 @@ Public Class LocalStation
             Dim intPort As Integer
             ' Both checks make a second StopListening call, or a call before Listen, a no-op.
             If (Me.Server IsNot Nothing) AndAlso Me.Server.IsBound Then
-                intPort = CInt(Me.LocalEndpoint.ToString.Substring(InStr(LocalEndpoint.ToString(), ":")))
+                intPort = CType(Me.LocalEndpoint, IPEndPoint).Port
                 Me.Stop()
                 RaiseListening(intPort, False)
             End If
