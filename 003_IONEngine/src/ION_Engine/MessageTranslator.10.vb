@@ -51,6 +51,7 @@ Partial Friend Class MessageTranslator
             dsBR = Nothing
         End If
 
+        If dsBR IsNot Nothing Then
         ' Only the first row of the first table is read, so any further rows or tables are
         ' ignored. The dataset must hold at least one table with one row.
         drBR = dsBR.Tables(0).Rows(0)
@@ -122,6 +123,7 @@ Partial Friend Class MessageTranslator
             retVal.VerifiedBytes = 0
         End If
         drBR = Nothing
+        End If
 
         'The MON node was introduced with version 1.6.  Prior versions default to monitored = false
         If topNode.SelectSingleNode("MON") Is Nothing Then
@@ -241,6 +243,7 @@ Partial Friend Class MessageTranslator
             dsBR = Nothing
         End If
 
+        If dsBR IsNot Nothing Then
         ' Only the first row of the first table is read.
         drBR = dsBR.Tables(0).Rows(0)
 
@@ -304,6 +307,7 @@ Partial Friend Class MessageTranslator
             BCRecord.VerifiedBytes = 0
         End If
         drBR = Nothing
+        End If
 
         'The MON node was introduced with version 1.6.  Prior versions default to monitored = false
         If topNode.SelectSingleNode("MON") Is Nothing Then
@@ -410,6 +414,7 @@ Partial Friend Class MessageTranslator
             dsBR = Nothing
         End If
 
+        If dsBR IsNot Nothing Then
         drBR = dsBR.Tables(0).Rows(0)
 
         'Assign properties from incoming dataset
@@ -476,6 +481,7 @@ Partial Friend Class MessageTranslator
             retVal.VerifiedBytes = 0
         End If
         drBR = Nothing
+        End If
 
         'The MON node was introduced with version 1.6.  Prior versions default to monitored = false
         If topNode.SelectSingleNode("MON") Is Nothing Then
@@ -548,8 +554,8 @@ Partial Friend Class MessageTranslator
 
 
     ''' <summary>
-    ''' Parses a message from CreateTransferSendCompletedNotification2. DS must be present and carry
-    ''' at least one table with one row.
+    ''' Parses a message from CreateTransferSendCompletedNotification2. DS must be present and, when
+    ''' not empty, carry at least one table with one row.
     ''' </summary>
     Friend Shared Function GetTransferSendCompletedNotification2(ByVal strMsg As String) As BackupCompletedNotification2
         Dim topNode As XmlNode
@@ -586,6 +592,7 @@ Partial Friend Class MessageTranslator
             dsBR = Nothing
         End If
 
+        If dsBR IsNot Nothing Then
         ' Only the first row of the first table is read.
         drBR = dsBR.Tables(0).Rows(0)
 
@@ -649,6 +656,7 @@ Partial Friend Class MessageTranslator
             BCRecord.VerifiedBytes = 0
         End If
         drBR = Nothing
+        End If
 
         'The MON node was introduced with version 1.6.  Prior versions default to monitored = false
         If topNode.SelectSingleNode("MON") Is Nothing Then
