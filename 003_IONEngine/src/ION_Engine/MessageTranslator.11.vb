@@ -31,6 +31,7 @@ Partial Friend Class MessageTranslator
             dstSet = CType(xs.Deserialize(ms), DataSet)
         Else
             dstSet = Nothing
+            Return recBackup
         End If
 
         Dim drwData As DataRow = dstSet.Tables(0).Rows(0)
