@@ -132,6 +132,7 @@ Partial Class MessageTranslator
         Dim strFilesTempFile As String
         Dim strJobTempFile As String = Path.GetTempFileName()
         strFilesTempFile = Path.GetTempFileName()
+        Try
 
         ' WriteXml names each row element after TableName. The XPaths TalroTix/Job and
         ' TalroTix/Files below depend on these two names. The caller's DataTable objects keep the
@@ -165,13 +166,13 @@ Partial Class MessageTranslator
 
         nodTop.AppendChild(nodJobFiles)
 
-        ' The two temp files are only removed when the method gets this far. An exception in
-        ' WriteXml, Load or ImportNode leaves both on disk.
-        If File.Exists(strJobTempFile) Then File.Delete(strJobTempFile)
-        If File.Exists(strFilesTempFile) Then File.Delete(strFilesTempFile)
-
         strXML = nodTop.OuterXml
         Return strXML
+        Finally
+        ' The two temp files are removed here, also when WriteXml, Load or ImportNode throws.
+        If File.Exists(strJobTempFile) Then File.Delete(strJobTempFile)
+        If File.Exists(strFilesTempFile) Then File.Delete(strFilesTempFile)
+        End Try
     End Function
 
 
