@@ -93,7 +93,7 @@ Namespace ION_Engine
 				' Convert.ToInt32 throws OverflowException if the serialized DataSet is longer
 				' than Int32.MaxValue bytes.
 				intStream = Convert.ToInt32(strmSchema.Length)
-				ReDim bytSchema(intStream)
+				ReDim bytSchema(intStream - 1)
 				strmSchema.Position = 0
 				strmSchema.Read(bytSchema, 0, intStream)
 				strmSchema.Close()
@@ -194,7 +194,7 @@ Namespace ION_Engine
 				ser.Serialize(strmSchema, ds)
 
 				intStream = Convert.ToInt32(strmSchema.Length)
-				ReDim bytSchema(intStream)
+				ReDim bytSchema(intStream - 1)
 				strmSchema.Position = 0
 				strmSchema.Read(bytSchema, 0, intStream)
 				strmSchema.Close()
