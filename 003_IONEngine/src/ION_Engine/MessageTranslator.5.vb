@@ -520,7 +520,7 @@ Partial Friend Class MessageTranslator
         ' 1601 in UTC. ToFileTime converts the local Date to UTC first. It throws
         ' ArgumentOutOfRangeException for dates before 1601, which includes an unset Date.
         objColumns.Add("STR", dteStartTime.ToFileTime.ToString)
-        objColumns.Add(m_strNOD_DATABASE, lngProcessingTime.ToString)
+        objColumns.Add("SI", lngProcessingTime.ToString)
 
         ' Create the XML message
         strMsg = CreateXML(EventTypes.jbSQLBackupAbortedNotification, objColumns)
@@ -756,7 +756,7 @@ Partial Friend Class MessageTranslator
         objColumns.Add("PT", lngProcessingTime.ToString)
 
         ' Create the XML message
-        strMsg = CreateXML(EventTypes.jbExchangeBackupStartNotification, objColumns)
+        strMsg = CreateXML(EventTypes.jbExchangeBackupCompleteNotification, objColumns)
 
         Return strMsg
 
@@ -845,7 +845,7 @@ Partial Friend Class MessageTranslator
             ' Convert.ToInt32 throws OverflowException if the serialized dataset exceeds
             ' Integer.MaxValue bytes.
             intLength = Convert.ToInt32(objMemory.Length)
-            ReDim bytBuffer(intLength)
+            ReDim bytBuffer(intLength - 1)
             ' Serialize leaves the stream positioned at its end. Without rewinding, Read would
             ' return no bytes.
             objMemory.Position = 0
