@@ -71,7 +71,7 @@ Partial Friend Class MessageTranslator
             sbyWriter = New System.IO.MemoryStream()
             xsSerializer.Serialize(sbyWriter, ds)
             intSize = Convert.ToInt32(sbyWriter.Length)
-            bytWriter = New Byte(intSize) {}
+            bytWriter = New Byte(intSize - 1) {}
             sbyWriter.Position = 0
             sbyWriter.Read(bytWriter, 0, intSize)
             sbyWriter.Close()
@@ -257,6 +257,7 @@ Partial Friend Class MessageTranslator
         messageNode.InnerText = strMsg
         Dim ty As XmlAttribute = xmlDoc.CreateAttribute("T")
         ty.Value = EventTypes.Message
+        mainNode.Attributes.Append(ty)
         mainNode.AppendChild(messageNode)
         xmlDoc.AppendChild(mainNode)
         ReturnValue = xmlDoc.OuterXml.ToString
@@ -273,7 +274,7 @@ Partial Friend Class MessageTranslator
         Dim xnl As XmlNode
         xnl = GetTopNode(strMsg)
         ReturnValue.FunID = ""
-        ReturnValue.strMessage = xnl.ChildNodes.Item(1).InnerText
+        ReturnValue.strMessage = xnl.SelectSingleNode(m_strNOD_MESSAGE).InnerText
         Return ReturnValue
     End Function
 
