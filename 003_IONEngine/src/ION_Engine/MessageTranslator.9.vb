@@ -504,7 +504,7 @@ Partial Friend Class MessageTranslator
             ' Convert.ToInt32 throws OverflowException if the serialized data set is longer than
             ' Int32.MaxValue bytes.
             length = Convert.ToInt32(stream.Length())
-            Dim data(length) As Byte
+            Dim data(length - 1) As Byte
             ' Serialize leaves the position at the end of the stream, so without rewinding, Read
             ' would return no bytes.
             stream.Position = 0
@@ -549,7 +549,7 @@ Partial Friend Class MessageTranslator
             s.Serialize(stream, dsBR)
             Dim length As Integer
             length = Convert.ToInt32(stream.Length())
-            Dim data(length) As Byte
+            Dim data(length - 1) As Byte
             stream.Position = 0
             stream.Read(data, 0, length)
             stream.Close()
@@ -595,6 +595,7 @@ Partial Friend Class MessageTranslator
         Else
             ds = Nothing
         End If
+        If ds IsNot Nothing Then
         Dim drBR As DataRow = ds.Tables(0).Rows(0)
 
         With res
@@ -668,6 +669,7 @@ Partial Friend Class MessageTranslator
 
         End With
         drBR = Nothing
+        End If
 
         ' MON sits outside the data set, and a missing element reads as False.
         If xnRoot.SelectSingleNode("MON") Is Nothing Then
@@ -754,7 +756,7 @@ Partial Friend Class MessageTranslator
             s.Serialize(stream, dsBR)
             Dim length As Integer
             length = Convert.ToInt32(stream.Length())
-            Dim data(length) As Byte
+            Dim data(length - 1) As Byte
             stream.Position = 0
             stream.Read(data, 0, length)
             stream.Close()
