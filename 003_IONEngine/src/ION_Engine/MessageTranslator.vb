@@ -93,10 +93,14 @@ Partial Friend Class MessageTranslator
 
     End Function
 
+    Private Shared ReadOnly m_rndTransmissionID As New Random()
+
     Friend Shared Function GetRandomTransmissionID() As Integer
         Dim rand As Random
-        rand = New Random()
-        Return rand.Next(100000, 1000000000)
+        rand = m_rndTransmissionID
+        SyncLock rand
+            Return rand.Next(100000, 1000000000)
+        End SyncLock
     End Function
 
     Friend Shared Function DetermineMessageType(ByVal strMsg As String) As EventTypes
@@ -208,7 +212,7 @@ Partial Friend Class MessageTranslator
             strmMemStream = New MemoryStream()
             Temp.Serialize(strmMemStream, ds)
             intTempLength = Convert.ToInt32(strmMemStream.Length)
-            ReDim byt(intTempLength)
+            ReDim byt(intTempLength - 1)
             strmMemStream.Position = 0
             strmMemStream.Read(byt, 0, intTempLength)
             strmMemStream.Close()
@@ -318,7 +322,7 @@ Partial Friend Class MessageTranslator
         memstream = New MemoryStream()
         Temp.Serialize(memstream, ds)
         intTempLength = Convert.ToInt32(memstream.Length)
-        ReDim bytArray(intTempLength)
+        ReDim bytArray(intTempLength - 1)
 
         memstream.Position = 0
         memstream.Read(bytArray, 0, intTempLength)
@@ -399,7 +403,7 @@ Partial Friend Class MessageTranslator
         memstream = New MemoryStream()
         Temp.Serialize(memstream, ds)
         intTempLength = Convert.ToInt32(memstream.Length)
-        ReDim bytArray(intTempLength)
+        ReDim bytArray(intTempLength - 1)
 
         memstream.Position = 0
         memstream.Read(bytArray, 0, intTempLength)
