@@ -117,6 +117,7 @@ Public Class ProgramFiles
             Dim strSQL As String = ""
             'deal with quotes in text
             If strFullOrPartialPath.Contains("'") Then strFullOrPartialPath = strFullOrPartialPath.Replace("'", "''")
+            strFullOrPartialPath = strFullOrPartialPath.Replace("[", "[[]").Replace("#", "[#]")
             strSQL = "SELECT COUNT(" & m_strFLD_ID & ") FROM " & m_strTABLE_NAME
             ' The asterisks are Jet LIKE wildcards, so the text matches anywhere in a stored path.
             ' C:\Data matches C:\Data\a.txt and also C:\Data2\b.txt.
