@@ -152,8 +152,7 @@ Public MustInherit Class Index
             Return m_rowCurrent
         End Get
         Set(ByVal Value As DataRow)
-            ' This does not change CurrentRowPosition, so Delete and Save still act on the row at
-            ' the old position.
+            ' This does not change CurrentRowPosition.
             m_rowCurrent = Value
         End Set
     End Property
@@ -227,9 +226,9 @@ Public MustInherit Class Index
     Public Overridable Function Delete() As ReturnValue
 
 
-        ' This deletes the row at CurrentRowPosition, which need not be CurrentRow. The row is
+        ' This deletes CurrentRow, the row last selected. The row is
         ' only marked deleted, so it stays in Rows and in Count.
-        DataTable.Rows(CurrentRowPosition).Delete()
+        CurrentRow.Delete()
 
         Return ReturnValue.Success
 
@@ -260,10 +259,9 @@ Public MustInherit Class Index
             Stopwatch.Stop()
 
 
-            If DataTable.Rows.Count > 0 Then
-                ' CurrentRow is reset to the row at CurrentRowPosition. A row chosen with
-                ' SetBySourcePath or SetByVersionID is replaced by whatever row that position
-                ' holds.
+            If DataTable.Rows.Count > 0 AndAlso CurrentRow Is Nothing Then
+                ' When no row is selected, CurrentRow is set to the row at CurrentRowPosition. A
+                ' row chosen with SetBySourcePath or SetByVersionID stays selected.
                 CurrentRow = DataTable.Rows(CurrentRowPosition)
             End If
 
