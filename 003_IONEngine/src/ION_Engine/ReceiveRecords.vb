@@ -330,9 +330,9 @@ Public Class ReceiveRecords
             ' Any year of 1900 means no start date limit. The parameterless overload passes
             ' 1/1/1900 for exactly this reason.
             If dteLineDate.Year <> 1900 Then
-                ' The date is turned into text using the current culture's format and wrapped in #
+                ' The date is turned into month-first text with the invariant culture and wrapped in #
                 ' as a Jet date literal.
-                strSQL &= " AND " & m_strFLD_START & " < #" & dteLineDate & "#"
+                strSQL &= " AND " & m_strFLD_START & " < #" & dteLineDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
             End If
             ds = ExecuteQuery(strSQL)
             DataTable = ds.Tables(0)
@@ -413,8 +413,8 @@ Public Class ReceiveRecords
             dt.Columns("Status").SetOrdinal(2)
 
             For Each rowCurrent In dt.Rows
-                ' CInt fails on a null status, so every row must have one. StoppedByUser and
-                ' StoppedByError fall to Case Else and display as Unknown Status.
+                ' CInt fails on a null status, so every row must have one. Numbers outside the
+                ' enum fall to Case Else and display as Unknown Status.
                 Select Case CInt(rowCurrent(m_strFLD_STATUS))
                     Case ReceiveRecordStatuses.Complete
                         ' Enum ToString gives the member name, "Complete", which matches the
@@ -424,6 +424,10 @@ Public Class ReceiveRecords
                         rowCurrent("Status") = "Incomplete"
                     Case ReceiveRecordStatuses.InProgress
                         rowCurrent("Status") = "In Progress"
+                    Case ReceiveRecordStatuses.StoppedByUser
+                        rowCurrent("Status") = "Stopped By User"
+                    Case ReceiveRecordStatuses.StoppedByError
+                        rowCurrent("Status") = "Stopped By Error"
                     Case Else
                         rowCurrent("Status") = "Unknown Status"
                 End Select
