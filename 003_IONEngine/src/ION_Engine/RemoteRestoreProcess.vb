@@ -256,7 +256,7 @@ Public Class RemoteRestoreProcess
         End If
 
       Else
-        Throw New Exception("There are no files associated with this off-site backup.  ID=" & objReceiveRecord.ID.ToString)
+        g_objLogger.Log("Cannot restore file to remote station because it has no entry in the backup index [" & stcFilesToRestore(i).strSourcePath & "]", Logger.EventCategory.Restore, EventLogEntryType.Error)
       End If
       Next
 
