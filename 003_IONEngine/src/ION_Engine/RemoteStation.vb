@@ -163,7 +163,12 @@ Public Class RemoteStation
 
     Friend Sub New(ByVal objLocalStation As LocalStation, ByVal objSocket As Socket, ByVal intSendBufferSize As Integer, ByVal intReceiveBufferSize As Integer)
         MyClass.New(objLocalStation, CType(objSocket.RemoteEndPoint, IPEndPoint).Address.ToString, CType(objSocket.RemoteEndPoint, IPEndPoint).Port, intSendBufferSize, intReceiveBufferSize)
+        Dim objOldSocket As Socket = Client
         Client = objSocket
+        If objOldSocket IsNot Nothing Then objOldSocket.Close()
+        SendBufferSize = intSendBufferSize
+        ReceiveBufferSize = intReceiveBufferSize
+        LingerState = New LingerOption(False, 0)
 
         LocalPort = CType(Client.LocalEndPoint, IPEndPoint).Port
         LocalIPAddress = CType(Client.LocalEndPoint, IPEndPoint).Address.ToString
@@ -595,6 +600,7 @@ Public Class RemoteStation
     Private Sub DisconnectCallback(ByVal iarResult As IAsyncResult)
         Try
             If Not Connected Then
+                m_tmrStats.Stop()
                 LocalParent.InvokeConnected(Me, False)
                 TimeDisconnected = Now
                 Client.EndDisconnect(iarResult)
@@ -615,6 +621,7 @@ Public Class RemoteStation
                 IPAddress = CType(Client.RemoteEndPoint, IPEndPoint).Address.ToString
                 Port = CType(Client.RemoteEndPoint, IPEndPoint).Port
 
+                m_tmrStats.Start()
                 LocalParent.InvokeConnected(Me, True)
 
                 'Start receiving
@@ -979,6 +986,8 @@ Public Class RemoteStation
                     Client.BeginReceive(m_bytBuffer, 0, ReceiveBufferSize, SocketFlags.None, AddressOf ReceiveCallback2, CType(bytExtra, Byte()))
                 Catch ex As Exception
                     g_objLogger.Log(ex, Logger.EventCategory.Communication, Logger.EventID.WaitForMoreDataError, "")
+                    LocalParent.InvokeErrorEvent(ex, Me)
+                    Disconnect()
                 End Try
             End SyncLock
         End If
@@ -1028,6 +1037,7 @@ Public Class RemoteStation
 
     Private Function Reconnect() As Boolean
 
+        If Client IsNot Nothing Then Client.Close()
         Client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, 1)
 
@@ -1035,8 +1045,11 @@ Public Class RemoteStation
             Client.Connect(IPAddress, Port)
         Catch ex As Exception
             g_objLogger.Log(ex, "")
+            Client.Close()
             Return False
         End Try
+
+        m_tmrStats.Start()
 
         LocalParent.InvokeConnected(Me, Connected)
         Thread.Sleep(500)
@@ -1219,6 +1232,14 @@ Public Class RemoteStation
         Catch ex As Exception
             LocalParent.InvokeErrorEvent(ex, Me)
         End Try
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            m_tmrStats.Stop()
+            m_tmrStats.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 #End Region
