@@ -80,8 +80,10 @@ Public Class RestoreRecords
 
     Friend Property EndDate() As DateTime
         Get
-            ' There is no null check here, unlike the other restore classes, so a job whose end
-            ' time is still null throws when this is read.
+            ' A job whose end time is still null reads as DateTime.MinValue.
+            If CurrentRow.IsNull(m_strFLD_END) Then
+                Return DateTime.MinValue
+            End If
             Return CurrentRow.Item(m_strFLD_END)
         End Get
         Set(ByVal Value As DateTime)
