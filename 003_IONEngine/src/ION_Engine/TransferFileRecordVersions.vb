@@ -380,6 +380,11 @@ Namespace ION_Engine
             End Using
 
             DataTable = datSet.Tables(0)
+            If DataTable.Rows.Count > 0 Then
+                CurrentRow = CType(DataTable.Rows(0), DataRow)
+            Else
+                CurrentRow = Nothing
+            End If
             Return ReturnValue.Success
         End Function
 
