@@ -70,8 +70,9 @@ Public Class WindowsBackup
         psi.UseShellExecute = False
         ' WaitForExit has no timeout, so this call blocks for the whole backup. Success is not
         ' read from the exit code; it is inferred from the log below.
-        Dim objProcess As Process = Process.Start(psi)
-        objProcess.WaitForExit()
+        Using objProcess As Process = Process.Start(psi)
+            objProcess.WaitForExit()
+        End Using
         g_objLogger.Log("System state backup completed.", Logger.EventCategory.Backup, Logger.EventID.SystemStateBackup, EventLogEntryType.Information)
         'Get the latest log file
         '-----------------------
