@@ -3,7 +3,7 @@
 ' provider Mono.Data.Sqlite over Debian's libsqlite3), and this stand-in lets the Jet SQL that ION builds run
 ' there unchanged: every statement given to JetConnection.CreateCommand is rewritten from the Jet dialect to
 ' SQLite's. It covers what ION's SQL uses:
-'   #date# literals (written in the local culture)  -> 'yyyy-MM-dd HH:mm:ss' text, the form Mono.Data.Sqlite
+'   #date# literals (month first, as Jet reads them) -> 'yyyy-MM-dd HH:mm:ss' text, the form Mono.Data.Sqlite
 '                                                      stores a DateTime in, so comparisons keep their order
 '   LIKE 'pattern' with Jet wildcards * ? # [x]      -> LIKE with % and _ (a literal % _ \ is escaped)
 '   True / False                                     -> 1 / 0 (Yes/No columns hold 1 and 0)
@@ -118,7 +118,7 @@ Public NotInheritable Class JetSqlTranslator
                 intPos = intEnd + 1
 
             ElseIf chr = "#"c AndAlso strJetSQL.IndexOf("#"c, intPos + 1) > intPos Then
-                ' A date literal, written in the local culture by the caller.
+                ' A date literal, written month first, as Jet reads it.
                 Dim intEnd As Integer = strJetSQL.IndexOf("#"c, intPos + 1)
                 Dim strText As String = strJetSQL.Substring(intPos + 1, intEnd - intPos - 1)
                 Dim dteValue As Date
@@ -229,13 +229,12 @@ Public NotInheritable Class JetSqlTranslator
     End Function
 
     ''' <summary>
-    ''' Reads a date as the caller's culture wrote it, else in the invariant or the US form Jet reads.
+    ''' Reads a date month first, as Jet does, else as the caller's culture wrote it.
     ''' </summary>
     Public Shared Function TryParseJetDate(ByVal strText As String, ByRef dteValue As Date) As Boolean
         Dim enmStyles As DateTimeStyles = DateTimeStyles.AllowWhiteSpaces
-        If Date.TryParse(strText, CultureInfo.CurrentCulture, enmStyles, dteValue) Then Return True
         If Date.TryParse(strText, CultureInfo.InvariantCulture, enmStyles, dteValue) Then Return True
-        Return Date.TryParse(strText, New CultureInfo("en-US"), enmStyles, dteValue)
+        Return Date.TryParse(strText, CultureInfo.CurrentCulture, enmStyles, dteValue)
     End Function
 
     Private Shared Function FindLiteralEnd(ByVal strSQL As String, ByVal intStart As Integer, ByVal chrQuote As Char) As Integer
