@@ -867,7 +867,7 @@ Partial Public Class frmJobViewer
 				strContent &= "End Time: " & objBackupRecord.EndTime.ToString & vbNewLine
 				' With this all-"#" format a zero total prints as an empty string. 1234567
 				' prints as "1,234,567", using the culture's group separator.
-				strContent &= "Total Files: " & objBackupRecord.TotalFiles.ToString("###,###,###") & vbNewLine
+				strContent &= "Total Files: " & objBackupRecord.TotalFiles.ToString("###,###,##0") & vbNewLine
 				strContent &= "Total File Size: " & Formatter.GetSizeFromByteCount(objBackupRecord.TotalBytes) & vbNewLine
 				strContent &= "File Processed: " & objBackupRecord.FilesProcessed & vbNewLine
 				strContent &= "File Skipped: " & objBackupRecord.FilesSkipped & vbNewLine
@@ -1040,7 +1040,7 @@ Partial Public Class frmJobViewer
 				End If
 				strContent &= "Start Time: " & objBackupRecord.StartTime.ToString & vbNewLine
 				strContent &= "End Time: " & objBackupRecord.EndTime.ToString & vbNewLine
-				strContent &= "Total Files: " & objBackupRecord.TotalFiles.ToString("###,###,###") & vbNewLine
+				strContent &= "Total Files: " & objBackupRecord.TotalFiles.ToString("###,###,##0") & vbNewLine
 				strContent &= "Total File Size: " & Formatter.GetSizeFromByteCount(objBackupRecord.TotalBytes) & vbNewLine
 				strContent &= "File Processed: " & objBackupRecord.FilesProcessed & vbNewLine
 				strContent &= "File Skipped: " & objBackupRecord.FilesSkipped & vbNewLine

@@ -465,7 +465,7 @@ Partial Public Class frmWizardGUI
             strMsg = "A file transfer has been initiated by " & objEngineReply.strStationName & " for the following job: " & objEngineReply.strJobName
             strMsg &= vbNewLine
             ' The "###,###,###" format groups digits, e.g. 1234567 becomes "1,234,567".
-            strMsg &= "There are a total of " & objEngineReply.intFileCount.ToString("###,###,###") & " files expected equalling " & Formatter.GetSizeFromByteCount(objEngineReply.lngTotalBytes)
+            strMsg &= "There are a total of " & objEngineReply.intFileCount.ToString("###,###,##0") & " files expected equalling " & Formatter.GetSizeFromByteCount(objEngineReply.lngTotalBytes)
 
             ShowBalloonTip(5000, "ION - Receiving Files", strMsg, ToolTipIcon.Info)
 
