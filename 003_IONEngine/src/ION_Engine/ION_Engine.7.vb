@@ -431,7 +431,7 @@ Partial Public Class ION_Engine
 
             ' Polling exits once IsListening turns true. IsListening is read again on return, so a
             ' timeout makes this return False rather than throw.
-            If tsp.Seconds > m_objEssentialSettings.CommTimeout Then Exit While
+            If tsp.TotalSeconds > m_objEssentialSettings.CommTimeout Then Exit While
 
         End While
 
