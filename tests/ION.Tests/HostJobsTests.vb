@@ -103,6 +103,17 @@ Public Class HostJobsTests
         Assert.Equal(BaseObj.ReturnValue.Success, objDatabases.SetByRestoreRecordID(objRecord.ID))
         Assert.Equal(RestoreDatabases.RestoreDatabaseStatuses.SuccessfullyRestored, objDatabases.Status)
         Assert.True(SqlServer.GetDatabasesFromSQLServer(m_strSqlServer, True, "", "").Contains("Sales Copy"))
+
+        ' A restore to a folder that does not exist stops by error, and stays so recorded.
+        Dim objFailed As New BackupRestoreProcess(Nothing, m_rmsCentralServer, "Restore")
+        objFailed.StartRestoreOfBackup(strOperation, New ArrayList, MessageTranslator.RestoreLocationOptions.Alternate, MessageTranslator.RestoreFileOptions.RestoreAll, Path.Combine(strOperation, "missing"), colInfo)
+        dteEnd = Date.Now.AddSeconds(30)
+        Do Until objFailed.IsFinished OrElse Date.Now > dteEnd
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(objFailed.IsFinished, "the failed restore did not end")
+        Assert.Equal(BaseObj.ReturnValue.Success, objRecord.SetByID(objFailed.RestoreOp.ID))
+        Assert.Equal(RestoreRecords.RestoreRecordStatuses.StoppedByError, objRecord.Status)
     End Sub
 
     <Fact>
@@ -120,6 +131,8 @@ Public Class HostJobsTests
         Assert.Equal(BackupExchangeIndex.ExchangeIndexStatuses.SkippedDueToError, objIndex.Status)
         Assert.Contains("did not successfully complete", objIndex.Message)
         Assert.Equal(BackupRecords.JobRunStatuses.Completed, ReadRecord(strOperation).Status)
+        ' A storage group that was backed up is told to the client as completed.
+        Assert.Equal(MessageTranslator.EventTypes.jbExchangeBackupCompleteNotification, MessageTranslator.DetermineMessageType(MessageTranslator.CreateExchangeBackupCompletedNotification("Host", "MAIL01", New ArrayList From {"First Storage Group"}, Date.Now, 5)))
 
         ' A differential job backs up the storage groups of the job it belongs to.
         Dim objChild As BackupJob = MakeJob("Host Differential")
