@@ -108,6 +108,22 @@ Public Class ClientStationTests
         Assert.Equal("Nightly report", objSaved.EmailNotificationSubject)
         Assert.Equal(MessageTranslator.EmailJobNotificationTypes.MonitoredJobOnlyErrors, objSaved.EmailJobNotificationType)
         Assert.Equal(MessageTranslator.AutoNotificationTypes.Daily, objSaved.EmailAutoNotificationType)
+
+        ' An address added through its dialog may end in a domain of more than four letters.
+        Dim blnAsked As Boolean = False
+        AnswerDialogs(Sub(frmDialog As Form)
+                          If TypeOf frmDialog Is frmAddEmail AndAlso Not blnAsked Then
+                              blnAsked = True
+                              CType(frmDialog, frmAddEmail).txtName.Text = "Night Desk"
+                              CType(frmDialog, frmAddEmail).txtEmail.Text = "night@example.company"
+                              ' Pressed after this answer returns, so a refusal's message box is answered too.
+                              frmDialog.BeginInvoke(Sub() GetType(frmAddEmail).GetMethod("OK_Button_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmDialog, {Nothing, EventArgs.Empty}))
+                          Else
+                              frmDialog.DialogResult = If(TypeOf frmDialog Is frmAddEmail, DialogResult.Cancel, DialogResult.OK)
+                          End If
+                      End Sub, Sub() Run("btnGSNotificationAdd_Click", m_frm.btnEmailNotificationAdd, EventArgs.Empty))
+        AnswerDialogs(Sub(frmDialog As Form) frmDialog.DialogResult = DialogResult.OK, Sub() Run("upbEmailNotificationSave_Click", m_frm.upbEmailNotificationSave, EventArgs.Empty))
+        Assert.Equal("Ops Desk|ops@example.com;Night Desk|night@example.company", New GlobalSettings().EmailNotificationAddresses)
     End Sub
 
     ''' <summary>
