@@ -7,7 +7,7 @@ Imports Dart.PowerTCP.Zip
 Namespace ION_Engine
 ''' <summary>
 ''' Sends one transfer job to another station: the sending half of the transfer protocol whose
-''' receiving half is in the engine (ION_Engine.6/.8). A transfer of a backup job sends the files
+''' receiving half is in the engine (ION_Engine.TransferHandlers.vb and ION_Engine.Timers.vb). A transfer of a backup job sends the files
 ''' of the owning job's latest successful backup (below its operation folder); a transfer of files
 ''' sends the job's own files. In order: a backup record for this run, a TransferInitiationRequest,
 ''' the wait for the station's reply (set by the engine as TransferInitiationReply, or a refusal
