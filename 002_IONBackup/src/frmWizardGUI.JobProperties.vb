@@ -324,9 +324,6 @@ Partial Public Class frmWizardGUI
 
                 End Select
 
-                'bugfix
-                'issue-time_of_day_off_on_weekly_runs
-
             ElseIf optScheduleMonthly.Checked Then
                 .Scheduled = True
                 .ScheduleType = Job.ScheduleTypes.Monthly
@@ -600,14 +597,8 @@ Partial Public Class frmWizardGUI
         txtOutputPassword.Visible = False
         lblOutputPassword.Visible = False
 
-        'bugfix
-        'issue-default_connect_settings_for_new_jobs
-
         cboOffsiteConnectType.Text = m_strOFFSITE_CONNECT_TYPE_EXTERNAL_ONLY
 
-
-        'bugfix
-        'issue-sql_server_not_removing_when_connected_and_added_connected
 
         If m_objGlobalSettings.AllowSQLServer = True Then
             ' The Contains checks let this run on every reset without adding a page twice. A page

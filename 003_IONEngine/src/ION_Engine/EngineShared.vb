@@ -4,8 +4,7 @@ Option Strict On
 Namespace ION_Engine
 ''' <summary>
 ''' Shared members of the engine service class that the job processes call (the licence checks
-''' and the file copy buffer). They stand in this file, in the build, while the rest of the class
-''' (ION_Engine*.vb) waits for its issue.
+''' and the file copy buffer).
 ''' </summary>
 Partial Public Class ION_Engine
 
