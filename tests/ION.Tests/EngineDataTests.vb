@@ -128,8 +128,8 @@ Public Class EngineDataTests
     End Sub
 
     <Fact>
-    Public Sub ADateFilterWrittenInTheLocalCultureSelectsTheEarlierRuns()
-        ' Day before month: read as a US date, 02/03 would be 3 February and leave out the 10 February run.
+    Public Sub ADateFilterSelectsTheEarlierRunsInADayFirstCulture()
+        ' Day before month: were the cutoff 2 March written as 02/03, Jet would read 3 February and leave out the 10 February run.
         Thread.CurrentThread.CurrentCulture = New CultureInfo("en-GB")
         Dim intJobID As Integer = 7
         For Each dteStart As Date In New Date() {New Date(2025, 2, 10, 9, 0, 0), New Date(2025, 3, 5, 9, 0, 0)}
