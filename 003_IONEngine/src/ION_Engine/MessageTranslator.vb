@@ -96,10 +96,8 @@ Partial Friend Class MessageTranslator
     Private Shared ReadOnly m_rndTransmissionID As New Random()
 
     Friend Shared Function GetRandomTransmissionID() As Integer
-        Dim rand As Random
-        rand = m_rndTransmissionID
-        SyncLock rand
-            Return rand.Next(100000, 1000000000)
+        SyncLock m_rndTransmissionID
+            Return m_rndTransmissionID.Next(100000, 1000000000)
         End SyncLock
     End Function
 

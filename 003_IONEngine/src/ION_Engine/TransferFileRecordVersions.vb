@@ -187,7 +187,7 @@ Namespace ION_Engine
 
             'Check if the returned dataset has any rows and set the datarows collection and the current row indicator if it does
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -240,7 +240,7 @@ Namespace ION_Engine
 
             ' An empty result still replaces DataTable, with an empty table.
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -289,7 +289,7 @@ Namespace ION_Engine
             Me.DataTable = datSet.Tables(0)
 
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -324,7 +324,7 @@ Namespace ION_Engine
 
             'Check if the returned dataset has any rows and set the datarows collection and the current row indicator if it does
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -356,7 +356,7 @@ Namespace ION_Engine
 
             'Check if the returned dataset has any rows and set the datarows collection and the current row indicator if it does
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -381,7 +381,7 @@ Namespace ION_Engine
 
             DataTable = datSet.Tables(0)
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
             Else
                 CurrentRow = Nothing
             End If
@@ -412,7 +412,7 @@ Namespace ION_Engine
 
             'Check if the returned dataset has any rows and set the datarows collection and the current row indicator if it does
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
@@ -446,7 +446,7 @@ Namespace ION_Engine
 
             'Check if the returned dataset has any rows and set the datarows collection and the current row indicator if it does
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing

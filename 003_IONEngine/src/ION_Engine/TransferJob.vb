@@ -115,7 +115,7 @@ Namespace ION_Engine
             Me.DataTable = datSet.Tables(0)
 
             If DataTable.Rows.Count > 0 Then
-                CurrentRow = CType(DataTable.Rows(0), DataRow)
+                CurrentRow = DataTable.Rows(0)
                 Return ReturnValue.Success
             Else
                 CurrentRow = Nothing
