@@ -120,7 +120,6 @@ Namespace ION_Engine
 
                 ElseIf objJob.ScheduleType = Job.ScheduleTypes.Monthly Then
                     Dim dteNextRun As Date
-                    Dim intLastDayInMonth As Integer
                     Dim intDaysInMonth As Integer
                     If objJob.ScheduleInterval = 31 Then
                         intDaysInMonth = DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)
@@ -129,7 +128,6 @@ Namespace ION_Engine
                         dteNextRun = DateTime.ParseExact(DateTime.Now.Month & "/" & Math.Min(objJob.ScheduleInterval, DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)) & "/" & DateTime.Now.Year, "M/d/yyyy", CultureInfo.GetCultureInfoByIetfLanguageTag("en-US"))
                     End If
                     dteNextRun = dteNextRun.ToShortDateString() & " " & objJob.ScheduleTime.ToShortTimeString
-                    intLastDayInMonth = DateTime.DaysInMonth(DateTime.Now.Year, DateTime.Now.Month)
 
                     While ((dteNextRun.Day = objJob.ScheduleInterval Or (objJob.ScheduleInterval = 31 And dteNextRun.Day = DateTime.DaysInMonth(dteNextRun.Year, dteNextRun.Month))) And DateDiff(DateInterval.Minute, DateTime.Now, dteNextRun) > 0) = False
                         dteNextRun = dteNextRun.AddDays(1)
