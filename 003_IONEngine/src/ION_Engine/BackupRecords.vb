@@ -525,7 +525,7 @@ Public Class BackupRecords
         strQuery = "SELECT " & m_strFIELD_LIST & " FROM backup_records"
         strQuery &= " WHERE bp_job_id_fk = " & intJobID
         strQuery &= " AND bp_purge_date is null"
-        strQuery &= " AND bp_start < #" & dteLineDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
+        strQuery &= " AND bp_start < " & ToJetDateLiteral(dteLineDate)
         dstDataSet = ExecuteQuery(strQuery)
         DataTable = dstDataSet.Tables(0)
         If DataTable.Rows.Count > 0 Then

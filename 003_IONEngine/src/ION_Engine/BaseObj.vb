@@ -229,6 +229,14 @@ Namespace ION_Engine
 #Region "Queries"
 
         ''' <summary>
+        ''' A date as a Jet date literal, month first whatever the culture, as Jet reads it:
+        ''' #03/02/2025 09:00:00# is 2 March.
+        ''' </summary>
+        Friend Shared Function ToJetDateLiteral(ByVal dteValue As Date) As String
+            Return "#" & dteValue.ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
+        End Function
+
+        ''' <summary>
         ''' Runs a SELECT and returns its rows as the table of a DataSet named TalroTix; DataTable is left as
         ''' it is. Built with a RemoteStation, Nothing when the engine does not answer in time.
         ''' </summary>

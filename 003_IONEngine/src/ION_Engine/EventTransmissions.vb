@@ -187,7 +187,7 @@ Namespace ION_Engine
             strSQL = "SELECT et_id_pk, et_ip_address, et_message_type, et_create_date, et_confirm_date, et_msg, et_status, et_attempts FROM event_transmissions"
             strSQL = strSQL & " WHERE et_status = " & CInt(enmStatus)
             ' The cutoff is exclusive: a row created exactly at the cutoff is not selected.
-            strSQL = strSQL & " AND et_create_date < #" & dteDateSentCutOff.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
+            strSQL = strSQL & " AND et_create_date < " & ToJetDateLiteral(dteDateSentCutOff)
 
             Dim dsData As DataSet = ExecuteQuery(strSQL)
             DataTable = dsData.Tables(0)

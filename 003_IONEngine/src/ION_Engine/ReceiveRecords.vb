@@ -332,7 +332,7 @@ Public Class ReceiveRecords
             If dteLineDate.Year <> 1900 Then
                 ' The date is turned into month-first text with the invariant culture and wrapped in #
                 ' as a Jet date literal.
-                strSQL &= " AND " & m_strFLD_START & " < #" & dteLineDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                strSQL &= " AND " & m_strFLD_START & " < " & ToJetDateLiteral(dteLineDate)
             End If
             ds = ExecuteQuery(strSQL)
             DataTable = ds.Tables(0)
