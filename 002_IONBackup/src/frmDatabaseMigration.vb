@@ -134,10 +134,9 @@ Public Class frmDatabaseMigration
 
         Try
 
-            m_ex = Nothing
-
             If btnProcess.Text = "Start" Then
 
+                m_ex = Nothing
                 btnProcess.Text = "Processing..."
                 ' Disabled so a click handled by DoEvents during the migration can't start it a
                 ' second time.
@@ -158,7 +157,7 @@ Public Class frmDatabaseMigration
                 Application.DoEvents()
 
                 btnProcess.Enabled = True
-                MessageBox.Show("Migration successfully completed!", "ION", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                If m_ex Is Nothing And Not AreAnyLabelsRed() Then MessageBox.Show("Migration successfully completed!", "ION", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Else
 

@@ -110,6 +110,21 @@ Public Class ClientDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A migration with no old database to read fails: no success is shown, and closing the dialog
+    ''' answers Abort, so the client ends before it renames the old database away.
+    ''' </summary>
+    <Fact>
+    Public Sub AFailedMigrationSaysNoSuccessAndClosesWithAbort()
+        Using frm As New frmDatabaseMigration
+            Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
+            Assert.Equal("Close", frm.btnProcess.Text)
+            Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
+
+            Assert.Equal(DialogResult.Abort, frm.DialogResult)
+        End Using
+    End Sub
+
 #Region "Helpers"
 
     ''' <summary>
