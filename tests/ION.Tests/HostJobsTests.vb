@@ -53,6 +53,25 @@ Public Class HostJobsTests
         Assert.Equal(2, ReadRecord(strOperation).SQLProcessed)
     End Sub
 
+    ''' <summary>
+    ''' A user's stop while the first of two databases is backed up ends the run there, told once.
+    ''' </summary>
+    <Fact>
+    Public Sub AStopDuringADatabaseBackupEndsTheRunOnceAndLeavesTheOtherDatabase()
+        Dim objJob As BackupJob = MakeJob()
+        AddSqlServer(objJob, m_strSqlServer, "Sales", "Stock")
+        Dim objProcess As New BackupProcess(Nothing, m_rmsCentralServer, objJob.ID)
+        Dim intStops As Integer = 0
+        AddHandler objProcess.BackupStoppedByUser, Sub(objStoppedJob As BackupJob, objStoppedRecord As BackupRecords) intStops += 1
+        AddHandler objProcess.SQLBackupStarted, Sub(strServer As String, strDatabase As String) objProcess.StopJob()
+
+        Dim strOperation As String = RunBackup(objJob, True, False, objProcess)
+
+        Assert.Equal(1, intStops)
+        Assert.Equal(BackupRecords.JobRunStatuses.StoppedByUser, ReadRecord(strOperation).Status)
+        Assert.False(File.Exists(Path.Combine(strOperation, "SQL Server", m_strSqlServer & "-Stock.bak")))
+    End Sub
+
     <Fact>
     Public Sub AStationNotLicensedForSqlServerBacksUpNoDatabaseAndCountsAnError()
         Dim objJob As BackupJob = MakeJob()
@@ -266,7 +285,7 @@ Public Class HostJobsTests
     End Sub
 
     ''' <summary>Runs the job as the engine does, with the licence and its SQL and Exchange permissions as given.</summary>
-    Private Function RunBackup(ByVal objJob As BackupJob, ByVal blnAllowSql As Boolean, ByVal blnAllowExchange As Boolean) As String
+    Private Function RunBackup(ByVal objJob As BackupJob, ByVal blnAllowSql As Boolean, ByVal blnAllowExchange As Boolean, Optional ByVal objProcess As BackupProcess = Nothing) As String
         Dim objSettings As New GlobalSettings
         objSettings.LicenseState = GlobalSettings.LicenseStates.Licensed
         objSettings.LicenseType = GlobalSettings.LicenseTypes.RegisteredServer
@@ -275,7 +294,7 @@ Public Class HostJobsTests
         objSettings.Save()
 
         ' As the engine does, the run is handed the central server's station; here it is never reached.
-        Dim objProcess As New BackupProcess(Nothing, m_rmsCentralServer, objJob.ID)
+        If objProcess Is Nothing Then objProcess = New BackupProcess(Nothing, m_rmsCentralServer, objJob.ID)
         objProcess.StartJobAsync()
         Dim dteEnd As Date = Date.Now.AddSeconds(60)
         ' The outcome events set IsFinished before the run's last step saves the indexes; it ends when it no longer runs.

@@ -1601,11 +1601,10 @@ Public Class BackupProcess
                     m_objSQLBackup.SQLBackup(m_objSQLServer)
                     m_objSQLServer.DisConnect()
 
-                    ' A user stop during SQLBackup marks this database SkippedWithPurpose and
-                    ' raises stopped-by-user.
+                    ' A user stop during SQLBackup marks this database SkippedWithPurpose. PerformBackup
+                    ' raises stopped-by-user once the loop has returned.
                     If UserStopRequested Then
                         m_objDatabaseIndex.Status = BackupFilesIndex.FileIndexStatuses.SkippedWithPurpose
-                        RaiseEvent BackupStoppedByUser(Me.Job, m_objBackupRecord)
                     Else
                         m_objDatabaseIndex.Status = BackupFilesIndex.FileIndexStatuses.BackedUp
                         m_objDatabaseIndex.DestinationSize = GetFileSize(strFilePath)
@@ -1615,6 +1614,7 @@ Public Class BackupProcess
                 sw.Stop()
                 m_objDatabaseIndex.ProcessingTime = CLng(sw.Elapsed.TotalMilliseconds)
                 m_objDatabaseIndex.Save()
+                If UserStopRequested Then Return
 
                 g_objLogger.Log("SQL Server Backup for Server [" & objDatabaseServer.ServerName & "] and Database [" & m_objDatabaseIndex.Database & "] took " & CStr(sw.Elapsed.TotalMinutes) & " minutes", Nothing, Nothing, EventLogEntryType.Information)
 
