@@ -125,6 +125,20 @@ Public Class EngineServiceTests
         Assert.Equal(bytUpdate, File.ReadAllBytes(strDownloaded))
     End Sub
 
+    ''' <summary>
+    ''' A station database that cannot be read stops the start: the engine neither throws nor listens.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEngineWhoseDatabaseCannotBeReadDoesNotStart()
+        Dim strDatabase As String = BaseObj.GetDatabasePath()
+        File.WriteAllText(strDatabase, "not a database")
+
+        m_objEngine.StartEngine()
+
+        Assert.False(CanConnect(m_intEnginePort), "the engine listens")
+        File.Delete(strDatabase)
+    End Sub
+
     Private Sub StartEngineAndConnectClient()
         m_objServer.Start()
         m_objEngine.StartEngine()

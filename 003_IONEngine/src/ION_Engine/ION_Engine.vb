@@ -111,6 +111,7 @@ Partial Public Class ION_Engine
 
     Friend Sub StartEngine()
 
+        Dim blnStarted As Boolean = False
         Try
             ' End terminates the process at once: the Finally block below does not run and no
             ' status is saved.
@@ -159,17 +160,20 @@ Partial Public Class ION_Engine
             'set up the throttler
             m_tmrThrottler.Interval = 60000 '1 minute
             m_tmrThrottler.Start()
+            blnStarted = True
         Catch ex As Exception
             g_objLogger.Log(ex)
         Finally
-            ' The Finally block runs even when a step above threw, so the saved status is Running
-            ' whether or not startup completed. Steps after the failing one, including the
-            ' throttler, are skipped.
+            ' The Finally block runs even when a step above threw. The status is Running only when
+            ' startup completed; a failed start, whose later steps and throttler are skipped, is
+            ' saved as Off. Without settings there is no status to save.
             Thread.Sleep(500)
-            SyncLock m_objGlobalSettings
-                m_objGlobalSettings.EngineStatus = GlobalSettings.EngineStatuses.Running
-                m_objGlobalSettings.Save()
-            End SyncLock
+            If m_objGlobalSettings IsNot Nothing Then
+                SyncLock m_objGlobalSettings
+                    m_objGlobalSettings.EngineStatus = If(blnStarted, GlobalSettings.EngineStatuses.Running, GlobalSettings.EngineStatuses.Off)
+                    m_objGlobalSettings.Save()
+                End SyncLock
+            End If
         End Try
 
     End Sub
