@@ -163,6 +163,41 @@ Public Class EngineDataTests
         Assert.False(objFiles.IsPathPresent("file_a", 3))
     End Sub
 
+    ''' <summary>
+    ''' The database and Exchange versions a transfer records for a backup are read back with the
+    ''' database and the storage group they are versions of.
+    ''' </summary>
+    <Fact>
+    Public Sub ABackupsDatabaseAndExchangeVersionsAreReadWithWhatTheyAreVersionsOf()
+        Dim objDatabase As New TransferDatabaseRecords
+        objDatabase.Add()
+        objDatabase.JobID = 1
+        objDatabase.ServerName = "HOST"
+        objDatabase.Database = "Sales"
+        objDatabase.Save()
+        Dim objDatabaseVersion As New TransferDatabaseRecordVersions
+        objDatabaseVersion.Add()
+        objDatabaseVersion.DatabaseID = objDatabase.ID
+        objDatabaseVersion.BackupID = 7
+        objDatabaseVersion.BackupDate = Date.Now
+        objDatabaseVersion.Save()
+        Dim objGroup As New TransferExchangeRecords
+        objGroup.Add()
+        objGroup.JobID = 1
+        objGroup.ServerName = "HOST"
+        objGroup.StorageGroup = "First Storage Group"
+        objGroup.Save()
+        Dim objGroupVersion As New TransferExchangeRecordVersions
+        objGroupVersion.Add()
+        objGroupVersion.ExchangeID = objGroup.ID
+        objGroupVersion.BackupID = 7
+        objGroupVersion.BackupDate = Date.Now
+        objGroupVersion.Save()
+
+        Assert.Equal("Sales", Assert.Single(New TransferDatabaseRecordVersions().GetVersionAndFileInfo(7).Rows.Cast(Of DataRow)())("dr_database"))
+        Assert.Equal("First Storage Group", Assert.Single(New TransferExchangeRecordVersions().GetVersionAndFileInfo(7).Rows.Cast(Of DataRow)())("er_storage_group"))
+    End Sub
+
     <Fact>
     Public Sub AMissingDatabaseIsMadeFromTheSchemaWithTheStationsSettingsRow()
         Dim strDatabase As String = Path.Combine(m_strFolder, "ION25_1.udb")

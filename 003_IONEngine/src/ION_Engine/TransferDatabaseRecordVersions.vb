@@ -198,8 +198,8 @@ Namespace ION_Engine
             Dim dsDBRecordVersion As DataSet
             Dim strSQL As String = ""
 
-            strSQL = "SELECT dv_id_pk, dv_database_id_fk, dv_backup_date, dv_status, dv_source_file_size, dv_message, dv_backup_id_fk, dv_destination, dv_dest_file_size, bf_path, bf_last_backup FROM database_record_versions"
-            strSQL += " INNER JOIN file_records ON file_records.bf_id_pk = file_record_versions.dv_file_id_fk "
+            strSQL = "SELECT dv_id_pk, dv_database_id_fk, dv_backup_date, dv_status, dv_source_file_size, dv_message, dv_backup_id_fk, dv_destination, dv_dest_file_size, dr_database, dr_last_backup FROM database_record_versions"
+            strSQL += " INNER JOIN database_records ON database_records.dr_id_pk = database_record_versions.dv_database_id_fk "
             strSQL += " WHERE dv_backup_id_fk = " + CStr(intBackupRecordID)
             strSQL += " ORDER BY dv_backup_date DESC"
 

@@ -374,8 +374,8 @@ Namespace ION_Engine
             Dim dsExchangeRecordVersion As DataSet
             Dim strSQL As String = ""
 
-            strSQL = "SELECT xv_id_pk, xv_exchange_id_fk, xv_backup_date, xv_status, xv_file_size, xv_message, xv_backup_id_fk, xv_destination, bf_path, bf_last_backup FROM exchange_record_versions"
-            strSQL += " INNER JOIN file_records ON file_records.bf_id_pk = file_record_versions.xv_file_id_fk "
+            strSQL = "SELECT xv_id_pk, xv_exchange_id_fk, xv_backup_date, xv_status, xv_file_size, xv_message, xv_backup_id_fk, xv_destination, er_storage_group, er_last_backup FROM exchange_record_versions"
+            strSQL += " INNER JOIN exchange_records ON exchange_records.er_id_pk = exchange_record_versions.xv_exchange_id_fk "
             strSQL += " WHERE xv_backup_id_fk = " + CStr(intBackupRecordID)
             strSQL += " ORDER BY xv_backup_date DESC"
 
