@@ -47,4 +47,18 @@ Public Class EngineWireTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A SQL backup's completion, as the engine builds it, is read back with its database, start and size.
+    ''' </summary>
+    <Fact>
+    Public Sub ASqlBackupCompletionIsReadBackWithItsStartAndSize()
+        Dim dteStart As Date = #12/1/2026 10:00:00 PM#
+        Dim strMessage As String = MessageTranslator.CreateSQLBackupCompletedNotification("Docs", "HOST", "Sales", 1, 0, 0, 3145728, 3145728, 0, 0, 0, 0, 0, 0, False, 1D, dteStart, 3145728)
+
+        Dim stcCompleted As MessageTranslator.jbSQLBackupCompleteNotification = MessageTranslator.GetSQLBackupCompletedNotification(strMessage)
+        Assert.Equal("Sales", stcCompleted.strDatabase)
+        Assert.Equal(dteStart, stcCompleted.dteStart)
+        Assert.Equal(3145728L, stcCompleted.lngSize)
+    End Sub
+
 End Class

@@ -422,7 +422,7 @@ Partial Friend Class MessageTranslator
     ' Name:     CreateSQLBackupCompletedNotification
     ' Purpose:  Create the SQL Backup Completed Notification message.
     '----------------------------------------------------------------------------------------
-    Friend Shared Function CreateSQLBackupCompletedNotification(ByVal strJobName As String, ByVal strServer As String, ByVal strDatabase As String, ByVal intTotalFilesProcessed As Integer, ByVal intTotalFilesSkipped As Integer, ByVal intTotalErrors As Integer, ByVal lngTotalProcessedBytes As Long, ByVal lngTotalBytesToProcess As Long, ByVal intFilesLeftToProcess As Integer, ByVal lngEstimatedSecondsRemaining As Long, ByVal lngTransferRate As Long, ByVal intFilesVerified As Integer, ByVal intFileVerificationsFailed As Integer, ByVal lngBytesVerified As Long, ByVal blnVerifyOn As Boolean, ByVal decCompressionRatio As Decimal) As String
+    Friend Shared Function CreateSQLBackupCompletedNotification(ByVal strJobName As String, ByVal strServer As String, ByVal strDatabase As String, ByVal intTotalFilesProcessed As Integer, ByVal intTotalFilesSkipped As Integer, ByVal intTotalErrors As Integer, ByVal lngTotalProcessedBytes As Long, ByVal lngTotalBytesToProcess As Long, ByVal intFilesLeftToProcess As Integer, ByVal lngEstimatedSecondsRemaining As Long, ByVal lngTransferRate As Long, ByVal intFilesVerified As Integer, ByVal intFileVerificationsFailed As Integer, ByVal lngBytesVerified As Long, ByVal blnVerifyOn As Boolean, ByVal decCompressionRatio As Decimal, ByVal dteStartTime As Date, ByVal lngSize As Long) As String
         Dim objDoc As New XmlDocument
         Dim objColumns As New NodeNameAndValueCollection
         Dim strMsg As String
@@ -432,6 +432,8 @@ Partial Friend Class MessageTranslator
         objColumns.Add("JN", strJobName)
         objColumns.Add("SE", strServer)
         objColumns.Add(m_strNOD_DATABASE, strDatabase)
+        objColumns.Add("STR", dteStartTime.ToFileTime.ToString)
+        objColumns.Add("SI", lngSize.ToString)
         objColumns.Add("TFP", intTotalFilesProcessed.ToString)
         objColumns.Add("TFS", intTotalFilesSkipped.ToString)
         objColumns.Add("TE", intTotalErrors.ToString)
