@@ -126,6 +126,25 @@ Public Class EngineServiceTests
     End Sub
 
     ''' <summary>
+    ''' A registry update asked of the engine is written, and its answer comes back to the request.
+    ''' </summary>
+    <Fact>
+    Public Sub ARegistryUpdateIsWrittenAndAnsweredToItsRequest()
+        StartEngineAndConnectClient()
+        Dim stcValue As New MessageTranslator.rgValueInfo
+        stcValue.strValueName = "Test Value"
+        stcValue.strValueData = "written"
+
+        Dim objReply As RemoteStation.MessageReply = Request(MessageTranslator.CreateRegistryUpdateRequest("HKEY_LOCAL_MACHINE\" & m_strSETTINGS_KEY, {stcValue}), MessageTranslator.EventTypes.rgRegistryActionReply)
+
+        Assert.True(MessageTranslator.GetRegistryActionReply(objReply.Message).blnSuccess)
+        Using objKey As RegistryKey = Registry.LocalMachine.OpenSubKey(m_strSETTINGS_KEY, True)
+            Assert.Equal("written", objKey.GetValue("Test Value"))
+            objKey.DeleteValue("Test Value")
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A station database that cannot be read stops the start: the engine neither throws nor listens.
     ''' </summary>
     <Fact>

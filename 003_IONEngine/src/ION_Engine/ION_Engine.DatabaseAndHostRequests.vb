@@ -280,7 +280,7 @@ Namespace ION_Engine
                 For Each rgValueInfo As MessageTranslator.rgValueInfo In rgRegistryData.stcValueInfo
                     Registry.SetValue(rgRegistryData.strKey, rgValueInfo.strValueName, rgValueInfo.strValueData)
                 Next
-                objRM.SendMessage(CreateRegistryActionReply(True, ""))
+                objRM.SendMessage(CreateRegistryActionReply(True, ""), intTransmissionID, DateTime.Now)
             Catch Ex As Exception
                 g_objLogger.Log(Ex, "Error executing update query from remote station")
                 objRM.SendMessage(CreateRegistryActionReply(False, Ex.Message), intTransmissionID, DateTime.Now)
@@ -293,7 +293,7 @@ Namespace ION_Engine
                 For Each rgValueInfo As MessageTranslator.rgValueInfo In rgRegistryData.stcValueInfo
                     Registry.GetValue(rgRegistryData.strKey, rgValueInfo.strValueName, rgValueInfo.strValueData)
                 Next
-                objRM.SendMessage(CreateRegistryActionReply(True, ""))
+                objRM.SendMessage(CreateRegistryActionReply(True, ""), intTransmissionID, DateTime.Now)
             Catch Ex As Exception
                 g_objLogger.Log(Ex, "Error executing update query from remote station")
                 objRM.SendMessage(CreateRegistryActionReply(False, Ex.Message), intTransmissionID, DateTime.Now)
