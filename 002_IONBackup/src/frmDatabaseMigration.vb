@@ -192,7 +192,7 @@ Public Class frmDatabaseMigration
 
     Private Function AreAnyLabelsRed() As Boolean
 
-        For Each c As Control In Me.Controls
+        For Each c As Control In GroupBox1.Controls
             If c.Name.StartsWith("lbl") AndAlso c.BackColor = Color.Red Then
                 Return True
             End If

@@ -111,14 +111,28 @@ Public Class ClientDialogTests
     End Sub
 
     ''' <summary>
-    ''' A migration with no old database to read fails: no success is shown, and closing the dialog
-    ''' answers Abort, so the client ends before it renames the old database away.
+    ''' A migration that fails, as a whole (no old database to read) or in one stage (old commands
+    ''' that cannot be copied), shows no success, and closing the dialog answers Abort, so the client
+    ''' ends before it renames the old database away.
     ''' </summary>
     <Fact>
     Public Sub AFailedMigrationSaysNoSuccessAndClosesWithAbort()
         Using frm As New frmDatabaseMigration
             Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
             Assert.Equal("Close", frm.btnProcess.Text)
+            Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
+
+            Assert.Equal(DialogResult.Abort, frm.DialogResult)
+        End Using
+
+        Dim objOld As New BaseObj("", "", "", Nothing)
+        objOld.ConnectionString = BaseObj.GetDatabaseConnectionString(BaseObj.GetCurrentDirectory() & "ION2.udb")
+        objOld.ExecuteNonQuery("CREATE TABLE job_commands (jc_id_pk INT, jc_command TEXT)")
+        objOld.ExecuteNonQuery("INSERT INTO job_commands VALUES (1, 'echo a')")
+        objOld.ExecuteNonQuery("INSERT INTO job_commands VALUES (1, 'echo b')")
+        Using frm As New frmDatabaseMigration
+            Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
+            Assert.Equal(Drawing.Color.Red, frm.lblCommands.BackColor)
             Invoke(frm, "btnProcess_Click", frm.btnProcess, EventArgs.Empty)
 
             Assert.Equal(DialogResult.Abort, frm.DialogResult)
