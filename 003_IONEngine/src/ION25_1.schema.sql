@@ -368,8 +368,7 @@ CREATE TABLE database_record_versions (
     dv_dest_file_size BIGINT DEFAULT 0,
     dv_message TEXT COLLATE NOCASE,
     dv_destination TEXT COLLATE NOCASE,
-    dv_status INT DEFAULT 0,
-    dv_file_id_fk INT DEFAULT 0
+    dv_status INT DEFAULT 0
 );
 
 CREATE TABLE exchange_records (
@@ -390,8 +389,7 @@ CREATE TABLE exchange_record_versions (
     xv_file_size BIGINT DEFAULT 0,
     xv_message TEXT COLLATE NOCASE,
     xv_destination TEXT COLLATE NOCASE,
-    xv_status INT DEFAULT 0,
-    xv_file_id_fk INT DEFAULT 0
+    xv_status INT DEFAULT 0
 );
 
 CREATE TABLE file_records (
